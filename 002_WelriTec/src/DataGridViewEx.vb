@@ -1,0 +1,1017 @@
+Imports WelriTec.SQLite
+Imports System.Text
+
+Partial Public Class DataGridViewEx
+    Inherits DataGridView
+
+    Public Event TextChanged2(ByRef sender As Object, ByVal e As System.EventArgs)
+
+    Public Event EditingTextBox_KeyDown(ByRef sender As Object, ByVal e As KeyEventArgs)
+
+    Public Property HasRowid As Boolean = False
+
+    Public Overrides Function GetClipboardContent() As System.Windows.Forms.DataObject
+
+        Dim Obj As DataObject = MyBase.GetClipboardContent
+        Dim _Obj As New DataObject
+        Dim val As String
+        Try
+            If EditingControl Is Nothing Then
+                If Obj IsNot Nothing Then
+                    val = Obj.GetText(TextDataFormat.Text)
+                Else
+                    Return Nothing
+                End If
+            Else
+                ' While a cell is being edited, only the selected text of the editing control is
+                ' copied. DirectCast requires that control to be a TextBox.
+                val = DirectCast(EditingControl, System.Windows.Forms.TextBox).SelectedText
+            End If
+            ' With whole rows selected, lines that start with a tab lose it. Other lines come out
+            ' empty because their slot stays Nothing.
+            If Me.SelectedRows.Count > 0 Then
+                Dim v() As String = Split(val, ControlChars.CrLf)
+                Dim _V(v.Length - 1) As String
+                For i As Integer = 0 To v.Length - 1
+                    If v(i).StartsWith(ControlChars.Tab) Then _V(i) = v(i).Substring(1)
+                Next
+                val = Join(_V, ControlChars.CrLf)
+            End If
+
+            ' Null cells display as "(null)" (set in New), so removing it copies them as empty.
+            ' Any cell text containing "(null)" loses it too.
+            _Obj.SetText(Replace(val, "(null)", ""))
+        Catch ex As Exception
+            ' On error the message is shown and the empty DataObject is still returned.
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+        End Try
+        Return _Obj
+    End Function
+
+    Protected Overrides Function ProcessDialogKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
+        ' With MovStyle RIGHT, Enter moves like Tab to the next cell instead of down.
+        If MovStyle = MoveStyle.RIGHT Then
+            If Not ((keyData And Keys.KeyCode) = Keys.Shift) And (keyData And Keys.KeyCode) = Keys.Enter And Not (MovStyle = MoveStyle.DOWN) Then
+                Return Me.ProcessTabKey(keyData)
+            End If
+        End If
+        Return MyBase.ProcessDialogKey(keyData)
+    End Function
+
+    Protected Overrides Function ProcessDataGridViewKey(ByVal e As System.Windows.Forms.KeyEventArgs) As System.Boolean
+
+        If MovStyle = MoveStyle.RIGHT Then
+            If ((e.KeyCode = Keys.Enter) And Not (MovStyle = MoveStyle.DOWN)) Then
+                Return Me.ProcessTabKey(e.KeyCode)
+            End If
+        End If
+        ' Unless MoveNext is set, four cases return False without calling the base handler while a
+        ' cell is edited: Right at the end of the text, Left at its start, Down on the last line
+        ' and Up on the first. The grid's own handling is skipped for these keys.
+        If Not MoveNext Then
+            If _EditTextBox IsNot Nothing Then
+
+                If _EditTextBox.Text.Length = _EditTextBox.SelectionStart AndAlso e.KeyCode = Keys.Right Then
+                    Return False
+                ElseIf _EditTextBox.SelectionStart = 0 AndAlso e.KeyCode = Keys.Left Then
+                    Return False
+                ElseIf e.KeyCode = Keys.Down AndAlso CheckLastLine() Then
+                    Return False
+                ElseIf e.KeyCode = Keys.Up And CheckFastLine() Then
+                    Return False
+                End If
+            End If
+        End If
+
+        Return MyBase.ProcessDataGridViewKey(e)
+    End Function
+
+    Private Function CheckFastLine() As Boolean
+        If _EditTextBox IsNot Nothing Then
+            If _EditTextBox.Lines.Count > 0 AndAlso _EditTextBox.SelectionStart < _EditTextBox.Lines(0).Length Then
+                Return True
+            Else
+                Return False
+            End If
+        End If
+        Return False
+    End Function
+    ''' <summary>
+    ''' True when the characters after the caret, less one, are fewer than the last line's length.
+    ''' For "ab" &amp; CrLf &amp; "cd" (length 6), SelectionStart 4 gives 6 - 4 - 1 = 1 &lt; 2,
+    ''' True; SelectionStart 3 gives 2, False.
+    ''' </summary>
+    Private Function CheckLastLine() As Boolean
+        If _EditTextBox IsNot Nothing Then
+            Dim lineArr() As String = _EditTextBox.Lines
+
+            If _EditTextBox.Lines.Count > 0 AndAlso _EditTextBox.Text.Length - _EditTextBox.SelectionStart - 1 < lineArr(lineArr.Length - 1).Length Then
+                Return True
+            Else
+                Return False
+            End If
+        End If
+        Return False
+    End Function
+#Region "プロパティ"
+    Public Property DeleteItemsSQL As List(Of String)
+
+    Public Property TableName As String
+
+    Private _FiledsInfo As List(Of Field)
+    Public Property FieldsInfo As List(Of Field)
+        Get
+            Return _FiledsInfo
+        End Get
+        Set(value As List(Of Field))
+            _FiledsInfo = value
+        End Set
+    End Property
+
+    Private _Password As String
+
+    Public ReadOnly Property Password As String
+        Get
+            Return _Password
+        End Get
+    End Property
+
+    Public Property SortType As System.Windows.Forms.SortOrder
+
+
+    Private _IncrementStart As Long
+    Public Property IncrementStart() As Long
+        Get
+            Return _IncrementStart
+        End Get
+        Set(value As Long)
+            _IncrementStart = value
+        End Set
+    End Property
+
+    Private _Last_Insert_RowID As Long
+    Public Property Last_Insert_RowID() As Long
+        Get
+            Return _Last_Insert_RowID
+        End Get
+        Set(value As Long)
+            _Last_Insert_RowID = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' For an INTEGER key the next value is one above the largest loaded value. lngMaxValue is -1
+    ''' when none was found, which gives 0. Other key types get a number built from the current
+    ''' time. Returns 0 when PrimaryKey is empty.
+    ''' </summary>
+    Public Function GetPrimaryKeyInt(ByVal ClmIndex As Integer) As Integer
+        If PrimaryKey.Length > 0 Then
+            If FieldsInfo.Item(ClmIndex).DataType <> Data.Type.INTEGER Then
+
+                Return CInt(Format(Now, "yyMMddmmss"))
+            Else
+
+                Return CInt(FieldsInfo.Item(ClmIndex).lngMaxValue + 1)
+            End If
+        Else
+            Return 0
+        End If
+    End Function
+
+    ''' <summary>
+    ''' value(i) is matched against FieldsInfo(i + offset). Only primary key columns go into the
+    ''' filter, and values past the last field are ignored. The lookup runs on the loaded DataTable,
+    ''' not the database. Returns False when no key column is in range.
+    ''' </summary>
+    Public Function HitTestPrimaryKeyValue(ByVal value() As String, ByVal offset As Integer) As Boolean
+        Dim wherestr As New List(Of String)
+        For i As Integer = 0 To value.Length - 1
+            If FieldsInfo.Count <= i + offset Then
+                Exit For
+            End If
+            If FieldsInfo.Item(i + offset).ISPrimaryKey Then
+                wherestr.Add("[" & FieldsInfo.Item(i + offset).Name & "] = '" & Replace(value(i), "'", "''") & "'")
+            End If
+        Next
+        If wherestr.Count > 0 Then
+            Dim dt As DataTable = Me.DataSource
+            Dim dr As DataRow() = dt.Select(Join(wherestr.ToArray, " AND "))
+
+            If dr.Length > 0 Then
+                Return True
+            Else
+                Return False
+            End If
+
+        End If
+        Return False
+
+    End Function
+
+    Public Property ActiveRowIndex As Integer
+
+    ''' <summary>
+    ''' PrimaryKey holds Field.Index values, so Index must use the same numbering.
+    ''' </summary>
+    Public Function CheckISPrimary(ByVal Index As Integer) As Boolean
+        If Not PrimaryKey Is Nothing Then
+
+            Return PrimaryKey.Contains(Index)
+        Else
+            Return False
+        End If
+    End Function
+
+    Private _ISView As Boolean
+
+    Public Property IsView As Boolean
+        Get
+            Return _ISView
+        End Get
+        Set(value As Boolean)
+            _ISView = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Returns True only when the statements ran. On success, pending changes are accepted and
+    ''' Modified is cleared. The file is vacuumed when AutoVaccum is set.
+    ''' </summary>
+    Public Function Save(Optional ByVal ShowMsg As Boolean = True) As Boolean
+        If Foreign = False Then
+            Dim f As Boolean = False
+            For Each f0 As Field In FieldsInfo
+                If Not f0.FkeyToColumn = "" Then
+                    f = True
+                    Exit For
+                End If
+            Next
+            If f = True Then
+                ' OkCancel Or AbortRetryIgnore combines to the YesNoCancel button set, so the
+                ' dialog offers Yes, No and Cancel. Yes turns foreign keys on for this save,
+                ' Cancel stops the save, and No saves with them still off.
+                Select Case MsgBox("外部キーが設定されていますが、外部キーが有効になっていません。" & ControlChars.CrLf & "外部キーを有効にしますか？", MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question)
+                    Case MsgBoxResult.Yes
+                        Foreign = True
+                    Case MsgBoxResult.Cancel
+                        Return False
+                End Select
+            End If
+        End If
+        Dim sqlift As New SQLiteOperation(Password, Foreign)
+        Dim strRet As String = ""
+
+        ' GetSQL ends every statement with a line break, so each piece is one statement and the
+        ' count includes the empty piece after the last break. Three statements give four pieces.
+        Dim SQLStr As String() = Split(Me.GetSQL, ControlChars.CrLf)
+        ' Above 20 pieces the save reports status on the owning Form_DataGridView, which must sit
+        ' three parents above the tab or DirectCast throws.
+        If SQLStr.Length > 20 Then
+
+
+            With DirectCast(Me.Tab.Parent.Parent.Parent, Form_DataGridView)
+                .ToolStripStatusLabel1.Text = "保存しています。"
+                .Refresh()
+
+
+                ' Above 5000 pieces everything goes in one call with no progress bar. Otherwise
+                ' each statement runs on its own, so the bar can advance and the first failure
+                ' stops the save.
+                If SQLStr.Length > 5000 Then
+                    Dim str As String = Join(SQLStr, vbCrLf)
+                    strRet = sqlift.RunQuery(SQLiteFileName, str, True)
+                    ' RunQuery reports success as the text "True"; anything else counts as
+                    ' failure.
+                    If Not strRet = "True" Then
+                        Return False
+                    End If
+                Else
+                    .ProgressBar1.Visible = True
+                    For i As Integer = 0 To SQLStr.Length - 1
+                        ' Percent done after piece i. With 50 pieces, i = 24 gives 25 / 50 * 100 =
+                        ' 50.
+                        .ProgressBar1.Value = CLng(((i + 1) / SQLStr.Length) * 100)
+                        strRet = sqlift.RunQuery(SQLiteFileName, SQLStr(i), True)
+                        If Not strRet = "True" Then
+                            Return False
+                        End If
+                    Next
+                    .ProgressBar1.Value = 0
+                    .ProgressBar1.Visible = False
+                End If
+
+                .ToolStripStatusLabel1.Text = "フィールドコメント"
+
+            End With
+
+        ElseIf SQLStr.Length > 0 Then
+            strRet = sqlift.RunQuery(SQLiteFileName, Join(SQLStr, vbCrLf), True)
+        Else
+            MsgBox("保存する内容が取得出来ませんでした。", MsgBoxStyle.Information)
+        End If
+        If strRet = "True" Then
+            Dim dt As DataTable = Me.DataSource
+
+            ' Dropping and re-adding the two helper columns clears every pending command and WHERE
+            ' text at once, so the next GetSQL starts from no edits.
+            dt.Columns.Remove(dt.Columns.Item("WelriTec_Command"))
+            dt.Columns.Remove(dt.Columns.Item("WelriTec_Where"))
+            dt.Columns.Add(New DataColumn("WelriTec_Command", GetType(Integer)))
+            dt.Columns.Add(New DataColumn("WelriTec_Where", GetType(String)))
+
+            ' From here the current values are the Original version that GetWhere reads.
+            dt.AcceptChanges()
+            ' The re-added columns get new grid columns, which would show unless hidden again.
+            Me.Columns("WelriTec_Command").Visible = False
+            Me.Columns("WelriTec_Where").Visible = False
+            Me.Modified = False
+            If ShowMsg Then MsgBox(Trim(Me.Tab.Text) & "の変更を保存しました。", MsgBoxStyle.Information)
+
+            ToolBtn_ALLSaveEnable()
+            If AutoVaccum Then
+                sqlift.Vacuum(SQLiteFileName)
+            End If
+            Return True
+        Else
+            Return False
+        End If
+
+    End Function
+
+    Private _BLOB As Boolean
+    Public ReadOnly Property HasBLOB As Boolean
+        Get
+            Return _BLOB
+        End Get
+    End Property
+
+    Public Property PrimaryKey As Integer()
+
+    Private _PrimaryName As String()
+    Public ReadOnly Property PrimaryName As String()
+        Get
+            Return _PrimaryName
+        End Get
+
+    End Property
+
+    Public Property SQLiteFileName As String
+
+
+    Public Structure FilterParts
+        Dim Column As String
+        Dim func As String
+        Dim Value As String
+        Dim ANDOR As String
+        Dim Group As Integer
+    End Structure
+
+    Public Property FilterList As List(Of FilterParts)
+
+    Private _IndiviFilter As String
+    ''' <summary>
+    ''' Nothing when there are no filter parts.
+    ''' </summary>
+    Public ReadOnly Property IndiviFilter As String
+        Get
+            If FilterList.Count = 0 Then
+                _IndiviFilter = Nothing
+            Else
+                _IndiviFilter = MakeFilterString(FilterList.ToArray, Me)
+            End If
+
+            Return _IndiviFilter
+        End Get
+    End Property
+    ''' <summary>
+    ''' Neighbouring entries with the same Group share one pair of parentheses. The ANDOR of the
+    ''' first entry is not used, and a Value of exactly "NULL" is written without quotes. For (A, =,
+    ''' 1, group 0), (B, =, 2, AND, group 0), (C, IS, NULL, OR, group 1) the result is "(A = '1' AND
+    ''' B =  '2') OR (C IS NULL)".
+    ''' </summary>
+    Public Shared Function MakeFilterString(ByVal fp() As FilterParts, Optional sender As DataGridViewEx = Nothing) As String
+        If fp IsNot Nothing AndAlso fp.Length > 0 Then
+
+            Dim valStr As String
+            Dim FunStr As String
+
+            If fp(0).Value = "NULL" Then
+                FunStr = fp(0).Value
+            Else
+                FunStr = "'" & fp(0).Value & "'"
+            End If
+            valStr = fp(0).func
+
+            Dim _F As String
+            _F = "(" & fp(0).Column & " " & valStr & " " & FunStr
+
+            ' A group closes when the next entry has another Group. The same number split by
+            ' another group gets two separate pairs.
+            If fp.Length = 1 OrElse fp(1).Group <> fp(0).Group Then
+                _F = _F & ")"
+            End If
+
+
+            For i As Integer = 1 To fp.Length - 1
+                If fp(i).Value = "NULL" Then
+                    FunStr = fp(i).Value
+                Else
+                    FunStr = " " & "'" & fp(i).Value & "'"
+                End If
+
+                If fp(i - 1).Group <> fp(i).Group Then
+                    _F = _F & " " & fp(i).ANDOR & " " & "(" & fp(i).Column & " " & fp(i).func & " " & FunStr
+                Else
+                    _F = _F & " " & fp(i).ANDOR & " " & fp(i).Column & " " & fp(i).func & " " & FunStr
+                End If
+                If i = fp.Length - 1 OrElse fp(i + 1).Group <> fp(i).Group Then
+                    _F = _F & ")"
+                End If
+            Next
+
+            Return _F
+
+        Else
+            Return ""
+        End If
+    End Function
+
+    WithEvents _EditTextBox As TextBox
+    Public Event ModifiedChanged(ByRef sender As Object)
+
+    Public Property EditTextBox As TextBox
+        Get
+            Return _EditTextBox
+        End Get
+        Set(value As TextBox)
+            _EditTextBox = value
+        End Set
+    End Property
+
+
+    Public Property SQLFilter As String
+
+    Public Property AllDeleteFlg As Boolean
+
+    Private _Modified As Boolean
+    ''' <summary>
+    ''' Setting this raises ModifiedChanged. When the control sits four parents below a
+    ''' Form_DataGridView, it also enables or disables that form's save-all button.
+    ''' </summary>
+    Public Property Modified As Boolean
+        Get
+            Return _Modified
+        End Get
+        Set(value As Boolean)
+            _Modified = value
+            RaiseEvent ModifiedChanged(Me)
+            Dim P As Form_DataGridView = TryCast(Me.Parent.Parent.Parent.Parent, Form_DataGridView)
+            If Not P Is Nothing Then
+                P.ToolBtn_ALLSave.Enabled = value
+            End If
+
+        End Set
+    End Property
+
+
+    Private _Tab As TabPage
+    Public ReadOnly Property Tab As TabPage
+        Get
+            Return _Tab
+        End Get
+    End Property
+
+    Public Property IndexLists As List(Of String)
+
+    Public Property Trigger As List(Of Class_Trigger)
+
+    Private _OrgField As List(Of String)
+    Public ReadOnly Property OrgField As List(Of String)
+        Get
+            Return _OrgField
+        End Get
+    End Property
+    Private _OrgDataType As List(Of SQLite.Data.Type)
+    Public ReadOnly Property OrgDataType As List(Of SQLite.Data.Type)
+        Get
+            Return _OrgDataType
+        End Get
+    End Property
+
+    Private _Comments As List(Of String)
+
+    Public ReadOnly Property Comments As List(Of String)
+        Get
+            Return _Comments
+        End Get
+    End Property
+
+
+#End Region
+
+#Region "関数"
+
+    ''' <summary>
+    ''' Reads the Original row version, so a row whose key was edited is still found by its stored
+    ''' values. Single quotes are doubled. Without a primary key, every column up to index Count -
+    ''' PlusColumnCount is compared.
+    ''' </summary>
+    Private Function GetWhere(ByVal dt As DataTable, ByVal row As DataRow) As String
+        Dim strTmp As String = ""
+        Dim lst As New List(Of String)
+        Dim val As New List(Of String)
+        Dim i As Integer
+
+        If Not PrimaryName Is Nothing Then
+            lst.AddRange(PrimaryName)
+            For i = 0 To PrimaryName.Count - 1
+                lst.Add(PrimaryName(i))
+            Next
+        Else
+            For i = 0 To dt.Columns.Count - PlusColumnCount
+
+                lst.Add(dt.Columns(i).Caption)
+
+            Next
+        End If
+        For Each s As String In lst
+            If row.Item(s, DataRowVersion.Original) Is DBNull.Value Then
+                val.Add("NULL")
+            Else
+                val.Add("'" & Replace(CStr(row.Item(s, DataRowVersion.Original)), "'", "''") & "'")
+            End If
+        Next
+
+        strTmp = strTmp & "[" & lst(0) & "] = " & val(0)
+
+        For i = 1 To lst.Count - 1
+            strTmp = strTmp & " AND [" & lst(i) & "] = " & val(i)
+        Next
+        Return "Where " & strTmp
+    End Function
+
+    Public Function GetSQL() As String
+
+        Dim sb As New StringBuilder
+
+        ' Clearing the whole table is written first, then the queued deletes, then inserts and
+        ' updates. Rows inserted in the same save are therefore not removed by the deletes.
+        If AllDeleteFlg Then
+            sb.AppendLine("DELETE FROM [" & Me.TableName & "];")
+        End If
+
+        If Me.DeleteItemsSQL.Count > 0 Then
+            For Each s As String In Me.DeleteItemsSQL
+
+                sb.AppendLine(s)
+
+            Next
+        End If
+
+
+        ' Moving the current cell to the first row, the last row and back ends any edit in
+        ' progress, so its value reaches the DataTable before the rows are read below. Rows(0)
+        ' means the grid needs at least one row.
+        Dim sel As DataGridViewCell
+        If Me.SelectedCells Is Nothing OrElse Me.SelectedCells.Count = 0 Then
+            sel = Me.Rows(0).Cells(0)
+        Else
+            sel = Me.SelectedCells(0)
+        End If
+
+        'フォーカスを狂わせないため
+        Me.CurrentCell = Me.Rows(0).Cells(0)
+        Me.CurrentCell.Selected = True
+
+        Me.CurrentCell = Me.Rows(Me.RowCount - 1).Cells(0)
+        Me.CurrentCell.Selected = True
+
+        Me.CurrentCell = sel
+        Me.CurrentCell.Selected = True
+
+        Dim dt As DataTable = Me.DataSource
+        ' Deleted rows are left out because reading a field of a deleted DataRow throws. Rows
+        ' whose WelriTec_Command is DBNull have no pending change.
+        Dim dr = From dr1 As DataRow In dt.Rows Where dr1.RowState <> DataRowState.Deleted AndAlso Not dr1.Item("WelriTec_Command") Is DBNull.Value
+
+
+        For Each dra As DataRow In dr
+
+            Dim strTmp As String = ""
+
+            ' 4 and 16 equal DataRowState.Added and DataRowState.Modified. 4 builds an INSERT, 16
+            ' an UPDATE, and any other value builds nothing.
+            If dra.Item("WelriTec_Command") = 4 Then
+                'Insert
+                strTmp = "INSERT INTO [" & Me.TableName & "]("
+                Dim s_field As String = "[" & dt.Columns(0).Caption & "]"
+                Dim s_val As String
+                ' Column i lines up with FieldsInfo(i). Columns after index Count -
+                ' PlusColumnCount are not written.
+                For i As Integer = 1 To dt.Columns.Count - PlusColumnCount
+                    s_field = s_field & ",[" & dt.Columns(i).Caption & "]"
+                Next
+
+                If dra.Item(0) Is DBNull.Value Then
+                    s_val = "NULL"
+                ElseIf Me.FieldsInfo(0).DataType = Data.Type.BOOLEAN Then
+                    If dra.Item(0).ToString.ToLower = "true" Then
+                        s_val = "1"
+                    Else
+                        s_val = "0"
+                    End If
+                ElseIf Me.FieldsInfo(0).DataType = Data.Type.DATETIME Then
+                    s_val = "'" & Format(dra.Item(0), MyDateTimeFormat) & "'"
+                Else
+                    s_val = SQLiteOperation.SetQuort(dra.Item(0))
+                End If
+
+                For i As Integer = 1 To dt.Columns.Count - PlusColumnCount
+                    If dra.Item(i) Is DBNull.Value Then
+                        s_val = s_val & ",NULL"
+                    ElseIf Me.FieldsInfo(i).DataType = Data.Type.BOOLEAN Then
+                        If dra.Item(i).ToString.ToLower = "true" Then
+                            s_val = s_val & ",1"
+                        Else
+                            s_val = s_val & ",0"
+                        End If
+                    ElseIf Me.FieldsInfo(i).DataType = Data.Type.DATETIME Then
+                        s_val = s_val & ",'" & Format(dra.Item(i), MyDateTimeFormat) & "'"
+                    Else
+                        s_val = s_val & "," & SQLiteOperation.SetQuort(dra.Item(i))
+                    End If
+                Next
+
+                strTmp = strTmp & s_field & ") VALUES(" & s_val & ");"
+
+            ElseIf dra.Item("WelriTec_Command") = 16 Then
+                'Update
+                strTmp = "UPDATE [" & Me.TableName & "] SET "
+
+
+                Dim clms As New List(Of String)
+                Dim vals As New List(Of String)
+                For i As Integer = 0 To dt.Columns.Count - PlusColumnCount
+                    ' BLOB columns are never set by UPDATE, so binary values stay as stored. If
+                    ' every column is BLOB, no statement is produced for the row.
+                    If Not Me.FieldsInfo.Item(i).DataType = Data.Type.BLOB Then
+                        clms.Add(dt.Columns(i).Caption)
+
+                        Dim valstr As String = ""
+                        If dra.Item(i) Is DBNull.Value Then
+                            valstr = "NULL"
+                        ElseIf Me.FieldsInfo(i).DataType = Data.Type.BOOLEAN Then
+                            If dra.Item(i).ToString.ToLower = "true" Then
+                                valstr = "1"
+                            Else
+                                valstr = "0"
+                            End If
+                        ElseIf Me.FieldsInfo(i).DataType = Data.Type.DATETIME Then
+                            valstr = "'" & Format(dra.Item(i), MyDateTimeFormat) & "'"
+                        Else
+                            valstr = SQLiteOperation.SetQuort(dra.Item(i))
+                        End If
+                        vals.Add(valstr)
+                    End If
+                Next
+                If clms.Count > 0 Then
+
+                    strTmp = strTmp & "[" & clms(0) & "] = " & vals(0)
+                    For i As Integer = 1 To clms.Count - 1
+                        strTmp = strTmp & ",[" & clms(i) & "] = " & vals(i)
+                    Next
+                    strTmp &= " " & dra.Item("WelriTec_Where") & ";"
+
+                Else
+                    strTmp = ""
+                End If
+            End If
+
+            If Not strTmp = "" Then
+                sb.AppendLine(strTmp)
+            End If
+
+        Next
+
+        Return sb.ToString()
+
+    End Function
+
+
+    Public Sub New(ByVal tb As TabPage, ByVal SqlFName As String, ByVal TBName As String, ByVal Lim As String, ByVal Pass As String, Optional ByVal FilterStr As String = "", Optional ByVal DTable As DataTable = Nothing)
+        '本来であればここでRowidがあるかどうか取得したいが
+        'GetFields関数がコールされないとそれが取得出来ない
+
+        Me.DeleteItemsSQL = New List(Of String)
+
+
+        Me.Name = "DataGridViewEX_" & TBName
+
+        Me.Dock = DockStyle.Fill
+        Me._Tab = tb
+        Me._FilterList = New List(Of FilterParts)
+        Me._Password = Pass
+
+
+        ' The clipboard copy strips this text, so it must match the string used in
+        ' GetClipboardContent.
+        Me.DefaultCellStyle.NullValue = "(null)"
+        Dim sqlift As New SQLiteOperation(Password, Foreign)
+
+        Me._OrgDataType = New List(Of SQLite.Data.Type)
+        Me._OrgField = New List(Of String)
+        Me.IndexLists = New List(Of String)
+        Me._IncrementStart = sqlift.GetSequence(SqlFName, TBName)
+        Me._TableName = TBName
+        Me._SQLFilter = FilterStr
+        Me.Trigger = New List(Of Class_Trigger)
+        Dim Outb As String = ""
+        Try
+            Me._SQLiteFileName = SqlFName
+            ' HasRowid is only known after GetFields has run.
+            Me.FieldsInfo = sqlift.GetFields(SqlFName, TBName, True, False)
+            If sqlift.HasRowid Then
+                Me.HasRowid = True
+            End If
+            If Me.FieldsInfo IsNot Nothing Then
+                For Each f As Field In Me.FieldsInfo
+                    Me._OrgDataType.Add(f.DataType)
+                    Me._OrgField.Add(f.Name)
+                Next
+
+                Dim dt As DataTable
+                If DTable Is Nothing Then
+                    Try
+                        dt = sqlift.OpenTable(SqlFName, TBName, Lim, Not Me.IsView, FilterStr).Tables(0)
+                    Catch ex As Exception
+                        dt = Nothing
+                    End Try
+                Else
+                    dt = DTable
+                End If
+
+                ' Leaving here skips the colour, font and wrap settings and the CellPainting
+                ' handler below.
+                If dt Is Nothing Then
+                    Exit Sub
+                End If
+                dt.TableName = TBName
+
+                Dim PrimaryCount As Integer = -1
+                ' Keys are collected from the last field to the first, so PrimaryKey(0) is the
+                ' last key column. With keys at fields 1 and 3, PrimaryKey = {3, 1}, and
+                ' PrimaryName follows the same order.
+                For i As Integer = Me.FieldsInfo.Count - 1 To 0 Step -1
+                    If FieldsInfo.Item(i).ISPrimaryKey Then
+                        PrimaryCount = PrimaryCount + 1
+                        ReDim Preserve Me.PrimaryKey(PrimaryCount)
+                        ReDim Preserve Me._PrimaryName(PrimaryCount)
+                        Me.PrimaryKey(PrimaryCount) = Me.FieldsInfo(i).Index
+                        Me._PrimaryName(PrimaryCount) = FieldsInfo(i).Name
+
+                        If Me.FieldsInfo(i).DataType = SQLite.Data.Type.INTEGER Then
+
+                            ' MAX covers only the rows loaded into this DataTable, which Lim and
+                            ' FilterStr can restrict. An empty table yields DBNull and so -1.
+                            Dim obj As Object = dt.Compute("MAX(" & FieldsInfo(i).Name & ")", Nothing)
+
+                            If IsNumeric(obj) Then
+                                Me.FieldsInfo(i).lngMaxValue = obj
+
+                            Else
+                                FieldsInfo(i).lngMaxValue = -1
+                            End If
+                        Else
+
+                            FieldsInfo(i).lngMaxValue = -1
+                        End If
+
+                    End If
+                Next
+                For i As Integer = 0 To Me.FieldsInfo.Count - 1
+                    If Me.FieldsInfo(i).HasIndex Then
+                        Me.IndexLists.Add(Me.FieldsInfo.Item(i).Name)
+                    End If
+
+                    'バイナリーデータはあらかじめDataTypeを別にしておく
+                    If Me.FieldsInfo(i).DataType = SQLite.Data.Type.BLOB Then
+
+                        ' The BLOB column is recreated at the same ordinal so column i still lines
+                        ' up with FieldsInfo(i). The new column starts empty because the old one
+                        ' and its values are removed.
+                        Dim Name As String = dt.Columns(i).ColumnName
+                        dt.Columns.RemoveAt(i)
+
+                        With dt.Columns.Add(Name, System.Type.GetType("System.Byte"))
+
+                            .SetOrdinal(i)
+                        End With
+                        Me._BLOB = True
+
+                    End If
+
+                Next
+                Me.DataSource = dt
+                Me._Comments = sqlift.GetComments(Me.SQLiteFileName, TBName)
+
+                ' Comments are matched to fields by position; the list must not be longer than
+                ' FieldsInfo.
+                For i As Integer = 0 To Me._Comments.Count - 1
+                    FieldsInfo.Item(i).Comment = Me.Comments(i)
+                Next
+
+                Me.Trigger = sqlift.GetTriggers(Me.SQLiteFileName, Me.TableName)
+
+            Else
+                MsgBox("テーブルが取得出来ませんでした。" & ControlChars.CrLf & "テーブル名がWelriTecで扱えない可能性があります。", MsgBoxStyle.Critical)
+
+            End If
+        Catch ex As Exception
+            MsgBox("11" & ex.Message, MsgBoxStyle.Critical)
+        End Try
+        ' Custom colours apply only when Clr_RH has been set. Otherwise only the alternating row
+        ' colour changes.
+        If Not Clr_RH = Nothing Then
+            Me.AlternatingRowsDefaultCellStyle.BackColor = Clr_AL
+            Me.BackgroundColor = Clr_BG
+
+            Me.GridColor = Clr_Grd
+            Me.ColumnHeadersDefaultCellStyle.BackColor = Clr_CH
+            Me.RowHeadersDefaultCellStyle.BackColor = Clr_RH
+            Me.DefaultCellStyle.SelectionBackColor = Clr_CC
+        Else
+            Me.AlternatingRowsDefaultCellStyle.BackColor = Color.LightBlue
+        End If
+        If Not DfltFnt Is Nothing Then
+            Me.Font = DfltFnt
+            Me.ForeColor = FntColor
+        End If
+        Me.AllowDrop = True
+        Me.SortType = SortOrder.None
+
+        If Wrap Then
+            Me.DefaultCellStyle.WrapMode = DataGridViewTriState.True
+        Else
+            Me.DefaultCellStyle.WrapMode = DataGridViewTriState.False
+        End If
+
+        AddHandler Me.CellPainting, AddressOf DataGridViewEx_CellPainting
+    End Sub
+
+    ''' <summary>
+    ''' Types are assigned by position. NewDataType must not be longer than FieldsInfo, and a
+    ''' shorter array leaves the remaining fields unchanged.
+    ''' </summary>
+    Public Sub ChageDataType(ByVal NewDataType() As Data.Type)
+
+        For i As Integer = 0 To NewDataType.Length - 1
+
+            Me.FieldsInfo.Item(i).DataType = NewDataType(i)
+
+        Next
+
+
+    End Sub
+
+    ''' <summary>
+    ''' Searches the selected cell's column from its row downward, including that row; the last row
+    ''' is never searched. InStr gives 0 when not found, which reads as False. Returns -1 when
+    ''' nothing matches.
+    ''' </summary>
+    Public Overridable Function Find(ByVal SearchStr As String, ByVal ignoreCase As Boolean) As Integer
+
+
+        Dim RetRowIndex As Integer = -1
+        If Me.SelectedCells.Count = 0 Then
+            Me.Rows(0).Cells(0).Selected = True
+        End If
+        Dim col As Integer = Me.SelectedCells(0).ColumnIndex
+
+        For RowIndex As Integer = Me.SelectedCells(0).RowIndex To Me.RowCount - 2
+            If ignoreCase Then
+                If InStr(Me.Rows(RowIndex).Cells(col).Value.ToString.ToLower, SearchStr.ToLower) Then
+                    Return RowIndex
+                End If
+            Else
+
+                If InStr(Me.Rows(RowIndex).Cells(col).Value.ToString, SearchStr) Then
+                    Return RowIndex
+                End If
+            End If
+        Next
+        Return RetRowIndex
+    End Function
+
+
+    ''' <summary>
+    ''' NextFlg skips the selected row. Down stops before the last row, and Up runs to row 0. From
+    ''' row 5 going down with NextFlg, the scan starts at 6.
+    ''' </summary>
+    Public Function Find(ByVal SearchStr As String, ByVal ignoreCase As Boolean,
+                         ByVal NextFlg As Boolean, ByVal _SearchDirection As SearchDirection) As Integer
+        Dim RetRowIndex As Integer = -1
+        If Me.RowCount <= 1 Then
+            Return -1
+        End If
+        Dim NextType As Integer = 0
+        If NextFlg Then
+            NextType = 1
+        Else
+            NextType = 0
+        End If
+
+        Dim UE As Integer
+        Dim Index As Integer
+        Dim Add As Integer
+
+        If _SearchDirection = SearchDirection.Down Then
+            UE = Me.SelectedCells(0).RowIndex + NextType
+
+            Add = 1
+            Index = Me.Rows.Count - 2
+        Else
+            UE = Me.SelectedCells(0).RowIndex - NextType
+            Add = -1
+            Index = 0
+        End If
+        Dim col As Integer = Me.SelectedCells(0).ColumnIndex
+        For RowIndex As Integer = UE To Index Step Add
+
+            If ignoreCase Then
+                If InStr(Me.Rows(RowIndex).Cells(col).Value.ToString.ToLower, SearchStr.ToLower) Then
+                    Return RowIndex
+                End If
+            Else
+                If InStr(Me.Rows(RowIndex).Cells(col).Value.ToString, SearchStr) Then
+                    Return RowIndex
+                End If
+            End If
+
+        Next
+
+        Return RetRowIndex
+    End Function
+
+    ''' <summary>
+    ''' Columns.Item returns Nothing for an unknown name, so grids without WelriTec_Error are left
+    ''' alone. A value starting with "Err:" shows the rest as the row error; anything else clears
+    ''' it.
+    ''' </summary>
+    Private Sub DataGridViewEx_CellErrorTextNeeded(sender As Object, e As DataGridViewCellErrorTextNeededEventArgs) Handles Me.CellErrorTextNeeded
+
+        If Me.Columns.Item("WelriTec_Error") Is Nothing Then
+            Return
+        End If
+        If Not Me.Rows(e.RowIndex).Cells("WelriTec_Error").Value Is DBNull.Value AndAlso
+            Not Me.Rows(e.RowIndex).Cells("WelriTec_Error").Value Is Nothing AndAlso
+            Me.Rows(e.RowIndex).Cells("WelriTec_Error").Value.ToString.StartsWith("Err:") Then
+            Me.Rows(e.RowIndex).ErrorText = Me.Rows(e.RowIndex).Cells("WelriTec_Error").Value.ToString.Substring(4)
+            'ErrorTextを設定すれば、エラーアイコン、説明が補助的についてくれる
+        Else
+            Me.Rows(e.RowIndex).ErrorText = ""
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Only header cells of columns after the first get a tooltip listing the filters on that
+    ''' column. Brackets are stripped from the filter column before it is matched to the header
+    ''' text. With no filters on the column, MakeFilterString returns "", so no tooltip shows.
+    ''' </summary>
+    Private Sub DataGridViewEx_CellToolTipTextNeeded(sender As Object, e As DataGridViewCellToolTipTextNeededEventArgs) Handles Me.CellToolTipTextNeeded
+
+        Dim fpl() As FilterParts
+        If e.RowIndex = -1 And e.ColumnIndex > 0 Then
+            fpl = Nothing
+            For Each fp As FilterParts In Me.FilterList
+                If Replace(Replace(fp.Column, "]", ""), "[", "") = Me.Columns(e.ColumnIndex).HeaderText Then
+                    If fpl Is Nothing Then
+                        ReDim fpl(0)
+                        fpl(0) = fp
+                    Else
+                        ReDim Preserve fpl(fpl.Length)
+                        fpl(fpl.Length - 1) = fp
+                    End If
+                End If
+            Next
+
+            e.ToolTipText = MakeFilterString(fpl)
+        End If
+    End Sub
+
+    Private Sub _EditTextBox_KeyDown(sender As Object, e As KeyEventArgs) Handles _EditTextBox.KeyDown
+        RaiseEvent EditingTextBox_KeyDown(_EditTextBox, e)
+    End Sub
+    Private Sub _EditTextBox_TextChanged(sender As Object, e As EventArgs) Handles _EditTextBox.TextChanged
+        RaiseEvent TextChanged2(_EditTextBox, e)
+    End Sub
+
+
+    Public Enum SearchDirection
+        Down = 0
+        UP = 1
+    End Enum
+#End Region
+
+
+End Class
