@@ -48,7 +48,6 @@ Partial Public Class Form_DataGridView
     Dim NumLock As Boolean = False
     Dim CellEditing As Boolean = False
     Dim delflg As Boolean = False
-    Dim EnterFlg As Boolean = False
     Public Sub New(ByVal Parent As TabPageEX, ByVal SQLiteFile As String)
         InitializeComponent()
         _ParentTabEX = Parent

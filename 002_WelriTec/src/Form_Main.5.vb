@@ -11,9 +11,7 @@ Partial Public Class Form_Main
 #Region " Fields "
 
 
-    Public Property SelectedDB As String
 
-    Public Property SelectedForm_DataGridView As Form_DataGridView
 
 #End Region
 
