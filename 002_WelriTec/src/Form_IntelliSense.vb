@@ -1,5 +1,5 @@
 Public Class Form_IntelliSense
-    Private _TargetTextBox As TextBox
+    Private _TargetTextBox As TextBoxBase
 
     Public Enum ShowMode
         Replace
@@ -8,11 +8,11 @@ Public Class Form_IntelliSense
     Private _Mode As ShowMode
     Private _Closeflg As Boolean
 
-    Public Property TargetTextBox As TextBox
+    Public Property TargetTextBox As TextBoxBase
         Get
             Return _TargetTextBox
         End Get
-        Set(ByVal value As TextBox)
+        Set(ByVal value As TextBoxBase)
             _TargetTextBox = value
         End Set
     End Property

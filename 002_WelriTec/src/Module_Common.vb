@@ -71,6 +71,16 @@ Module Module_Common
     Public Syn As String = "Normal"
     Public Foreign As Boolean = False
     Public Wrap As Boolean = True
+    '''SQL入力欄のフォント（Nothingなら親のフォント）
+    Public EditorFont As Font
+    '''テキストエディタの設定
+    Public TextEditorFontFamily As String = ""
+    Public TextEditorFontSize As Single = 0
+    Public TextEditorLocation As Point
+    Public TextEditorSize As Size = New Size(400, 270)
+    Public TextEditorWinState As FormWindowState = FormWindowState.Normal
+    Public TextEditorWrap As Boolean = False
+    Public TextEditorEncoding As Integer = 65001
     Public ShowBeforeFilterMsg As Boolean = True
 
     Public ExcelFieldStr As String = "#$"
@@ -180,6 +190,7 @@ Module Module_Common
     ''' Each entry is "pattern,replacement" cut at ASCII commas, and only the first two pieces are
     ''' used. Neither part may contain an ASCII comma; the Japanese "、" is safe.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function ChangeErrorComment(ByVal ErrorComment As String) As String
         Dim str As String
         ' Messages are rewritten only when Language is exactly "日本語"; any other setting returns
@@ -230,7 +241,7 @@ Module Module_Common
     ''' Replaces %1, %2 and so on with arg(0), arg(1) and so on, then turns a literal \n into CRLF.
     ''' For example, "%1 of %2" with {"3","5"} gives "3 of 5".
     ''' </summary>
-    Public Function ChangeMessage(ByVal clsLang As String, ByVal arg() As String)
+    Public Function ChangeMessage(ByVal clsLang As String, ByVal ParamArray arg() As String)
         Dim str As String
         str = clsLang
 

@@ -639,6 +639,73 @@ Module Module_Main
     End Function
 
     ''' <summary>
+    ''' Opens SQLiteFile into a database tab: the tab with its table and view lists in Form_Tables,
+    ''' its copy with the filter box in the main window's panel, and its entry in the Database
+    ''' menu. OpenTables holds the tables to reopen, joined by "/\\/".
+    ''' </summary>
+    Public Sub OpenDB(ByVal SQLiteFile As String, ByVal Pass As String, ByVal UsedRecently As Boolean, ByVal OpenTables As String)
+        If Not File.Exists(SQLiteFile) Then
+            MsgBox(SQLiteFile & "が見つかりません。", MsgBoxStyle.Critical)
+            Exit Sub
+        End If
+        If Form_Start.IsShown Then Form_Start.Close()
+        Dim tb As TabPageEX = Nothing, tlv As ListViewEX = Nothing, vlv As ListViewEX = Nothing
+        GetFileSetting(SQLiteFile)
+        If Not MakeTab(SQLiteFile, Pass, tb, tlv, vlv) Then Exit Sub
+        tb.OpenTableList = OpenTables
+        Form_Tables.TabControl1.TabPages.Add(tb)
+
+        Dim tp As New TabPage(tb.Text)
+        Dim sb As New SeachBox
+        For Each lvEX As ListViewEX In New ListViewEX() {tlv, vlv}
+            Dim lv As New ListView
+            lv.Dock = DockStyle.Fill
+            lv.View = lvEX.View
+            lv.HideSelection = False
+            lv.SmallImageList = Form_Main.ImageList1
+            lv.ContextMenuStrip = Form_Tables.ContextMenuStrip1
+            lv.Visible = lvEX.Visible
+            lv.Columns.Add(lvEX.Columns(0).Text, Form_Main.Panel1.Width - 40)
+            For Each item As ListViewItem In lvEX.Items
+                lv.Items.Add(item.Text, item.ImageIndex)
+            Next
+            AddHandler lv.SelectedIndexChanged, AddressOf Form_Main.Lv_SelectedIndexChanged
+            AddHandler lv.ColumnClick, AddressOf Form_Main.Lv_ColumnClick
+            AddHandler lv.DoubleClick, AddressOf Form_Tables.LvEX_DoubleClick
+            AddHandler lv.KeyDown, AddressOf Form_Tables.LvEX_KeyDown
+            tp.Controls.Add(lv)
+            If lv.Visible Then sb.ParentListView = lv
+        Next
+        sb.Dock = DockStyle.Top
+        tp.Controls.Add(sb)
+
+        Dim mi As New ToolStripMenuItem(tb.Text)
+        mi.Tag = SQLiteFile
+        For Each TableName As String In tlv.TableList
+            Dim ti As New ToolItemEX(tlv)
+            ti.Text = TableName
+            ti.Tag = SQLiteFile
+            AddHandler ti.Click, AddressOf DBItem_Click
+            mi.DropDownItems.Add(ti)
+        Next
+        Form_Main.Menu_DB.DropDownItems.Add(mi)
+        tb.ToolStripItem = mi
+        Form_Main.OpenDBList.Add(SQLiteFile)
+
+        If Docking Then
+            Form_Main.Panel3.Visible = True
+        Else
+            Form_Tables.MdiParent = Form_Main
+        End If
+        Form_Main.TabControl1.TabPages.Add(tp)
+        Form_Tables.Show()
+        Form_Tables.TabControl1.SelectedTab = tb
+        Form_Main.TabControl1.SelectedTab = tp
+        Form_Main.SelectedDB = SQLiteFile
+        If UsedRecently Then SetUsedRecently(SQLiteFile)
+    End Sub
+
+    ''' <summary>
     ''' FileVersion is Nothing when the file has no version resource.
     ''' </summary>
     Public Function GetVersion(ByVal FileName As String) As String
@@ -1208,7 +1275,7 @@ Module Module_Main
     ''' inserts the selection. Otherwise it returns False, and always returns False when
     ''' IntelliSense is off.
     ''' </summary>
-    Public Function InsertIntelliSense(ByVal TargetTextBox As TextBox, ByVal KeyCode As Integer) As Boolean
+    Public Function InsertIntelliSense(ByVal TargetTextBox As TextBoxBase, ByVal KeyCode As Integer) As Boolean
         Dim ret As Boolean = False
 
         If UseIntelliSense Then
@@ -1386,7 +1453,7 @@ Module Module_Main
     End Function
 
 
-    Public Sub ShowTableIntelliSense(ByVal TargetTextBox As TextBox, ByVal TargetForm As Form)
+    Public Sub ShowTableIntelliSense(ByVal TargetTextBox As TextBoxBase, ByVal TargetForm As Form)
         Dim selectionStart As Integer
         If UseIntelliSense Then
             If intelliSenseTableList IsNot Nothing Then
@@ -1486,7 +1553,10 @@ Module Module_Main
         End If
     End Sub
 
-    Public Sub ShowIntelliSense(ByVal TargetTextBox As TextBox, ByVal KeyCode As Integer, ByVal TargetForm As Form)
+    ''' <summary>
+    ''' DBType names the database whose words are listed; IntelliSense.db holds only SQLite's.
+    ''' </summary>
+    Public Sub ShowIntelliSense(ByVal TargetTextBox As TextBoxBase, ByVal KeyCode As Integer, ByVal TargetForm As Form, Optional ByVal DBType As String = "SQLite")
         Dim selectionStart As Integer
         If UseIntelliSense Then
             Select Case KeyCode

@@ -19,17 +19,34 @@ Public Class RichTextBoxEx
     Public Property WordColor3 As Color = Color.Red
     Public Property WordColor4 As Color = Color.Green
 
-    Private Structure KeyWord
-        Public KeyWordList As String
-        Public WordColor As Color
-    End Structure
-
-
-    Private KeyWords As List(Of KeyWord)
-    Dim Rtb As RichTextBox
     ''' <summary>
-    ''' Keywords and the helper box are built once, on first focus. TextChanged uses Rtb, so it must
-    ''' exist before the text changes. Later changes to keywords or colours are not picked up.
+    ''' False leaves the text uncoloured.
+    ''' </summary>
+    Public Property OnColor As Boolean = True
+
+    Public Property KeyWords As List(Of Class_Keyword)
+    Dim Rtb As RichTextBox
+
+    Public Event OnImeComposition()
+    Public Event OnImeEndComposition()
+    Private Const WM_IME_ENDCOMPOSITION As Integer = &H10E
+    Private Const WM_IME_COMPOSITION As Integer = &H10F
+    ''' <summary>
+    ''' Reports IME conversion, so the owner can wait for it to end.
+    ''' </summary>
+    Protected Overrides Sub WndProc(ByRef m As Message)
+        Select Case m.Msg
+            Case WM_IME_COMPOSITION
+                RaiseEvent OnImeComposition()
+            Case WM_IME_ENDCOMPOSITION
+                RaiseEvent OnImeEndComposition()
+        End Select
+        MyBase.WndProc(m)
+    End Sub
+
+    ''' <summary>
+    ''' Keywords and the helper box are built once, on first focus or on the first text change
+    ''' before it. Later changes to keywords or colours are not picked up.
     ''' </summary>
     Private Sub RichTextBoxEx_GotFocus(sender As Object, e As EventArgs) Handles Me.GotFocus
         If Rtb Is Nothing Then
@@ -37,29 +54,29 @@ Public Class RichTextBoxEx
             Rtb.Font = Me.Font
             Rtb.LanguageOption = RichTextBoxLanguageOptions.UIFonts
             Me.LanguageOption = RichTextBoxLanguageOptions.UIFonts
-            KeyWords = New List(Of KeyWord)
-            Dim List As New List(Of KeyWord)
+            KeyWords = New List(Of Class_Keyword)
+            Dim List As New List(Of Class_Keyword)
             If Me.keywords1 IsNot Nothing Then
                 For Each Word In Me.keywords1
-                    Dim KWD As New KeyWord With {.KeyWordList = Word, .WordColor = Me.WordColor1}
+                    Dim KWD As New Class_Keyword With {.KeyWordList = Word, .WordColor = Me.WordColor1}
                     List.Add(KWD)
                 Next
             End If
             If Me.keywords2 IsNot Nothing Then
                 For Each Word In Me.keywords2
-                    Dim KWD As New KeyWord With {.KeyWordList = Word, .WordColor = Me.WordColor2}
+                    Dim KWD As New Class_Keyword With {.KeyWordList = Word, .WordColor = Me.WordColor2}
                     List.Add(KWD)
                 Next
             End If
             If Me.keywords3 IsNot Nothing Then
                 For Each Word In Me.keywords3
-                    Dim KWD As New KeyWord With {.KeyWordList = Word, .WordColor = Me.WordColor3}
+                    Dim KWD As New Class_Keyword With {.KeyWordList = Word, .WordColor = Me.WordColor3}
                     List.Add(KWD)
                 Next
             End If
             If Me.keywords4 IsNot Nothing Then
                 For Each Word In Me.keywords4
-                    Dim KWD As New KeyWord With {.KeyWordList = Word, .WordColor = Me.WordColor4}
+                    Dim KWD As New Class_Keyword With {.KeyWordList = Word, .WordColor = Me.WordColor4}
                     List.Add(KWD)
                 Next
             End If
@@ -72,9 +89,10 @@ Public Class RichTextBoxEx
     Private ColorTable As String
     Private flg As Boolean = False
     Private Sub Me_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.TextChanged
-        If Me.DesignMode Then
+        If Me.DesignMode OrElse Not Me.OnColor Then
             Exit Sub
         End If
+        If Rtb Is Nothing Then RichTextBoxEx_GotFocus(Me, e)
         Dim tmpSelStart As Integer = Me.SelectionStart
         ' The helper box mirrors the text, so its RTF can be rebuilt without touching this box.
         Me.Rtb.Text = Me.Text
@@ -131,7 +149,7 @@ Public Class RichTextBoxEx
         End If
         Dim debug As Boolean = False
 
-        For Each kyeword1 As KeyWord In Me.KeyWords
+        For Each kyeword1 As Class_Keyword In Me.KeyWords
             Dim Color As String = "\fc1"
             ' The first equal colour wins, so if two WordColors are equal, the lower number is
             ' used.

@@ -3,8 +3,3 @@ Public Class Form_Search : Inherits Form : End Class
 Public Class Dialog_ColumnProperty : Inherits Form : End Class
 Public Class Dialog_SQLFilter : Inherits Form : End Class
 Public Class Dialog_FilterEdit : Inherits Form : End Class
-Public Class Class_Keyword : End Class
-Partial Public Class RichTextBoxEx
- Public Event OnImeComposition()
- Public Event OnImeEndComposition()
-End Class
