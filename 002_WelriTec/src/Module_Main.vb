@@ -1057,6 +1057,20 @@ Module Module_Main
                             End If
                         Case "Language"
                             Language = ro(1)
+                        Case "TextEditorFontFamily"
+                            TextEditorFontFamily = ro(1)
+                        Case "TextEditorFontSize"
+                            TextEditorFontSize = CSng(ro(1))
+                        Case "TextEditorLocation" '"x,y"
+                            TextEditorLocation = New Point(Split(ro(1), ",")(0), Split(ro(1), ",")(1))
+                        Case "TextEditorSize" '"width,height"
+                            TextEditorSize = New Size(Split(ro(1), ",")(0), Split(ro(1), ",")(1))
+                        Case "TextEditorWinState"
+                            TextEditorWinState = CLng(ro(1))
+                        Case "TextEditorWrap"
+                            TextEditorWrap = ro(1)
+                        Case "TextEditorEncoding"
+                            TextEditorEncoding = CLng(ro(1))
                     End Select
                 End If
             Next
@@ -1787,6 +1801,29 @@ Module Module_Main
     End Sub
 
 
+    ''' <summary>
+    ''' The user's Recent folder. Where the system has none (Mono off Windows), a "Recent" folder
+    ''' in the user's application data folder stands in.
+    ''' </summary>
+    Public Function RecentFolder() As String
+        Dim sPath As String = Environment.GetFolderPath(Environment.SpecialFolder.Recent)
+        If sPath = "" Then sPath = Directory.CreateDirectory(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Recent")).FullName
+        Return sPath
+    End Function
+
+    ''' <summary>
+    ''' Gives the box the words of the named database to colour: keywords in WordColor1 and
+    ''' functions in WordColor2. Only "SQLite" has a list. A word is coloured only between
+    ''' non-word characters.
+    ''' </summary>
+    Public Sub SetKeywords(ByVal TargetBox As RichTextBoxEx, ByVal DBType As String)
+        If DBType <> "SQLite" Then Exit Sub
+        TargetBox.keywords1 = Split("SELECT INSERT UPDATE DELETE REPLACE FROM WHERE AND OR NOT NULL IS IN LIKE GLOB BETWEEN ORDER GROUP BY HAVING LIMIT OFFSET AS ON JOIN LEFT INNER OUTER CROSS UNION ALL DISTINCT INTO VALUES SET CREATE DROP ALTER TABLE VIEW INDEX TRIGGER PRIMARY KEY UNIQUE DEFAULT CHECK REFERENCES ASC DESC CASE WHEN THEN ELSE END EXISTS COLLATE ESCAPE")
+        TargetBox.keywords2 = Split("COUNT SUM TOTAL AVG MIN MAX ABS LENGTH LOWER UPPER SUBSTR TRIM LTRIM RTRIM ROUND IFNULL COALESCE NULLIF TYPEOF DATE TIME DATETIME JULIANDAY STRFTIME")
+        TargetBox.BeforeRegExString = "(?=[^A-Za-z0-9_])"
+        TargetBox.AfterRegExString = " |,|;|=|\(|\)"
+    End Sub
+
     Public Sub SetSettings()
         Dim sysPath As String = Application.StartupPath & "\system"
         Dim systemFl As String = SystemFile
@@ -1878,10 +1915,20 @@ Module Module_Main
         Next
         ' The whole batch of statements runs in a single RunQuery call.
         SQ.RunQuery(systemFl, DikStr, False)
+        ' テキストエディタの設定はパラメータで追加
+        Using cn As New Global.System.Data.SQLite.SQLiteConnection("Data Source=" & systemFl), cmd As New Global.System.Data.SQLite.SQLiteCommand("INSERT INTO settings (Attribute,Value) VALUES (@a,@v)", cn)
+            cn.Open()
+            For Each kv In New Dictionary(Of String, String) From {{"TextEditorFontFamily", TextEditorFontFamily}, {"TextEditorFontSize", CStr(TextEditorFontSize)}, {"TextEditorLocation", TextEditorLocation.X & "," & TextEditorLocation.Y}, {"TextEditorSize", TextEditorSize.Width & "," & TextEditorSize.Height}, {"TextEditorWinState", CStr(CInt(TextEditorWinState))}, {"TextEditorWrap", CStr(TextEditorWrap)}, {"TextEditorEncoding", CStr(TextEditorEncoding)}}
+                cmd.Parameters.Clear()
+                cmd.Parameters.AddWithValue("@a", kv.Key)
+                cmd.Parameters.AddWithValue("@v", kv.Value)
+                cmd.ExecuteNonQuery()
+            Next
+        End Using
     End Sub
 
     Public Sub SetUsedRecently(ByVal FileName As String)
-        Dim sPath As String = Environment.GetFolderPath(Environment.SpecialFolder.Recent)
+        Dim sPath As String = RecentFolder()
         Dim fn As String = Path.GetFileName(FileName)
         Dim sh As IWshRuntimeLibrary.WshShell = New IWshRuntimeLibrary.WshShellClass
         Dim sc As IWshRuntimeLibrary.WshShortcut
@@ -1950,7 +1997,7 @@ Module Module_Main
             End If
         Else
             CType(sender, ToolStripMenuItem).Dispose()
-            Dim sPath As String = Environment.GetFolderPath(Environment.SpecialFolder.Recent) & "\"
+            Dim sPath As String = RecentFolder() & "\"
             Dim fn As String = System.IO.Path.GetFileName(CType(sender, ToolStripMenuItem).Tag) & ".lnk"
             If File.Exists(sPath & fn) Then
                 Kill(sPath & fn)
@@ -1967,7 +2014,7 @@ Module Module_Main
     Public Sub GetUsedRecentlyFiles()
         RunSaikin = True
         SaikinFiles = New List(Of String)
-        Dim sPath As String = Environment.GetFolderPath(Environment.SpecialFolder.Recent)
+        Dim sPath As String = RecentFolder()
         Dim fs As String() = Directory.GetFiles(sPath, "*.lnk")
         Dim fll As String
         For Each fl As String In fs

@@ -133,8 +133,9 @@ Public Class RichTextBoxEx
         Return ColorTable
     End Function
     Private Sub SetKeyWordColor(ByVal SouceRtb As RichTextBox, Optional ByRef ViewRtb As RichTextBox = Nothing)
-        Dim RtfHeader As String = "\viewkind4\uc1\pard\lang1041\f0\fs20"
-        ' The header must be present in the RTF. Only the text after it (Rtf4) is rewritten.
+        ' The header runs to the first paragraph's font size, e.g. "\viewkind4\uc1\pard\lang1041\f0\fs20"
+        ' (its form differs by system and language). Only the text after it (Rtf4) is rewritten.
+        Dim RtfHeader As String = Regex.Match(SouceRtb.Rtf, "\\pard.*?\\fs\d+").Value
         Dim Rtf2 As String = SouceRtb.Rtf.Substring(0, InStr(SouceRtb.Rtf, RtfHeader) + RtfHeader.Length - 1)
         Dim Rtf4 As String = SouceRtb.Rtf.Substring(Rtf2.Length)
 
@@ -165,7 +166,7 @@ Public Class RichTextBoxEx
             End Select
             ' The keyword goes into the pattern unescaped, so regex characters in it act as regex.
             ' \cf0 after the keyword resets the colour.
-            Rtf4 = Regex.Replace(Rtf4, "(" & Me.BeforeRegExString & "[^(\\cf1)(\\cf2)(\\cf3)(\\cf4)])(" & kyeword1.KeyWordList & ")(" & Me.AfterRegExString & "\\tab|\\par\r\n)", "$1" & Color & "$2$3\cf0 ", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+            Rtf4 = Regex.Replace(Rtf4, "(" & Me.BeforeRegExString & "[^(\\cf1)(\\cf2)(\\cf3)(\\cf4)])(" & kyeword1.KeyWordList & ")(" & Me.AfterRegExString & "\\tab|\\par\r?\n)", "$1" & Color & "$2$3\cf0 ", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
         Next
 
         ViewRtb.Rtf = SetRtf & Rtf4
