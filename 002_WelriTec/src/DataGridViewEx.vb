@@ -999,6 +999,24 @@ Partial Public Class DataGridViewEx
         End If
     End Sub
 
+    ''' <summary>
+    ''' Draws the filter mark at the right end of the header of each column that has a filter,
+    ''' matched the same way as the header tooltip.
+    ''' </summary>
+    Private Sub DataGridViewEx_CellPainting(sender As Object, e As DataGridViewCellPaintingEventArgs)
+        If e.RowIndex = -1 AndAlso e.ColumnIndex >= 0 AndAlso Me.FilterList IsNot Nothing Then
+            For Each fp As FilterParts In Me.FilterList
+                If Replace(Replace(fp.Column, "]", ""), "[", "") = Me.Columns(e.ColumnIndex).HeaderText Then
+                    e.Paint(e.ClipBounds, DataGridViewPaintParts.All)
+                    Dim mark As Bitmap = My.Resources.filtermark
+                    e.Graphics.DrawImage(mark, e.CellBounds.Right - mark.Width - 2, e.CellBounds.Top + (e.CellBounds.Height - mark.Height) \ 2)
+                    e.Handled = True
+                    Exit For
+                End If
+            Next
+        End If
+    End Sub
+
     Private Sub _EditTextBox_KeyDown(sender As Object, e As KeyEventArgs) Handles _EditTextBox.KeyDown
         RaiseEvent EditingTextBox_KeyDown(_EditTextBox, e)
     End Sub

@@ -7,6 +7,7 @@ Partial Public Class Form_DataGridView
     Private BeforeChagedValue As String    '選択時にグリッドに入っていたデータを一時格納
     Private OldRowsValue As String    '変更されたレコードの変更前レコード
     Private RowAddFlg As Boolean  '行の追加中かどうか(行の追加中にデータ表示が行なわれる場合更新クエリになりDBエラーになる為フラグで制御）
+    Private RowRemoveFlg As Boolean '行の削除中かどうか
     Private RunFiltering As Boolean '自動フィルタ実行中かどうか
     Private EditRowIndex As Integer 'フォーカスのあるセルの行がEditRowIndexと違っている場合編集が確定している 該当行のROWSTATEを UPDATE にする
     Private MyFieldList As DataTable 'インテリセンス変更時比較用
@@ -415,6 +416,58 @@ Partial Public Class Form_DataGridView
         ' against fresh data.
         OldRowsValue = Nothing
         BeforeChagedValue = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Records the cell's value and its row before a change made outside the grid (the text
+    ''' editor), as dgv_CellBeginEdit does for an edit in the grid.
+    ''' </summary>
+    Public Sub SetBeforeChangeValue(ByVal RowIndex As Integer, ByVal ColumnIndex As Integer)
+        If dgv.FieldsInfo(ColumnIndex).DataType = Data.Type.BLOB Then Exit Sub
+        If dgv.Rows(RowIndex).Cells(ColumnIndex).Value IsNot DBNull.Value Then
+            If dgv.FieldsInfo(ColumnIndex).DataType <> Data.Type.DATETIME Then
+                BeforeChagedValue = dgv.Rows(RowIndex).Cells(ColumnIndex).Value
+            Else
+                BeforeChagedValue = Format(dgv.Rows(RowIndex).Cells(ColumnIndex).Value, MyDateTimeFormat)
+            End If
+        Else
+            BeforeChagedValue = Nothing
+        End If
+        OldRowsValue = GetRowsValue(dgv, dgv.Rows(RowIndex))
+    End Sub
+
+    ''' <summary>
+    ''' Sets the cells to NULL as the Delete key does in dgv_KeyDown; a column that refuses NULL
+    ''' stops it with the same message.
+    ''' </summary>
+    Public Sub DeleteCellValue(ByVal Cells As List(Of DataGridViewCell))
+        For Each dgvc As DataGridViewCell In Cells
+            With dgv.FieldsInfo(dgvc.ColumnIndex)
+                If Split(.DefaultValue, ",")(Split(.DefaultValue, ",").Length - 1) = "True" OrElse .AutoIncrement OrElse Not .ISNullable Then
+                    MsgBox("NULLは設定できません")
+                    Exit Sub
+                End If
+                If .DataType = Data.Type.INTEGER Or .DataType = Data.Type.REAL Or .DataType = Data.Type.BOOLEAN Or .DataType = Data.Type.DATETIME Then
+                    dgvc.Value = DBNull.Value
+                Else
+                    dgvc.Value = Nothing
+                End If
+            End With
+        Next
+        dgv.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' Runs dgv_CellEndEdit for a cell changed outside the grid. TextEdit True handles the change
+    ''' as one made in a text box, which dgv_CellEndEdit requires for every type but BOOLEAN.
+    ''' </summary>
+    Public Sub MyCellEndEdit(ByVal RowIndex As Integer, ByVal ColumnIndex As Integer, ByVal TextEdit As Boolean)
+        Using tb As New TextBox
+            If TextEdit Then dgv.EditTextBox = tb
+            dgv_CellEndEdit(dgv, New DataGridViewCellEventArgs(ColumnIndex, RowIndex))
+            dgv.EditTextBox = Nothing
+        End Using
+        ToolBtn_ALLSaveEnable()
     End Sub
 
     Private Sub Menu_FilterUnDo_Click(sender As System.Object, e As System.EventArgs) Handles Menu_FilterUnDo.Click

@@ -48,6 +48,7 @@ Partial Public Class Form_DataGridView
     Dim NumLock As Boolean = False
     Dim CellEditing As Boolean = False
     Dim delflg As Boolean = False
+    Private tm As ToolStripMenuItemEX 'ウィンドウメニューに追加した項目
     Public Sub New(ByVal Parent As TabPageEX, ByVal SQLiteFile As String)
         InitializeComponent()
         _ParentTabEX = Parent

@@ -555,7 +555,7 @@ Partial Public Class Form_Main
                         Dim rs As String = SQLiteOp.RunQuery(.SQLiteFileName, "CREATE VIEW [" & v & "] AS " & vbCrLf & sql, True)
                         If rs = "True" Then
                             Form_Tables.SelectedListView.TabEX.ReLoad()
-                            DGVForm.ADD(True, Trim(v), CStr(0), Nothing)
+                            DGVForm.ADD(True, Trim(v), CStr(0), CType(Nothing, DataTable))
                         End If
                     End If
                 End If

@@ -819,7 +819,7 @@ Module Module_Main
         Else
             frmDataGridView = LVEX.TabEX.SelectedForm_DataGridView
         End If
-        frmDataGridView.ADD(LVEX.IsView, Item.Text, Limit, Nothing)
+        frmDataGridView.ADD(LVEX.IsView, Item.Text, Limit, CType(Nothing, DataTable))
         frmDataGridView.Activate()
     End Sub
 

@@ -170,6 +170,9 @@ Public Class RichTextBoxEx
         Next
 
         ViewRtb.Rtf = SetRtf & Rtf4
+        ' Where reading the RTF back changes the text (Mono adds a line and garbles non-ASCII), the
+        ' plain text is put back without colours.
+        If ViewRtb.Text <> SouceRtb.Text Then ViewRtb.Text = SouceRtb.Text
     End Sub
 
 End Class

@@ -1,0 +1,63 @@
+Imports System.Threading
+
+''' <summary>
+''' Runs every test body on one UI thread, as the program runs its forms on one thread (the
+''' default form instances live per thread).
+''' </summary>
+Public Module UI
+    Private ReadOnly Queue As New System.Collections.Concurrent.BlockingCollection(Of Action)
+    Private ReadOnly Worker As Thread = StartWorker()
+
+    Private Function StartWorker() As Thread
+        Dim t As New Thread(Sub()
+                                For Each a As Action In Queue.GetConsumingEnumerable()
+                                    a()
+                                Next
+                            End Sub)
+        t.IsBackground = True
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        Return t
+    End Function
+
+    ''' <summary>Runs body on the UI thread and rethrows what it throws.</summary>
+    Public Sub Run(ByVal body As Action)
+        Dim err As Exception = Nothing
+        Using done As New ManualResetEventSlim
+            Queue.Add(Sub()
+                          Try
+                              body()
+                          Catch ex As Exception
+                              err = ex
+                          Finally
+                              done.Set()
+                          End Try
+                      End Sub)
+            done.Wait()
+        End Using
+        If err IsNot Nothing Then Throw New Exception(err.Message, err)
+    End Sub
+
+    ''' <summary>Lets the forms handle their pending messages.</summary>
+    Public Sub Pump(Optional ByVal times As Integer = 20)
+        For i As Integer = 1 To times
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Next
+    End Sub
+
+    ''' <summary>Closes the next message box (or other modal form) that opens, so a test is not held.</summary>
+    Public Sub AnswerNextModal(ByVal result As DialogResult)
+        Dim tm As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                For Each f As Form In Application.OpenForms
+                                    If f.Modal Then
+                                        tm.Stop()
+                                        f.DialogResult = result
+                                        Exit For
+                                    End If
+                                Next
+                            End Sub
+        tm.Start()
+    End Sub
+End Module
