@@ -6,7 +6,7 @@ Public Class Form1
                                   My.Resources.kurukuru__9_, My.Resources.kurukuru__10_, _
                                   My.Resources.kurukuru__11_, My.Resources.kurukuru__12_}
     Dim cnt As Integer = 0
-    Dim NewVerFolder As String = "https://www.toolsite.example/versioncheck/"
+    Dim NewVerFolder As String = My.Settings.NewVerFolder
     Dim NewVerUrl As String
     Dim FileListURL As String
     Dim FileURL As String
@@ -200,7 +200,7 @@ Public Class Form1
             ElseIf cmds(1) = "/v" Then
                 Me.Opacity = 1
             ElseIf cmds(1) = "/t" Then
-                NewVerFolder = "https://www.toolsite.example/debug/"
+                NewVerFolder = My.Settings.DebugVerFolder
             End If
         Else
             Me.Opacity = 0
@@ -217,6 +217,8 @@ Public Class Form1
     Public Sub DownLoadFile(ByVal DownLoadFileName As String, ByVal saveFile As String)
         DownLoadFileName = Replace(DownLoadFileName, "\", "/")
         Try
+            '保存先のフォルダがなければ作成する
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(IO.Path.GetFullPath(saveFile)))
             My.Computer.Network.DownloadFile(DownLoadFileName, saveFile, "", "", False, 60000, True)
         Catch ex As Exception
         End Try
@@ -224,7 +226,7 @@ Public Class Form1
 
     Private Function IsInsideFolder(ByVal baseFolder As String, ByVal path As String) As Boolean
         Try
-            Dim basePath As String = IO.Path.GetFullPath(baseFolder).TrimEnd("\"c) & "\"
+            Dim basePath As String = IO.Path.GetFullPath(baseFolder).TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar
             Dim fullPath As String = IO.Path.GetFullPath(path)
             Return fullPath.StartsWith(basePath, StringComparison.OrdinalIgnoreCase)
         Catch ex As Exception

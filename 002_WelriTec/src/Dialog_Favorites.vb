@@ -14,7 +14,7 @@ Public Class Dialog_Favorites
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         For Each r As DataGridViewRow In DataGridView1.SelectedRows
-            DataGridView1.Rows.Remove(r)
+            DirectCast(r.DataBoundItem, DataRowView).Row.Delete()
         Next
     End Sub
 

@@ -17,7 +17,7 @@ Public Class Dialog_VacumeFileList
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        For Each item As ListViewItem In ListView1.SelectedItems
+        For Each item As ListViewItem In ListView1.SelectedItems.Cast(Of ListViewItem).ToList
             item.Remove()
         Next
     End Sub

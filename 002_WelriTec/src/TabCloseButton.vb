@@ -54,12 +54,19 @@ Public Class TabCloseButton
 
     ''' <summary>
     ''' Right end of the tab, centred in its height; a selected tab with Normal appearance stands
-    ''' two pixels higher.
+    ''' two pixels higher. The parent must hold the TabuControl.
     ''' </summary>
     Private Sub SetLocation()
         If Me.Parent Is Nothing OrElse _Index >= _Tabu.TabCount Then Exit Sub
         Dim r As Rectangle = _Tabu.GetTabRect(_Index)
-        Dim p As Point = Me.Parent.PointToClient(_Tabu.PointToScreen(New Point(r.Right - Me.Width - 3, r.Top + (r.Height - Me.Height) \ 2)))
+        Dim p As New Point(r.Right - Me.Width - 3, r.Top + (r.Height - Me.Height) \ 2)
+        ' From the TabuControl's client area up to the parent's.
+        Dim c As Control = _Tabu
+        While c IsNot Nothing AndAlso c IsNot Me.Parent
+            p.Offset(c.Left, c.Top)
+            c = c.Parent
+        End While
+        If c Is Nothing Then Exit Sub
         If _Selected AndAlso _Tabu.Appearance = TabAppearance.Normal Then p.Y -= 2
         Me.Location = p
     End Sub

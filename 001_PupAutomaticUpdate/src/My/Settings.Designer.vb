@@ -43,6 +43,24 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://www.toolsite.example/versioncheck/")> _
+        Public ReadOnly Property NewVerFolder() As String
+            Get
+                Return CType(Me("NewVerFolder"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://www.toolsite.example/debug/")> _
+        Public ReadOnly Property DebugVerFolder() As String
+            Get
+                Return CType(Me("DebugVerFolder"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 
