@@ -99,7 +99,7 @@ Public Class PupAutomaticUpdateTests
     <Fact>
     Public Sub NoArgument_UpdatesOnceWelriTecHasEnded()
         MakeSite("versioncheck")
-        Dim welriTec As String = NewDir() & "/WelriTec"
+        Dim welriTec As String = SiteDir & "/WelriTec"
         File.Copy("/bin/sleep", welriTec)
         Dim running As Process = Process.Start(welriTec, "300")
         Started.Add(running)

@@ -38,6 +38,20 @@ Public Module UI
         If err IsNot Nothing Then Throw New Exception(err.Message, err)
     End Sub
 
+    Private Started As Boolean
+
+    ''' <summary>
+    ''' Starts the program once, as its start does (Form_StartUP, which shows Form_Main), with a new
+    ''' system\system.db. Call it inside Run.
+    ''' </summary>
+    Public Sub StartProgram()
+        If Started Then Exit Sub
+        Started = True
+        If File.Exists(Module_Common.SystemFile) Then File.Delete(Module_Common.SystemFile)
+        Global.WelriTec.My.MyProject.Forms.Form_StartUP.Show()
+        Pump()
+    End Sub
+
     ''' <summary>Lets the forms handle their pending messages.</summary>
     Public Sub Pump(Optional ByVal times As Integer = 20)
         For i As Integer = 1 To times
