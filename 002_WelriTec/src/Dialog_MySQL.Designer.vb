@@ -222,7 +222,7 @@ Partial Class Dialog_MySQL
         '
         Me.RadioButton2.AutoSize = True
         Me.RadioButton2.Location = New System.Drawing.Point(12, 44)
-        Me.RadioButton2.Text = "データベースに新しいテーブルを作成する"
+        Me.RadioButton2.Text = "新しいテーブルを作成する"
         Me.RadioButton2.UseVisualStyleBackColor = True
         Me.RadioButton2.Name = "RadioButton2"
         '
@@ -238,8 +238,8 @@ Partial Class Dialog_MySQL
         '
         Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.ComboBox1.FormattingEnabled = True
-        Me.ComboBox1.Location = New System.Drawing.Point(240, 43)
-        Me.ComboBox1.Size = New System.Drawing.Size(146, 20)
+        Me.ComboBox1.Location = New System.Drawing.Point(190, 43)
+        Me.ComboBox1.Size = New System.Drawing.Size(196, 20)
         Me.ComboBox1.Name = "ComboBox1"
         '
         'Dialog_MySQL
