@@ -811,6 +811,12 @@ Partial Public Class DataGridViewEx
                     End If
 
                 Next
+                ' With its own BindingContext and window the grid builds its columns as soon as
+                ' DataSource is set, as the callers expect. Mono otherwise builds them only after
+                ' the tab page's ControlAdded, and builds them anew when the window is made,
+                ' which drops the settings made on them before.
+                Me.BindingContext = New BindingContext
+                Me.CreateControl()
                 Me.DataSource = dt
                 Me._Comments = sqlift.GetComments(Me.SQLiteFileName, TBName)
 
@@ -996,6 +1002,30 @@ Partial Public Class DataGridViewEx
             Next
 
             e.ToolTipText = MakeFilterString(fpl)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The .NET grid adds or drops a column as soon as its bound DataTable gains or loses one, and
+    ''' PlusColumns and Save rely on that. Mono's grid does neither, so it is done here; where the
+    ''' grid has already done it, nothing happens.
+    ''' </summary>
+    Private Sub DataGridViewEx_DataSourceChanged(sender As Object, e As EventArgs) Handles Me.DataSourceChanged
+        Dim dt As DataTable = TryCast(Me.DataSource, DataTable)
+        If dt IsNot Nothing Then
+            RemoveHandler dt.Columns.CollectionChanged, AddressOf DataColumns_CollectionChanged
+            AddHandler dt.Columns.CollectionChanged, AddressOf DataColumns_CollectionChanged
+        End If
+    End Sub
+
+    Private Sub DataColumns_CollectionChanged(sender As Object, e As System.ComponentModel.CollectionChangeEventArgs)
+        Dim dt As DataTable = TryCast(Me.DataSource, DataTable)
+        Dim dc As DataColumn = TryCast(e.Element, DataColumn)
+        If dt Is Nothing OrElse dc Is Nothing OrElse sender IsNot dt.Columns Then Return
+        If e.Action = System.ComponentModel.CollectionChangeAction.Add AndAlso Me.Columns(dc.ColumnName) Is Nothing Then
+            Me.Columns.Add(New DataGridViewTextBoxColumn With {.Name = dc.ColumnName, .HeaderText = dc.Caption, .DataPropertyName = dc.ColumnName})
+        ElseIf e.Action = System.ComponentModel.CollectionChangeAction.Remove AndAlso Me.Columns(dc.ColumnName) IsNot Nothing Then
+            Me.Columns.Remove(dc.ColumnName)
         End If
     End Sub
 

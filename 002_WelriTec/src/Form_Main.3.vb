@@ -168,8 +168,9 @@ Partial Public Class Form_Main
                 runSqlForm.Dispose()
                 uiFlg = True
             Else
-                ' Arguments not starting with "/" are treated as file paths.
-                If Not cmds(1).StartsWith("/") Then
+                ' Arguments not starting with "/", or naming an existing file (a Unix path also
+                ' starts with "/"), are treated as file paths.
+                If Not cmds(1).StartsWith("/") OrElse IO.File.Exists(cmds(1)) Then
                     If cmds.Count = 3 AndAlso (cmds(1).EndsWith(".sql") Or cmds(2).EndsWith(".sql")) Then
 
                         Dim sqlFile As String = cmds(1)
@@ -419,7 +420,7 @@ Partial Public Class Form_Main
 
     End Function
 
-    Public Function CreateTable(ByVal TableName As String, ByVal ClassFields As List(Of Field), ByRef TargetDB As String, ByRef SQLiteOP As SQLiteOperation, ByVal auto As Boolean) As Boolean
+    Public Function CreateTable(ByRef TableName As String, ByVal ClassFields As List(Of Field), ByRef TargetDB As String, ByRef SQLiteOP As SQLiteOperation, ByVal auto As Boolean) As Boolean
 
         Dim F As New Form_Fields(TargetDB, TableName, "")
         With F

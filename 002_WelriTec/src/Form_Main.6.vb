@@ -184,7 +184,7 @@ Partial Public Class Form_Main
         UpFlg = CheckNew("update", VerInfo)
         If UpFlg Then
             Try
-                My.Computer.Network.DownloadFile("https://www.author-homepage.example/versioncheck/PupAutomaticUpdate/PupAutomaticUpdate.exe", Application.StartupPath & "\PupAutomaticUpdate.exe", "", "", False, 60000, True)
+                My.Computer.Network.DownloadFile(My.Settings.UpdaterFolder & "PupAutomaticUpdate/PupAutomaticUpdate.exe", Application.StartupPath & "\PupAutomaticUpdate.exe", "", "", False, 60000, True)
             Catch ex As Exception
             End Try
         End If
@@ -197,7 +197,8 @@ Partial Public Class Form_Main
         End If
 
         If System.IO.File.Exists(Application.StartupPath & "\PupAutomaticUpdate.exe") Then
-            System.Diagnostics.Process.Start(Application.StartupPath & "\PupAutomaticUpdate.exe")
+            ' Monoは「\」入りのパスで起動したexeの.config（バインドリダイレクト）を読まないため、区切りは環境のものにする
+            System.Diagnostics.Process.Start(System.IO.Path.Combine(Application.StartupPath, "PupAutomaticUpdate.exe"))
         End If
 
         Timer2.Enabled = False

@@ -897,7 +897,7 @@ Public Class Form_MyQuery
                 'HederLine
                 Dim First As Boolean = True
                 Dim HederLine As String = ""
-                For i = 0 To .Columns.Count - 2
+                For i = 0 To .Columns.Count - 1
                     If CType(.Columns(i), DataGridViewColumn).Visible Then
                         If First Then
                             HederLine = mark & Replace(.Columns(i).HeaderText, """", """""") & mark
@@ -909,10 +909,10 @@ Public Class Form_MyQuery
                 Next
                 writer.WriteLine(HederLine)
                 Dim Line As StringBuilder
-                For i = 0 To .Rows.Count - 2
+                For i = 0 To .Rows.Count - 1
                     Line = New StringBuilder
                     First = True
-                    For j = 0 To .Columns.Count - 2
+                    For j = 0 To .Columns.Count - 1
                         If CType(.Columns(j), DataGridViewColumn).Visible Then
                             Dim cellval As New StringBuilder
                             If .Rows(i).Cells(j).Value Is DBNull.Value Then

@@ -65,7 +65,7 @@ Public Class Form_Search
     ''' </summary>
     Private Sub Btn_OpenOption1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_OpenOption1.Click, Btn_OpenOption2.Click
         Dim open As Boolean = CInt(Btn_OpenOption1.Tag) = 0
-        Dim h As Integer = If(open, 112, 8)
+        Dim h As Integer = If(open, 96, 8)
         Me.Height += h - GroupBox1.Height
         GroupBox1.Height = h
         GroupBox2.Height = h
@@ -189,8 +189,8 @@ Public Class Form_Search
     End Sub
 
     ''' <summary>
-    ''' Writes the replaced text through the grid's edit cycle, as the paste does, so that
-    ''' Form_DataGridView records the change. A NULL or empty search text, or 完全一致, replaces the
+    ''' Writes the replaced text through the grid's editing box, so that Form_DataGridView records
+    ''' the change as a typed edit. A NULL or empty search text, or 完全一致, replaces the
     ''' whole value. Returns False when the text stays the same.
     ''' </summary>
     Private Function ReplaceCell(ByVal d As DataGridViewEx, ByVal c As DataGridViewCell, ByVal sp As List(Of MySearchOption)) As Boolean
@@ -205,8 +205,11 @@ Public Class Form_Search
         End If
         If v IsNot Nothing AndAlso nv = v Then Return False
         d.CurrentCell = c
-        d.BeginEdit(False)
-        c.Value = nv
+        If d.BeginEdit(False) AndAlso d.EditingControl IsNot Nothing Then
+            d.EditingControl.Text = nv
+        Else
+            c.Value = nv
+        End If
         d.EndEdit()
         Return True
     End Function

@@ -479,7 +479,8 @@ Public Class Form_TableMatch
 
     Private Sub Form_TableMatch_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
 
-        tm.PerformClick()
+        ' Mono raises Activated for an MDI child before Load has made tm.
+        If tm IsNot Nothing Then tm.PerformClick()
 
         ' Finds the tab whose Tag is this form's Name, which Load made unique among open
         ' comparison windows.
@@ -669,9 +670,10 @@ Public Class Form_TableMatch
         Next
 
         ' Runs after the count pass, so "-1" replaces the count for rows present on only one side.
+        ' A row with no key on either side (a mirrored DELETE) is on neither side.
         For Each gr In DataGridView1.Rows
             '削除された、または、追加された行を探す
-            If gr.Cells(PrimaryKey).Value Is System.DBNull.Value Then
+            If gr.Cells(PrimaryKey).Value Is System.DBNull.Value And DataGridView2.Rows(gr.Index).Cells(PrimaryKey).Value IsNot System.DBNull.Value Then
                 tuisakuCount = tuisakuCount + 1
 
                 If SetSai = True Then
@@ -683,7 +685,7 @@ Public Class Form_TableMatch
         Next
 
         For Each gr2 In DataGridView2.Rows
-            If gr2.Cells(PrimaryKey).Value Is System.DBNull.Value Then
+            If gr2.Cells(PrimaryKey).Value Is System.DBNull.Value And DataGridView1.Rows(gr2.Index).Cells(PrimaryKey).Value IsNot System.DBNull.Value Then
                 tuisakuCount = tuisakuCount + 1
 
                 If SetSai = True Then
@@ -900,6 +902,9 @@ Public Class Form_TableMatch
 
         For Each dgvr As DataGridViewRow In TargetRows
 
+            ' A row already mirrored (-2) is not mirrored again.
+            If dgvr.Cells(dgvr.Cells.Count - 1).Value = -2 Then Continue For
+
             ' Read as a number, because the state column holds text such as "3" or "-1".
             If CLng(dgvr.Cells(dgvr.Cells.Count - 1).Value) > 0 Then
                 '追加かどうか？
@@ -1011,13 +1016,16 @@ Public Class Form_TableMatch
                 ' that row.
                 SQLstr = SQLstr & "DELETE FROM [" & tbl2 & "] WHERE [" & dgv.Columns(PrimaryKey).HeaderText & "] = " & SQLiteOperation.SetQuort(dgv.Rows(dgvr.Index).Cells(PrimaryKey).Value) & ";"
 
-                For i As Integer = 0 To dgv.ColumnCount - 1
+                For i As Integer = 0 To dgv.ColumnCount - 2
                     dgv.Rows(dgvr.Index).Cells(i).Value = System.DBNull.Value
                     dgvr.Cells(i).Style.BackColor = dgv.Rows(dgvr.Index).Cells(PrimaryKey).Style.BackColor
 
                 Next
 
                 tuisakuCount = tuisakuCount - 1
+
+                dgvr.Cells(dgvr.Cells.Count - 1).Value = -2
+                dgv.Rows(dgvr.Index).Cells(dgv.Columns.Count - 1).Value = -2
             Else
                 ' isRecord is True unless an UPDATE or INSERT was built for this row; it is reset
                 ' here so the next row starts True.

@@ -700,6 +700,7 @@ Module Module_Main
         Form_Main.TabControl1.TabPages.Add(tp)
         Form_Tables.Show()
         Form_Tables.TabControl1.SelectedTab = tb
+        Form_Tables.SelectedListView = If(Form_Tables.RadioButton_Table.Checked, tlv, vlv)
         Form_Main.TabControl1.SelectedTab = tp
         Form_Main.SelectedDB = SQLiteFile
         If UsedRecently Then SetUsedRecently(SQLiteFile)
@@ -716,17 +717,17 @@ Module Module_Main
     Public Function CheckNew(ByVal verFile As String, ByRef ver As String) As Boolean
         If My.Computer.Network.IsAvailable Then
             Try
-                Dim url As String = "https://updates.example/versioncheck/" & verFile & ".txt"
+                Dim url As String = My.Settings.NewVerFolder & verFile & ".txt"
 
                 Dim wc As New System.Net.WebClient
                 wc.Encoding = System.Text.Encoding.GetEncoding(932)
                 Dim contents As String = wc.DownloadString(url)
                 wc.Dispose()
                 ' The downloaded text must hold the version "a.b.c.d" on its first line and the
-                ' page address on its second. Fewer lines or fewer than four version parts throw,
-                ' and the Catch turns that into False.
-                ver = Split(contents, vbLf)(0)
-                Dim homePage As String = Split(contents, vbLf)(1)
+                ' page address on its second (lines end in CR LF or LF). Fewer lines or fewer than four
+                ' version parts throw, and the Catch turns that into False.
+                ver = Split(contents, vbLf)(0).TrimEnd(ControlChars.Cr)
+                Dim homePage As String = Split(contents, vbLf)(1).TrimEnd(ControlChars.Cr)
                 Dim VersionNum_New As String() = Split(ver, ".")
                 Dim VersionNum_Old As String()
                 Select Case verFile
@@ -758,7 +759,8 @@ Module Module_Main
     End Function
 
     ''' <summary>
-    ''' The download shows progress UI, times out after 60000 ms and overwrites the file. Success is
+    ''' The download shows progress UI (not under Mono, whose progress dialog fails in its constructor
+    ''' before the download starts), times out after 60000 ms and overwrites the file. Success is
     ''' judged by the file existing with a non-zero length, not by the swallowed exception.
     ''' </summary>
     Public Sub DownLoadFile(ByVal DownLoadFileName As String, ByVal saveFile As String)
@@ -768,7 +770,7 @@ Module Module_Main
             End If
         End If
         Try
-            My.Computer.Network.DownloadFile(DownLoadFileName, saveFile, "", "", True, 60000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
+            My.Computer.Network.DownloadFile(DownLoadFileName, saveFile, "", "", Type.GetType("Mono.Runtime") Is Nothing, 60000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
 
         Catch ex As Exception
 
@@ -1334,7 +1336,9 @@ Module Module_Main
                         End While
                         Dim col As Integer = l - oldIndex
 
-                        Dim row As Integer = TargetTextBox.GetLineFromCharIndex(TargetTextBox.SelectionStart)
+                        ' The line is counted from the line feeds before the caret (Mono's TextBox numbers
+                        ' lines from 1 in GetLineFromCharIndex).
+                        Dim row As Integer = Split(str.Substring(0, l), vbLf).Length - 1
                         ' A chosen item that matches a known field or table name is wrapped in
                         ' brackets.
                         Dim existFlg As Boolean = False
@@ -1593,7 +1597,8 @@ Module Module_Main
             End While
             Dim col As Integer = l - oldIndex
 
-            Dim row As Integer = TargetTextBox.GetLineFromCharIndex(TargetTextBox.SelectionStart)
+            ' Counted from the line feeds, as in InsertIntelliSense.
+            Dim row As Integer = Split(val.Substring(0, l), vbLf).Length - 1
 
             If Not (row > TargetTextBox.Lines.Length OrElse row < 0) And col > 0 Then
                 Dim str As String

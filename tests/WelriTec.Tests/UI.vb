@@ -48,8 +48,18 @@ Public Module UI
         If Started Then Exit Sub
         Started = True
         If File.Exists(Module_Common.SystemFile) Then File.Delete(Module_Common.SystemFile)
+        ' The test host's own arguments reach Form_Main_Load as file names: their
+        ' "not found" messages are closed.
+        Dim tm As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                    If f.Modal Then f.DialogResult = DialogResult.OK
+                                Next
+                            End Sub
+        tm.Start()
         Global.WelriTec.My.MyProject.Forms.Form_StartUP.Show()
         Pump()
+        tm.Stop()
     End Sub
 
     ''' <summary>Lets the forms handle their pending messages.</summary>

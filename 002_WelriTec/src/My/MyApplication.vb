@@ -14,8 +14,9 @@ Namespace My
                 For i As Integer = 0 To e.CommandLine.Count - 1
                     C(i + 1) = e.CommandLine(i)
                 Next
-                ' Any first argument without a leading "/" is treated as a file path.
-                If e.CommandLine(0).StartsWith("/") = False Then
+                ' Any first argument without a leading "/", or naming an existing file (a Unix path
+                ' also starts with "/"), is treated as a file path.
+                If e.CommandLine(0).StartsWith("/") = False OrElse IO.File.Exists(e.CommandLine(0)) Then
                     Dim FileName = e.CommandLine(0)
                     ' A shortcut is resolved first so that the open check compares the target
                     ' file, not the .lnk path.

@@ -32,6 +32,24 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://updates.example/versioncheck/")> _
+        Public ReadOnly Property NewVerFolder() As String
+            Get
+                Return CType(Me("NewVerFolder"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://www.author-homepage.example/versioncheck/")> _
+        Public ReadOnly Property UpdaterFolder() As String
+            Get
+                Return CType(Me("UpdaterFolder"), String)
+            End Get
+        End Property
     End Class
 
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute(), _
