@@ -1007,26 +1007,52 @@ Partial Public Class DataGridViewEx
 
     ''' <summary>
     ''' The .NET grid adds or drops a column as soon as its bound DataTable gains or loses one, and
-    ''' PlusColumns and Save rely on that. Mono's grid does neither, so it is done here; where the
-    ''' grid has already done it, nothing happens.
+    ''' PlusColumns and Save rely on that. Mono's grid does neither, so DataColumns_CollectionChanged
+    ''' does it (where the grid has done it, nothing happens). Mono keeps such columns when the
+    ''' source changes and puts the new table's columns after them, so they go first.
     ''' </summary>
-    Private Sub DataGridViewEx_DataSourceChanged(sender As Object, e As EventArgs) Handles Me.DataSourceChanged
-        Dim dt As DataTable = TryCast(Me.DataSource, DataTable)
-        If dt IsNot Nothing Then
-            RemoveHandler dt.Columns.CollectionChanged, AddressOf DataColumns_CollectionChanged
-            AddHandler dt.Columns.CollectionChanged, AddressOf DataColumns_CollectionChanged
-        End If
-    End Sub
+    Public Shadows Property DataSource As Object
+        Get
+            Return MyBase.DataSource
+        End Get
+        Set(value As Object)
+            For Each col As DataGridViewColumn In AddedColumns
+                If Me.Columns.Contains(col) Then Me.Columns.Remove(col)
+            Next
+            AddedColumns.Clear()
+            MyBase.DataSource = value
+            Dim dt As DataTable = TryCast(value, DataTable)
+            If dt IsNot Nothing Then
+                RemoveHandler dt.Columns.CollectionChanged, AddressOf DataColumns_CollectionChanged
+                AddHandler dt.Columns.CollectionChanged, AddressOf DataColumns_CollectionChanged
+            End If
+        End Set
+    End Property
+
+    Private AddedColumns As New List(Of DataGridViewColumn)
 
     Private Sub DataColumns_CollectionChanged(sender As Object, e As System.ComponentModel.CollectionChangeEventArgs)
         Dim dt As DataTable = TryCast(Me.DataSource, DataTable)
         Dim dc As DataColumn = TryCast(e.Element, DataColumn)
         If dt Is Nothing OrElse dc Is Nothing OrElse sender IsNot dt.Columns Then Return
         If e.Action = System.ComponentModel.CollectionChangeAction.Add AndAlso Me.Columns(dc.ColumnName) Is Nothing Then
-            Me.Columns.Add(New DataGridViewTextBoxColumn With {.Name = dc.ColumnName, .HeaderText = dc.Caption, .DataPropertyName = dc.ColumnName})
+            AddedColumns.Add(New DataGridViewTextBoxColumn With {.Name = dc.ColumnName, .HeaderText = dc.Caption, .DataPropertyName = dc.ColumnName})
+            Me.Columns.Add(AddedColumns(AddedColumns.Count - 1))
         ElseIf e.Action = System.ComponentModel.CollectionChangeAction.Remove AndAlso Me.Columns(dc.ColumnName) IsNot Nothing Then
             Me.Columns.Remove(dc.ColumnName)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The code sets Value between BeginEdit and EndEdit (paste, TextBox4, drag and drop). The .NET
+    ''' grid shows such a value in the cell being edited; Mono keeps the old text there, which
+    ''' EndEdit would write back, so the text is set here.
+    ''' </summary>
+    Protected Overrides Sub OnCellValueChanged(e As DataGridViewCellEventArgs)
+        If Me.IsCurrentCellInEditMode AndAlso Me.EditingControl IsNot Nothing AndAlso e.RowIndex = Me.CurrentCellAddress.Y AndAlso e.ColumnIndex = Me.CurrentCellAddress.X Then
+            Me.EditingControl.Text = CStr(Me.CurrentCell.FormattedValue)
+        End If
+        MyBase.OnCellValueChanged(e)
     End Sub
 
     ''' <summary>

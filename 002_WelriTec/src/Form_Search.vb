@@ -155,7 +155,7 @@ Public Class Form_Search
                 End If
             End If
             If r < 0 OrElse r >= d.RowCount Then Return Nothing
-            If Searchable(d, d.Rows(r).Cells(col)) Then Return d.Rows(r).Cells(col)
+            If col < d.Rows(r).Cells.Count AndAlso Searchable(d, d.Rows(r).Cells(col)) Then Return d.Rows(r).Cells(col)
         Loop
     End Function
 
@@ -189,8 +189,8 @@ Public Class Form_Search
     End Sub
 
     ''' <summary>
-    ''' Writes the replaced text through the grid's editing box, so that Form_DataGridView records
-    ''' the change as a typed edit. A NULL or empty search text, or 完全一致, replaces the
+    ''' Writes the replaced text through the grid's edit cycle, as the paste does, so that
+    ''' Form_DataGridView records the change. A NULL or empty search text, or 完全一致, replaces the
     ''' whole value. Returns False when the text stays the same.
     ''' </summary>
     Private Function ReplaceCell(ByVal d As DataGridViewEx, ByVal c As DataGridViewCell, ByVal sp As List(Of MySearchOption)) As Boolean
@@ -205,11 +205,8 @@ Public Class Form_Search
         End If
         If v IsNot Nothing AndAlso nv = v Then Return False
         d.CurrentCell = c
-        If d.BeginEdit(False) AndAlso d.EditingControl IsNot Nothing Then
-            d.EditingControl.Text = nv
-        Else
-            c.Value = nv
-        End If
+        d.BeginEdit(False)
+        c.Value = nv
         d.EndEdit()
         Return True
     End Function

@@ -290,7 +290,7 @@ Public Class TabuControl
         Me.mouseDownPoint = Point.Empty
         If (e.Button = Windows.Forms.MouseButtons.Right) Then
             Me.ContextMenuStrip = MyContextMenu
-            If (Me.ContextMenuStrip Is Nothing And Not blWhl) Then
+            If (Me.ContextMenuStrip IsNot Nothing And Not blWhl) Then
                 Me.ContextMenuStrip.Show(System.Windows.Forms.Cursor.Position)
             Else
                 blWhl = False
