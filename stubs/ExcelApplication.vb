@@ -118,7 +118,7 @@ Namespace Excel
             Return New Range(Sheet.Range(Row, Column, Row, Column))
         End Function
         Public Function Columns(ByVal Column As Integer) As Range
-            Return New Range(Sheet.Range(1, Column, XLHelper.MaxRowNumber, Column))
+            Return New Range(Sheet.Range(1, Column, XLHelper.MaxRowNumber, Column)) With {.Whole = Sheet.Column(Column)}
         End Function
         Public Function Range(ByVal Cell1 As Range, ByVal Cell2 As Range) As Range
             Dim a As IXLRangeAddress = Cell1.Area.RangeAddress, b As IXLRangeAddress = Cell2.Area.RangeAddress
@@ -137,6 +137,8 @@ Namespace Excel
 
     Public Class Range
         Friend ReadOnly Area As IXLRange
+        '列全体(書式は列に持たせ、百万のセルを作らない)
+        Friend Whole As IXLColumn
         Friend Sub New(ByVal Area As IXLRange)
             Me.Area = Area
         End Sub
@@ -148,7 +150,7 @@ Namespace Excel
         End Property
         Public WriteOnly Property NumberFormatLocal As String
             Set(ByVal value As String)
-                Area.Style.NumberFormat.Format = value
+                If Whole IsNot Nothing Then Whole.Style.NumberFormat.Format = value Else Area.Style.NumberFormat.Format = value
             End Set
         End Property
         ''' <summary>1つのセルなら値そのもの、それ以外は(1から数える)2次元配列。配列の代入は範囲と配列の重なる部分に書き込む</summary>

@@ -391,7 +391,7 @@ SkipHistory:
         ElseIf fls IsNot Nothing Then
             For Each fl As String In fls
                 Dim tSqlOpe As SQLiteOperation = New SQLiteOperation(SelectedDGV.Password, Foreign)
-                Dim sql As String = File.ReadAllText(fl, System.Text.Encoding.GetEncoding(932))
+                Dim sql As String = File.ReadAllText(fl, If(FileEncoding(fl), System.Text.Encoding.GetEncoding(932)))
                 Dim dbl As String = tSqlOpe.RunQuery(SelectedDGV.SQLiteFileName, sql, False)
                 If dbl = "True" Then
                     If MsgBox("SQLの実行が完了しました。テーブルを再読み込みしますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Information) = MsgBoxResult.Yes Then

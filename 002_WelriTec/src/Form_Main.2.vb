@@ -243,8 +243,9 @@ Partial Public Class Form_Main
 
                 'SQLite を実行する。
                 Dim SQL As New SQLiteOperation("", Foreign)
-                ' Code page 932 is Shift_JIS, so scripts are read as Shift_JIS text.
-                Dim MySql_File As String = IO.File.ReadAllText(s, Encoding.GetEncoding(932))
+                ' The encoding is detected; when detection returns Nothing, code page 932 (Shift_JIS)
+                ' is used.
+                Dim MySql_File As String = IO.File.ReadAllText(s, If(FileEncoding(s), Encoding.GetEncoding(932)))
 
                 Dim result As String = SQL.RunQuery(SelectedDB, MySql_File, False)
 

@@ -183,9 +183,9 @@ Partial Public Class Form_Main
                             targetDB = cmds(1)
                         End If
 
-                        ' Command-line scripts are always read as code page 932, with no
-                        ' detection.
-                        Dim QueryString As String = IO.File.ReadAllText(sqlFile, System.Text.Encoding.GetEncoding(932))
+                        ' The script's encoding is detected; code page 932 when detection
+                        ' returns Nothing.
+                        Dim QueryString As String = IO.File.ReadAllText(sqlFile, If(FileEncoding(sqlFile), System.Text.Encoding.GetEncoding(932)))
                         If QueryString <> "" Then
 
                             Dim QueryOne As New SQLiteOperation("", Foreign)

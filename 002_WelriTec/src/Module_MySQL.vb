@@ -91,7 +91,8 @@ Module Module_MySQL
             Else
                 f.Comment = ""
             End If
-            If row("COLUMN_DEFAULT") IsNot DBNull.Value AndAlso Not row("COLUMN_DEFAULT") = "" Then
+            ' MariaDB reports a column with no default as the text NULL.
+            If row("COLUMN_DEFAULT") IsNot DBNull.Value AndAlso Not row("COLUMN_DEFAULT") = "" AndAlso Not row("COLUMN_DEFAULT") = "NULL" Then
                 f.DefaultValue = row("COLUMN_DEFAULT")
                 ' A date default is kept only if IsDate accepts it. Otherwise the column becomes
                 ' TEXT, e.g. CURRENT_TIMESTAMP.

@@ -138,6 +138,7 @@ Public Class CompareAndTestDataTests
                    OpenDB(db, "", False, "")
                    Dim Tables As Form_Tables = Global.WelriTec.My.MyProject.Forms.Form_Tables
                    Tables.TabControl1.SelectedIndex = Tables.TabControl1.TabCount - 1
+                   DirectCast(Tables.TabControl1.SelectedTab, TabPageEX).TableList.Items(0).Selected = True
                    Dim preview As Integer = 0
                    OnModal(Function(f) TypeOf f Is Form_TestData, Sub(f)
                                                                       Dim td As Form_TestData = f

@@ -53,9 +53,11 @@ Public Class HelpAndVersionTests
         File.WriteAllText(SiteDir & "/versioncheck/" & name & ".txt", ver & vbCrLf & SiteUrl & "versioncheck/WelriTec.zip" & vbCrLf)
     End Sub
 
-    'プログラムの版より主番号が1つ新しい版
-    Private Shared Function NewerVersion() As String
-        Return CInt(Split(Application.ProductVersion, ".")(0)) + 1 & ".0.0.0"
+    'プログラムの版（.vbprojのVersion）の、i番目の番号を1つ上げた版
+    Private Shared Function NewerVersion(Optional ByVal i As Integer = 0) As String
+        Dim parts() As String = Split(FileVersionInfo.GetVersionInfo(GetType(Form_Main).Assembly.Location).FileVersion, ".")
+        parts(i) = CStr(CInt(parts(i)) + 1)
+        Return Join(parts, ".")
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -73,8 +75,8 @@ Public Class HelpAndVersionTests
                    UI.StartProgram()
                    'ビルドがプログラムの横に置くヘルプと更新履歴
                    Directory.CreateDirectory(Beside & "/help")
-                   File.Copy(AppDomain.CurrentDomain.BaseDirectory & "help/index.html", Beside & "/help/index.html", True)
-                   File.Copy(AppDomain.CurrentDomain.BaseDirectory & "release.html", Beside & "/release.html", True)
+                   File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "help/index.html"), Beside & "/help/index.html", True)
+                   File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "release.html"), Beside & "/release.html", True)
                    Dim Main As Form_Main = Global.WelriTec.My.MyProject.Forms.Form_Main
                    For Each m As ToolStripMenuItem In {Main.Menu_HTMLHelp, Main.Menu_History, Main.Menu_GoHP}
                        'ここのMonoには.htmlやURLを開くプログラムがなく、Process.Startが例外を返す（ファイルが無ければメッセージになる）
@@ -116,12 +118,10 @@ Public Class HelpAndVersionTests
     End Sub
 
     <Fact>
-    Public Sub CheckNewComparesThePartsInOrder()
-        '主番号が古ければ、次の番号が新しくても最新版ではない
-        Dim parts() As String = Split(Application.ProductVersion, ".")
-        PutVersion("welritec2", CInt(parts(0)) - 1 & "." & CInt(parts(1)) + 1 & ".0.0")
-        Assert.False(CheckNew("welritec2", ""))
-        Assert.Equal("", NewApplicationURL)
+    Public Sub CheckNewSeesANewerLastPart()
+        '最後の番号だけが新しい版も新しい（ProductVersionに「+コミット」が付くと4つ目の番号が比べられない）
+        PutVersion("welritec2", NewerVersion(3))
+        Assert.True(CheckNew("welritec2", ""))
     End Sub
 
     <Fact>

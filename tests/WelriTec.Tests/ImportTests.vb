@@ -6,12 +6,19 @@ Imports System.Reflection
 ''' </summary>
 Friend Module Answers
     Public Sub Answer(ByVal act As Action, ByVal ParamArray steps As Action(Of Form)())
-        Dim done As New HashSet(Of Form), n As Integer = 0
+        Dim done As New HashSet(Of Form), n As Integer = 0, wait As Integer = 0
         Dim tm As New Timer With {.Interval = 100}
         AddHandler tm.Tick, Sub()
-                                Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Visible AndAlso Not done.Contains(x))
+                                Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
                                 If f Is Nothing Then Exit Sub
+                                If done.Contains(f) Then
+                                    '答えた後も閉じない画面は5秒でキャンセル
+                                    wait += 1
+                                    If wait = 50 Then n += 1 : f.DialogResult = DialogResult.Cancel
+                                    Exit Sub
+                                End If
                                 done.Add(f)
+                                wait = 0
                                 n += 1
                                 '画面の中から次の画面を開くことがあるので、答えはメッセージループに戻してから行う
                                 If n > steps.Length Then f.BeginInvoke(Sub() f.DialogResult = DialogResult.Cancel) Else f.BeginInvoke(steps(n - 1), f)
@@ -28,12 +35,18 @@ Friend Module Answers
     'メッセージなどにOK
     Public ReadOnly OK As Action(Of Form) = Sub(f) f.DialogResult = DialogResult.OK
 
-    'ファイルの選択にはファイル名、フォルダーの選択にはフォルダーを答える
+    'ファイルの選択にはファイル名を入れて保存/開く、フォルダーの選択にはフォルダーを答える
     Public Function Pick(ByVal FileName As String) As Action(Of Form)
         Return Sub(f)
-                   Dim d As Object = f.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
-                   If TypeOf d Is FolderBrowserDialog Then d.SelectedPath = FileName Else d.FileName = FileName
-                   f.DialogResult = DialogResult.OK
+                   Dim b As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(x) x.Text = "Save" OrElse x.Text = "Open")
+                   If b IsNot Nothing Then
+                       f.Controls.OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = FileName
+                       b.PerformClick()
+                   Else
+                       Dim d As FolderBrowserDialog = f.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+                       d.SelectedPath = FileName
+                       f.DialogResult = DialogResult.OK
+                   End If
                End Sub
     End Function
 
