@@ -91,7 +91,6 @@ Public Class Form_TestData
         If dt.Columns("ROWID") IsNot Nothing Then
             dt.Columns.Remove(dt.Columns("ROWID"))
         End If
-        DataGridView2.DataSource = dt
 
         Dim rnd As Integer = Format(Now, "MMss")
 
@@ -99,6 +98,9 @@ Public Class Form_TestData
         For i = 0 To 9
             Call MakeSQL(rnd, dt)
         Next
+        ' Bound once the ten rows are made: Mono's grid shows one row fewer when they are added to
+        ' a table already bound.
+        DataGridView2.DataSource = dt
 
         Dim dr As DataGridViewRow
         For Each dr In Me.DataGridView1.Rows

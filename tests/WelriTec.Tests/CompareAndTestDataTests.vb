@@ -76,7 +76,7 @@ Public Class CompareAndTestDataTests
                End Sub)
     End Sub
 
-    '/diff：比較先だけの行を先に反映（削除）してから抽出し、すべて反映しても左右の行がずれず、同じ行を二度反映しない
+    '/diff：抽出中に比較先だけの行を反映（削除）し、抽出を戻してすべて反映しても、左右の行がずれず、同じ行を二度反映せず、差異を数え直す
     <Fact>
     Public Sub DiffMirrorsDeletedRowOnceAndKeepsGridsPaired()
         Dim ab() As String = MakePair()
@@ -85,11 +85,12 @@ Public Class CompareAndTestDataTests
                    ShowMatchTable({"WelriTec.exe", "/diff", ab(0), "t", ab(1), "t"})
                    UI.Pump()
                    Dim frm As Form_TableMatch = NewestMatch()
-                   frm.DataGridView1.ClearSelection()
-                   frm.DataGridView1.Rows(3).Selected = True
-                   frm.ToolStripButton8.PerformClick()
                    frm.Tool_SaiFilter.PerformClick()
-                   Assert.Equal(frm.DataGridView1.Rows.Count, frm.DataGridView2.Rows.Count)
+                   frm.DataGridView1.ClearSelection()
+                   frm.DataGridView1.Rows(2).Selected = True
+                   frm.ToolStripButton8.PerformClick()
+                   Assert.Equal(3, frm.DataGridView2.Rows.Count)
+                   frm.Tool_SaiFilter.PerformClick()
                    frm.ToolStripButton9.PerformClick()
                    UI.Pump()
                    Assert.Equal(frm.DataGridView1.Rows.Count, frm.DataGridView2.Rows.Count)
