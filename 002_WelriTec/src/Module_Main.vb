@@ -73,6 +73,9 @@ Module Module_Main
             tpEx = Form_Tables.TabControl1.TabPages.Item(i)
             If tpEx.SQLiteFileName = SQLiteFile Then
                 If Close Then
+                    ' Under Mono, removing the selected last page while focus is inside it fails
+                    ' before the selection moves, so focus is put on the tab control first.
+                    Form_Main.TabControl1.Focus()
                     Form_Main.TabControl1.TabPages(i).Dispose()
                     tpEx.Close()
                 End If

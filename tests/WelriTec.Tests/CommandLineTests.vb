@@ -24,7 +24,7 @@ Public Class CommandLineTests
         Dim db As String = MakeDB("s.db")
         Dim sql As String = Path.Combine(Folder, "s.sql")
         File.WriteAllText(sql, "INSERT INTO t VALUES(3,'スクリプト');", Text.Encoding.GetEncoding(932))
-        Dim exe As String = GetType(Form_Main).Assembly.Location
+        Dim exe As String = New Uri(GetType(Form_Main).Assembly.CodeBase).LocalPath
         Dim psi As New ProcessStartInfo("mono", """" & exe & """ """ & sql & """ """ & db & """") With {.UseShellExecute = False}
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         Using p As Process = Process.Start(psi)

@@ -76,7 +76,7 @@ Public Class CompareAndTestDataTests
                End Sub)
     End Sub
 
-    '/diff：抽出中に比較先だけの行を反映（削除）し、抽出を戻してすべて反映しても、左右の行がずれず、同じ行を二度反映せず、差異を数え直す
+    '/diff：抽出中に比較先だけの行を反映（削除）し、抽出を戻して変更行を反映してからすべて反映しても、左右の行がずれず、同じ行を二度反映せず、差異を正しく数える
     <Fact>
     Public Sub DiffMirrorsDeletedRowOnceAndKeepsGridsPaired()
         Dim ab() As String = MakePair()
@@ -91,6 +91,9 @@ Public Class CompareAndTestDataTests
                    frm.ToolStripButton8.PerformClick()
                    Assert.Equal(3, frm.DataGridView2.Rows.Count)
                    frm.Tool_SaiFilter.PerformClick()
+                   frm.DataGridView1.ClearSelection()
+                   frm.DataGridView1.Rows(1).Selected = True
+                   frm.ToolStripButton8.PerformClick()
                    frm.ToolStripButton9.PerformClick()
                    UI.Pump()
                    Assert.Equal(frm.DataGridView1.Rows.Count, frm.DataGridView2.Rows.Count)
@@ -157,6 +160,10 @@ Public Class CompareAndTestDataTests
                                                                   End Sub)
                    Main.ToolStripMenuItem6.PerformClick()
                    Assert.Equal(10, preview)
+                   UI.Pump()
+                   Dim grid As Form_DataGridView = Main.SelectedForm_DataGridView
+                   Assert.Equal(150, grid.SelectedDGV.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+                   grid.Close()
                    Assert.Equal("150,1,150,150,150,150", Rows(db, "SELECT COUNT(*), MIN(id), MAX(id), SUM(name LIKE '_% _%'), SUM(score BETWEEN 0 AND 100), SUM(tel LIKE '0%-%-%') FROM m"))
                End Sub)
     End Sub
