@@ -569,9 +569,9 @@ Partial Public Class DataGridViewEx
         End If
 
 
-        ' Moving the current cell to the first row, the last row and back ends any edit in
-        ' progress, so its value reaches the DataTable before the rows are read below. Rows(0)
-        ' means the grid needs at least one row.
+        ' Moving the current cell to the first row and back, with EndEdit for an edit in the
+        ' first row, ends any edit in progress, so its value reaches the DataTable before the rows
+        ' are read below. Rows(0) means the grid needs at least one row.
         Dim sel As DataGridViewCell
         If Me.SelectedCells Is Nothing OrElse Me.SelectedCells.Count = 0 Then
             sel = Me.Rows(0).Cells(0)
@@ -583,8 +583,9 @@ Partial Public Class DataGridViewEx
         Me.CurrentCell = Me.Rows(0).Cells(0)
         Me.CurrentCell.Selected = True
 
-        Me.CurrentCell = Me.Rows(Me.RowCount - 1).Cells(0)
-        Me.CurrentCell.Selected = True
+        ' Not through the new-row line: Mono's grid adds blank rows to the table when the
+        ' current cell leaves it.
+        Me.EndEdit()
 
         Me.CurrentCell = sel
         Me.CurrentCell.Selected = True
@@ -1050,9 +1051,41 @@ Partial Public Class DataGridViewEx
     ''' </summary>
     Protected Overrides Sub OnCellValueChanged(e As DataGridViewCellEventArgs)
         If Me.IsCurrentCellInEditMode AndAlso Me.EditingControl IsNot Nothing AndAlso e.RowIndex = Me.CurrentCellAddress.Y AndAlso e.ColumnIndex = Me.CurrentCellAddress.X Then
-            Me.EditingControl.Text = CStr(Me.CurrentCell.FormattedValue)
+            If Me.CurrentCell.Value Is DBNull.Value Then
+                NullInEdit = True
+            Else
+                Me.EditingControl.Text = CStr(Me.CurrentCell.FormattedValue)
+            End If
         End If
         MyBase.OnCellValueChanged(e)
+    End Sub
+
+    ''' <summary>
+    ''' Mono's EndEdit writes the edit text back with no regard to NullValue, which would turn a
+    ''' NULL set during the edit (Delete) into "" or a parse error, so the old text stays in the
+    ''' editor and NULL is set again here, before CellEndEdit records the change.
+    ''' </summary>
+    Private NullInEdit As Boolean
+
+    Protected Overrides Sub OnCellEndEdit(e As DataGridViewCellEventArgs)
+        If NullInEdit Then
+            NullInEdit = False
+            Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = DBNull.Value
+        End If
+        MyBase.OnCellEndEdit(e)
+    End Sub
+
+    ''' <summary>
+    ''' The .NET grid asks CellContextMenuStripNeeded for the menu of a right-clicked cell or header
+    ''' and shows it; Mono's grid does neither, so it is done here.
+    ''' </summary>
+    Protected Overrides Sub OnCellMouseUp(e As DataGridViewCellMouseEventArgs)
+        MyBase.OnCellMouseUp(e)
+        If e.Button = MouseButtons.Right Then
+            Dim a As New DataGridViewCellContextMenuStripNeededEventArgs(e.ColumnIndex, e.RowIndex)
+            Me.OnCellContextMenuStripNeeded(a)
+            If a.ContextMenuStrip IsNot Nothing Then a.ContextMenuStrip.Show(Cursor.Position)
+        End If
     End Sub
 
     ''' <summary>

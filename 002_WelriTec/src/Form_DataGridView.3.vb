@@ -473,9 +473,9 @@ Partial Public Class Form_DataGridView
     Private Sub Menu_FilterUnDo_Click(sender As System.Object, e As System.EventArgs) Handles Menu_FilterUnDo.Click
         ' The names are swapped: MyColumn holds the row index and MyRow holds the column index of
         ' the first visible cell. They are used to restore the scroll position after the filter
-        ' changes.
-        Dim MyColumn As Integer = SelectedDGV.FirstDisplayedCell.RowIndex
-        Dim MyRow As Integer = SelectedDGV.FirstDisplayedCell.ColumnIndex
+        ' changes. They are read by index because Mono's grid leaves FirstDisplayedCell empty.
+        Dim MyColumn As Integer = SelectedDGV.FirstDisplayedScrollingRowIndex
+        Dim MyRow As Integer = SelectedDGV.FirstDisplayedScrollingColumnIndex
         ' Removes the most recent filter step. When only one step is left, the list is emptied,
         ' which shows every row.
         If dgv.FilterList.Count > 1 Then
@@ -510,8 +510,8 @@ Partial Public Class Form_DataGridView
     End Sub
 
     Private Sub Menu_FilterOFF_Click(sender As System.Object, e As System.EventArgs) Handles Menu_FilterOFF.Click, ToolStripMenuItem1.Click
-        Dim MyColumn As Integer = SelectedDGV.FirstDisplayedCell.RowIndex
-        Dim MyRow As Integer = SelectedDGV.FirstDisplayedCell.ColumnIndex
+        Dim MyColumn As Integer = SelectedDGV.FirstDisplayedScrollingRowIndex
+        Dim MyRow As Integer = SelectedDGV.FirstDisplayedScrollingColumnIndex
         ' When the current cell is on the new-row line, it is moved to the last data row before
         ' the table is committed and the filter cleared.
         If dgv.Rows.Count > 1 AndAlso dgv.CurrentCell.RowIndex >= dgv.Rows.Count - 1 Then

@@ -201,7 +201,8 @@ Partial Public Class Form_DataGridView
                     With .Rows(.Rows.Count - 2)
                         .Cells(0).Value = FilterList.Column
                         .Cells(1).Value = FilterList.func
-                        .Cells(2).Value = FilterList.Value
+                        ' Shown with the doubled single quotes undone, as OK doubles them again.
+                        .Cells(2).Value = Replace(FilterList.Value, "''", "'")
                         .Cells(3).Value = FilterList.ANDOR
                         .Cells(4).Value = FilterList.Group
                     End With

@@ -44,7 +44,7 @@ Module Module_Common
     '''デフォルトのフォント 
     Public DfltFnt As Drawing.Font
     '''デフォルトのフォント色 
-    Public FntColor As Color
+    Public FntColor As Color = Color.Black
     '''シーケンシャル保存かどうか 
     Public SequentialSave As Boolean
     '''CopyDlgでのMoveStyle 
