@@ -10,7 +10,7 @@ Friend Module Answers
         Dim tm As New Timer With {.Interval = 100}
         AddHandler tm.Tick, Sub()
                                 Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
-                                If f Is Nothing Then Exit Sub
+                                If f Is Nothing Then wait = 0 : Exit Sub
                                 If done.Contains(f) Then
                                     '答えた後も閉じない画面は5秒でキャンセル
                                     wait += 1
