@@ -360,7 +360,7 @@ Partial Public Class Form_Main
                 ' opened. Answering No leaves the copied file on disk without opening it.
                 If CheckOpened(SaveDialog1.FileName, False) Then
                     If MsgBox(SaveDialog1.FileName & "はすでに開かれています。" & vbCrLf & "上書きしますか？", MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.Yes Then
-                        CheckOpened(OpenFileDialog1.FileName, True)
+                        CheckOpened(SaveDialog1.FileName, True)
                         OpenDB(SaveDialog1.FileName, pass, True, "")
                     End If
                 Else

@@ -566,8 +566,8 @@ Public Class Form_Tables
                 ' copied.
                 If r <> "True" Then Exit Sub
 
-                Dim otherLVI As ListView = CType(Form_Main.TabControl1.TabPages(0).Controls(0), ListView)
-                Dim itemLVI As ListViewItem = CType(TabControl1.TabPages(0).Controls(0), ListView).Items.Add(TName, otherLVI.Items(0).ImageIndex)
+                Dim otherLVI As ListView = CType(Form_Main.TabControl1.SelectedTab.Controls(0), ListView)
+                Dim itemLVI As ListViewItem = CType(TabControl1.SelectedTab.Controls(0), ListView).Items.Add(TName, otherLVI.Items(0).ImageIndex)
                 otherLVI.Items.Add(TName, otherLVI.Items(0).ImageIndex)
                 If Form_Main.IsView Then Form_Main.ChangeView(Form_Main.ViewType.Table)
                 otherLVI.Focus()
