@@ -52,6 +52,10 @@ Public Class Dialog_SelectedTableAndColumn
     End Sub
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        ' Under Mono the dialog's window handles are destroyed when ShowDialog returns, and a
+        ' TreeView without a handle reports no SelectedNode; taken off the form, the tree keeps its
+        ' handle, so the caller still reads the chosen node.
+        Me.Controls.Remove(TreeView1)
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub

@@ -54,6 +54,7 @@ Public Class CommandLineTests
                    StartNextInstance(a)
                    Assert.Contains(a, Main.OpenDBList)
                    Dim before As Integer = Main.MdiChildren.OfType(Of Form_TableMatch).Count
+                   UI.AnswerNextModal(DialogResult.OK)
                    StartNextInstance("/diff", a, "t", b, "t")
                    Assert.Equal(before + 1, Main.MdiChildren.OfType(Of Form_TableMatch).Count)
                End Sub)

@@ -195,15 +195,22 @@ Public Class OptionsAndWindowsTests
                    Dim grid As Form_DataGridView = Main.MdiChildren.OfType(Of Form_DataGridView).Single(Function(g) g.ParentTabEX.SQLiteFileName = a)
                    Dim tabs As TabuControl = grid.TabControl1
                    Assert.Equal(2, tabs.TabCount)
+                   '行のあるタブのセルを選んで右クリック
+                   tabs.SelectedIndex = 0
+                   UI.Pump()
+                   grid.SelectedDGV.CurrentCell = grid.SelectedDGV.Rows(0).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
                    Dim up As MethodInfo = GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance)
                    up.Invoke(tabs, {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
                    Assert.True(tabs.MyContextMenu.Visible)
                    tabs.MyContextMenu.Close()
                    Dim click As MethodInfo = GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance)
-                   For Each cb As TabCloseButton In grid.Panel1.Controls.OfType(Of TabCloseButton).Reverse.ToArray
-                       click.Invoke(cb, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
-                       UI.Pump()
-                   Next
+                   '先頭のボタンでtを閉じるとuが先頭に来て、同じボタンで最後のタブを閉じるとウィンドウも閉じる
+                   Dim first As TabCloseButton = grid.Panel1.Controls.OfType(Of TabCloseButton).Single(Function(b) b.Index = 0)
+                   click.Invoke(first, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+                   UI.Pump()
+                   Assert.Equal("u", Trim(tabs.TabPages(0).Text))
+                   click.Invoke(first, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+                   UI.Pump()
                    Assert.True(grid.IsDisposed)
                End Sub)
     End Sub
