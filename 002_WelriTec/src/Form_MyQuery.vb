@@ -129,6 +129,10 @@ Public Class Form_MyQuery
         ' result in the grid.
         Try
             BindingSource1.DataSource = ds.Tables(0)
+            ' Mono's grid keeps the previous result's columns when the source's table changes, so
+            ' the grid is bound again.
+            DataGridView1.DataSource = Nothing
+            DataGridView1.DataSource = BindingSource1
             DataGridView1.AllowUserToResizeColumns = True
             DataGridView1.AllowUserToResizeRows = True
             DataGridView1.AllowUserToOrderColumns = True
@@ -546,9 +550,10 @@ Public Class Form_MyQuery
         DataGridView1.FirstDisplayedScrollingColumnIndex = S
     End Sub
     Private Sub Menu_FilterUnDo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Menu_FilterUnDo.Click
-        ' The first displayed cell is saved so the view scrolls back to it after refiltering.
-        Dim Y As Integer = DataGridView1.FirstDisplayedCell.RowIndex
-        Dim X As Integer = DataGridView1.FirstDisplayedCell.ColumnIndex
+        ' The first displayed cell is saved so the view scrolls back to it after refiltering. It is
+        ' read as the first displayed row and column, as Mono's grid reports no FirstDisplayedCell.
+        Dim Y As Integer = DataGridView1.FirstDisplayedScrollingRowIndex
+        Dim X As Integer = DataGridView1.FirstDisplayedScrollingColumnIndex
         ' With one part or none left, the list is replaced, so the filter clears.
         If FilterList.Count > 1 Then
             FilterList.RemoveAt(FilterList.Count - 1)
@@ -565,8 +570,8 @@ Public Class Form_MyQuery
         DataGridView1.FirstDisplayedCell = orgPt
     End Sub
     Private Sub Menu_FilterOFF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Menu_FilterOFF.Click
-        Dim Y As Integer = DataGridView1.FirstDisplayedCell.RowIndex
-        Dim X As Integer = DataGridView1.FirstDisplayedCell.ColumnIndex
+        Dim Y As Integer = DataGridView1.FirstDisplayedScrollingRowIndex
+        Dim X As Integer = DataGridView1.FirstDisplayedScrollingColumnIndex
         FilterList = New List(Of FilterParts)
         Dim dtN As DataTable = BindingSource1.DataSource
         Dim dvN As DataView = dtN.DefaultView

@@ -55,9 +55,9 @@ Module Module_Main
                                         WinPl.rcNormalPosition.Right - WinPl.rcNormalPosition.Left, _
                                         WinPl.rcNormalPosition.Bottom - WinPl.rcNormalPosition.Top)
         Else
-            ' Nothing for a Rectangle is the all-zero rectangle, so callers get 0,0 for size and
-            ' location.
-            Return Nothing
+            ' Without the placement, the window's current bounds are kept, so the next start
+            ' does not get a zero size.
+            Return Form_Main.Bounds
         End If
     End Function
 
@@ -701,9 +701,9 @@ Module Module_Main
             Form_Tables.MdiParent = Form_Main
         End If
         Form_Main.TabControl1.TabPages.Add(tp)
+        Form_Tables.SelectedListView = If(Form_Tables.RadioButton_Table.Checked, tlv, vlv)
         Form_Tables.Show()
         Form_Tables.TabControl1.SelectedTab = tb
-        Form_Tables.SelectedListView = If(Form_Tables.RadioButton_Table.Checked, tlv, vlv)
         Form_Main.TabControl1.SelectedTab = tp
         Form_Main.SelectedDB = SQLiteFile
         If UsedRecently Then SetUsedRecently(SQLiteFile)
@@ -1891,7 +1891,7 @@ Module Module_Main
         End If
 
 
-        ' These are the restored bounds even while maximized. They are all zeros if
+        ' These are the restored bounds even while maximized; the current bounds if
         ' GetWindowPlacement failed.
         Dim rect As Rectangle = GetTrueBounds()
         ' Text values have their quotes doubled; Booleans and numbers go through CStr so

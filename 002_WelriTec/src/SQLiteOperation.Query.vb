@@ -9,6 +9,9 @@ Partial Public Class SQLiteOperation
     ''' <param name="UseTransaction">Runs the querys in one transaction, rolled back on error.</param>
     ''' <returns>"True" on success, else the error text (which is shown too).</returns>
     Public Function RunQuery(ByVal SqlFileName As String, ByVal QueryStr As String, ByVal UseTransaction As Boolean) As String
+        ' Nothing to run (e.g. Save As with no pending changes); System.Data.SQLite fails on an
+        ' empty text inside a transaction.
+        If Trim(QueryStr) = "" Then Return "True"
         Dim Opcn As New SQLiteConnection(GetConnectionString(SqlFileName, False))
         Dim trans As SQLiteTransaction = Nothing
         Try

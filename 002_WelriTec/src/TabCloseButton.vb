@@ -1,6 +1,7 @@
 ''' <summary>
 ''' The close button laid over the right end of tab Index of a TabuControl. It sits in the
-''' TabuControl's ParentControl and follows the tab as the control lays out. Selected shows
+''' TabuControl's ParentControl and follows the tab as the control lays out and is redrawn (Mono
+''' works out the tab bounds only after a removed page's layout). Selected shows
 ''' whether its tab is the selected one (CloseButtonImage_EnableTrue) or not (EnableFalse).
 ''' </summary>
 Public Class TabCloseButton
@@ -23,6 +24,7 @@ Public Class TabCloseButton
         AddHandler _Tabu.SelectedIndexChanged, AddressOf Tabu_Changed
         AddHandler _Tabu.Layout, AddressOf Tabu_Layout
         AddHandler _Tabu.LocationChanged, AddressOf Tabu_Changed
+        AddHandler _Tabu.Invalidated, AddressOf Tabu_Changed
     End Sub
 
     Public ReadOnly Property Index As Integer
@@ -96,6 +98,7 @@ Public Class TabCloseButton
             RemoveHandler _Tabu.SelectedIndexChanged, AddressOf Tabu_Changed
             RemoveHandler _Tabu.Layout, AddressOf Tabu_Layout
             RemoveHandler _Tabu.LocationChanged, AddressOf Tabu_Changed
+            RemoveHandler _Tabu.Invalidated, AddressOf Tabu_Changed
         End If
         MyBase.Dispose(disposing)
     End Sub

@@ -18,7 +18,7 @@ Public Class CommandLineTests
         Return New SQLiteOperation("", False).OpenTable(db, "t", "0", False, where).Tables(0).Rows.Count
     End Function
 
-    '「x.sql db」で起動すると、スクリプトを(CP932で読んで)dbに実行する
+    '「x.sql db」で起動すると、スクリプトを（CP932で読んで）dbに実行する
     <Fact>
     Public Sub FirstStartRunsScriptOnDatabase()
         Dim db As String = MakeDB("s.db")

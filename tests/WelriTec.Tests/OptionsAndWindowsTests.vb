@@ -209,6 +209,7 @@ Public Class OptionsAndWindowsTests
                    click.Invoke(first, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
                    UI.Pump()
                    Assert.Equal("u", Trim(tabs.TabPages(0).Text))
+                   Assert.Equal(tabs.Left + tabs.GetTabRect(0).Right - first.Width - 3, first.Left)
                    click.Invoke(first, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
                    UI.Pump()
                    Assert.True(grid.IsDisposed)

@@ -9,6 +9,8 @@ Public Class StartTests
                    SetSettings()
                    Dim dt As DataTable = New SQLiteOperation("", False).OpenTable(Module_Common.SystemFile, "settings", "0", False).Tables(0)
                    Assert.Single(dt.Select("Attribute = 'WindowState'"))
+                   ' A zero size would give the next start a window it can't draw.
+                   Assert.NotEqual("0,0", dt.Select("Attribute = 'WindowSize'")(0)(1).ToString)
                End Sub)
     End Sub
 End Class
