@@ -116,8 +116,8 @@ Public Class Form_Tables
         ' The main window's selected tab is disposed together with this one. This relies on both
         ' tab controls selecting the same database, which SelectedIndexChanged keeps in step.
         ' Under Mono, removing the selected last page while focus is inside it fails before the
-        ' selection moves, so focus is put on the tab control first.
-        Form_Main.TabControl1.Focus()
+        ' selection moves, so the tab control is made the active control first.
+        Form_Main.ActiveControl = Form_Main.TabControl1
         Form_Main.TabControl1.SelectedTab.Dispose()
         tf.Close()
         If TabControl1.TabPages.Count > 0 Then

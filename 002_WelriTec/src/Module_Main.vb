@@ -74,8 +74,9 @@ Module Module_Main
             If tpEx.SQLiteFileName = SQLiteFile Then
                 If Close Then
                     ' Under Mono, removing the selected last page while focus is inside it fails
-                    ' before the selection moves, so focus is put on the tab control first.
-                    Form_Main.TabControl1.Focus()
+                    ' before the selection moves, so the tab control is made the active control
+                    ' first.
+                    Form_Main.ActiveControl = Form_Main.TabControl1
                     Form_Main.TabControl1.TabPages(i).Dispose()
                     tpEx.Close()
                 End If
