@@ -43,9 +43,12 @@ Public Class OpenDatabaseTests
                End Sub
     End Function
 
-    'Form_Tablesでそのファイルのタブを選んで閉じる
-    Private Shared Sub CloseDB(ByVal file As String)
+    'Form_Tablesでそのファイルのタブを選ぶ（閉じる）
+    Private Shared Sub SelectDB(ByVal file As String)
         Tables.TabControl1.SelectedIndex = Tables.TabControl1.TabPages.Cast(Of TabPageEX).ToList.FindIndex(Function(t) t.SQLiteFileName = file)
+    End Sub
+    Private Shared Sub CloseDB(ByVal file As String)
+        SelectDB(file)
         Tables.Button1.PerformClick()
     End Sub
 
@@ -122,6 +125,7 @@ Public Class OpenDatabaseTests
                    dgv.BeginEdit(True)
                    dgv.Rows(0).Cells(1).Value = "apricot"
                    dgv.EndEdit()
+                   SelectDB(a)
                    Answer(Sub() Main.Menu_SaveAs.PerformClick(), Pick(s), No, OK)
                    Assert.Equal(s, Main.SelectedDB)
                    Assert.DoesNotContain(a, Main.OpenDBList)
@@ -179,30 +183,34 @@ Public Class OpenDatabaseTests
                    UI.StartProgram()
                    OpenDB(a, "", False, "")
                    Main.ChangeView(Form_Main.ViewType.View)
-                   Tables.ToolMenu_NEWTable.PerformClick()
-                   Dim cv As Form_CreateView = Global.WelriTec.My.MyProject.Forms.Form_CreateView
-                   cv.ComboBox1.Text = "items,orders"
-                   Dim dbl As MethodInfo = GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance)
-                   For Each f As String() In {New String() {"items", "name"}, New String() {"orders", "oid"}}
-                       SelectItem(cv.ListView2, f(0))
-                       SelectItem(cv.ListView3, f(1))
-                       dbl.Invoke(cv.ListView3, {EventArgs.Empty})
-                   Next
-                   cv.ComboBox2.SelectedItem = "[items].[id]"
-                   cv.ComboBox3.SelectedItem = "[orders].[item_id]"
-                   cv.Button2.PerformClick()
-                   cv.TextBox1.Text = "vj"
-                   Answer(Sub() cv.Button4.PerformClick(), Sub(f)
-                                                                SelectItem(CType(f, Dialog_SelectMainTable).ListView1, "items")
-                                                                f.DialogResult = DialogResult.OK
-                                                            End Sub, OK)
-                   SelectItem(Tables.SelectedListView, "v")
-                   Answer(Sub() Tables.ToolMenu_TBNameEdit.PerformClick(), Input("v2"), OK)
-                   '開いているデータベースがこれだけなら、閉じて開き直すとテーブル一覧に戻る
-                   Main.ChangeView(Form_Main.ViewType.View)
-                   SelectItem(Tables.SelectedListView, "vj")
-                   Tables.ConTextMenu_CopyTable.PerformClick()
-                   Assert.Equal("items,orders,vjのコピー(1)", ListItems(Tables.SelectedListView))
+                   Try
+                       Tables.ToolMenu_NEWTable.PerformClick()
+                       Dim cv As Form_CreateView = Global.WelriTec.My.MyProject.Forms.Form_CreateView
+                       cv.ComboBox1.Text = "items,orders"
+                       Dim dbl As MethodInfo = GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance)
+                       For Each f As String() In {New String() {"items", "name"}, New String() {"orders", "oid"}}
+                           SelectItem(cv.ListView2, f(0))
+                           SelectItem(cv.ListView3, f(1))
+                           dbl.Invoke(cv.ListView3, {EventArgs.Empty})
+                       Next
+                       cv.ComboBox2.SelectedItem = "[items].[id]"
+                       cv.ComboBox3.SelectedItem = "[orders].[item_id]"
+                       cv.Button2.PerformClick()
+                       cv.TextBox1.Text = "vj"
+                       Answer(Sub() cv.Button4.PerformClick(), Sub(f)
+                                                                    SelectItem(CType(f, Dialog_SelectMainTable).ListView1, "items")
+                                                                    f.DialogResult = DialogResult.OK
+                                                                End Sub, OK)
+                       SelectItem(Tables.SelectedListView, "v")
+                       Answer(Sub() Tables.ToolMenu_TBNameEdit.PerformClick(), Input("v2"), OK)
+                       '開いているデータベースがこれだけなら、閉じて開き直すとテーブル一覧に戻る
+                       Main.ChangeView(Form_Main.ViewType.View)
+                       SelectItem(Tables.SelectedListView, "vj")
+                       Tables.ConTextMenu_CopyTable.PerformClick()
+                       Assert.Equal("items,orders,vjのコピー(1)", ListItems(Tables.SelectedListView))
+                   Finally
+                       Main.ChangeView(Form_Main.ViewType.Table)
+                   End Try
                    CloseDB(a)
                End Sub)
         Assert.Equal("apple,10;pear,", Rows(a, "SELECT * FROM vj"))
