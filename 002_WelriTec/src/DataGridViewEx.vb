@@ -19,6 +19,9 @@ Partial Public Class DataGridViewEx
             If EditingControl Is Nothing Then
                 If Obj IsNot Nothing Then
                     val = Obj.GetText(TextDataFormat.Text)
+                    ' Mono's grid ends the rows with Environment.NewLine, a bare line feed there;
+                    ' the copy and the paste split rows at CrLf.
+                    val = Replace(val, Environment.NewLine, ControlChars.CrLf)
                 Else
                     Return Nothing
                 End If
@@ -570,8 +573,11 @@ Partial Public Class DataGridViewEx
 
 
         ' Moving the current cell to the first row and back, with EndEdit for an edit in the
-        ' first row, ends any edit in progress, so its value reaches the DataTable before the rows
-        ' are read below. Rows(0) means the grid needs at least one row.
+        ' first row, ends an edit in progress, so its value reaches the DataTable before the rows
+        ' are read below. Rows(0) means the grid needs at least one row. With no edit in progress
+        ' the current cell stays: on Mono's grid, entering or leaving the new-row line adds rows
+        ' to the table or throws.
+        If Not Me.IsCurrentCellInEditMode Then GoTo ReadRows
         Dim sel As DataGridViewCell
         If Me.SelectedCells Is Nothing OrElse Me.SelectedCells.Count = 0 Then
             sel = Me.Rows(0).Cells(0)
@@ -583,13 +589,13 @@ Partial Public Class DataGridViewEx
         Me.CurrentCell = Me.Rows(0).Cells(0)
         Me.CurrentCell.Selected = True
 
-        ' Not through the new-row line: Mono's grid adds blank rows to the table when the
-        ' current cell leaves it.
+        ' Not through the new-row line, for the same reason.
         Me.EndEdit()
 
         Me.CurrentCell = sel
         Me.CurrentCell.Selected = True
 
+ReadRows:
         Dim dt As DataTable = Me.DataSource
         ' Deleted rows are left out because reading a field of a deleted DataRow throws. Rows
         ' whose WelriTec_Command is DBNull have no pending change.
@@ -1010,7 +1016,9 @@ Partial Public Class DataGridViewEx
     ''' The .NET grid adds or drops a column as soon as its bound DataTable gains or loses one, and
     ''' PlusColumns and Save rely on that. Mono's grid does neither, so DataColumns_CollectionChanged
     ''' does it (where the grid has done it, nothing happens). Mono keeps such columns when the
-    ''' source changes and puts the new table's columns after them, so they go first.
+    ''' source changes and puts the new table's columns after them, so they go first. Mono's grid
+    ''' also makes no column for a column of arrays (a BLOB), which the .NET grid shows: it is
+    ''' added the same way, at its place.
     ''' </summary>
     Public Shadows Property DataSource As Object
         Get
@@ -1026,6 +1034,9 @@ Partial Public Class DataGridViewEx
             If dt IsNot Nothing Then
                 RemoveHandler dt.Columns.CollectionChanged, AddressOf DataColumns_CollectionChanged
                 AddHandler dt.Columns.CollectionChanged, AddressOf DataColumns_CollectionChanged
+                For Each dc As DataColumn In dt.Columns
+                    DataColumns_CollectionChanged(dt.Columns, New System.ComponentModel.CollectionChangeEventArgs(System.ComponentModel.CollectionChangeAction.Add, dc))
+                Next
             End If
         End Set
     End Property
@@ -1038,7 +1049,7 @@ Partial Public Class DataGridViewEx
         If dt Is Nothing OrElse dc Is Nothing OrElse sender IsNot dt.Columns Then Return
         If e.Action = System.ComponentModel.CollectionChangeAction.Add AndAlso Me.Columns(dc.ColumnName) Is Nothing Then
             AddedColumns.Add(New DataGridViewTextBoxColumn With {.Name = dc.ColumnName, .HeaderText = dc.Caption, .DataPropertyName = dc.ColumnName})
-            Me.Columns.Add(AddedColumns(AddedColumns.Count - 1))
+            Me.Columns.Insert(dc.Ordinal, AddedColumns(AddedColumns.Count - 1))
         ElseIf e.Action = System.ComponentModel.CollectionChangeAction.Remove AndAlso Me.Columns(dc.ColumnName) IsNot Nothing Then
             Me.Columns.Remove(dc.ColumnName)
         End If
@@ -1076,15 +1087,34 @@ Partial Public Class DataGridViewEx
     End Sub
 
     ''' <summary>
+    ''' The .NET grid raises CellClick for a click on a column header too (row -1), after
+    ''' ColumnHeaderMouseClick, and the form sorts there; Mono's grid raises it for cells only, and
+    ''' throws when asked to for a header. So CellClick is raised here, for headers with the header
+    ''' click.
+    ''' </summary>
+    Public Shadows Event CellClick As DataGridViewCellEventHandler
+
+    Protected Overrides Sub OnCellClick(e As DataGridViewCellEventArgs)
+        MyBase.OnCellClick(e)
+        If e.RowIndex >= 0 Then RaiseEvent CellClick(Me, e)
+    End Sub
+
+    Protected Overrides Sub OnColumnHeaderMouseClick(e As DataGridViewCellMouseEventArgs)
+        MyBase.OnColumnHeaderMouseClick(e)
+        RaiseEvent CellClick(Me, New DataGridViewCellEventArgs(e.ColumnIndex, e.RowIndex))
+    End Sub
+
+    ''' <summary>
     ''' The .NET grid asks CellContextMenuStripNeeded for the menu of a right-clicked cell or header
     ''' and shows it; Mono's grid does neither, so it is done here.
     ''' </summary>
-    Protected Overrides Sub OnCellMouseUp(e As DataGridViewCellMouseEventArgs)
-        MyBase.OnCellMouseUp(e)
-        If e.Button = MouseButtons.Right Then
-            Dim a As New DataGridViewCellContextMenuStripNeededEventArgs(e.ColumnIndex, e.RowIndex)
+    Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+        MyBase.OnMouseUp(e)
+        Dim h As HitTestInfo = Me.HitTest(e.X, e.Y)
+        If e.Button = MouseButtons.Right AndAlso h.Type <> DataGridViewHitTestType.None Then
+            Dim a As New DataGridViewCellContextMenuStripNeededEventArgs(h.ColumnIndex, h.RowIndex)
             Me.OnCellContextMenuStripNeeded(a)
-            If a.ContextMenuStrip IsNot Nothing Then a.ContextMenuStrip.Show(Cursor.Position)
+            If a.ContextMenuStrip IsNot Nothing Then a.ContextMenuStrip.Show(Me, e.Location)
         End If
     End Sub
 

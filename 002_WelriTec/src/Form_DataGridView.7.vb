@@ -732,9 +732,9 @@ Partial Public Class Form_DataGridView : Inherits System.Windows.Forms.Form
             dlg.FileName = SelectedDGV.TableName
             If dlg.ShowDialog() <> DialogResult.Cancel Then
                 newdt.WriteXml(dlg.FileName)
-                ' The schema is written beside the data with an .xds extension, so T.xml is paired
-                ' with T.xds.
-                newdt.WriteXmlSchema(Path.ChangeExtension(dlg.FileName, ".xds"))
+                ' The schema is written beside the data, so T.xml is paired with T.xsd, the name
+                ' the XML import looks for.
+                newdt.WriteXmlSchema(Path.ChangeExtension(dlg.FileName, ".xsd"))
             End If
         End Using
 

@@ -8,10 +8,11 @@ Partial Public Class Form_Main
 
     'Enterキーで改行を可能とする
     Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
-        ' Keys is a flags enum, so Alt+Enter formats as "Return, Alt". A newline goes into
-        ' TextBox4 only when the current column's type is neither INTEGER nor REAL.
+        ' Keys is a flags enum, so Alt+Enter formats as "Return, Alt" (Mono names it "Enter,
+        ' Alt"). A newline goes into TextBox4 only when the current column's type is neither
+        ' INTEGER nor REAL.
         Select Case keyData.ToString
-            Case "Return, Alt"
+            Case "Return, Alt", "Enter, Alt"
                 With SelectedForm_DataGridView.dgv
                     If .FieldsInfo(.CurrentCell.ColumnIndex).DataType <> SQLite.Data.Type.INTEGER And .FieldsInfo(.CurrentCell.ColumnIndex).DataType <> SQLite.Data.Type.REAL Then
                         SelectedForm_DataGridView.TextBox4.SelectedText = vbCrLf

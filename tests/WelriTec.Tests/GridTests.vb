@@ -1,0 +1,347 @@
+Imports System.Reflection
+
+''' <summary>
+''' テーブルのグリッド（Form_DataGridView、DataGridViewEx）と検索・置換（Form_Search）。グリッドは
+''' Module_Tables.OpenTables が作るとおりに開く
+''' </summary>
+Public Class GridTests
+    Private ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+
+    Private Function MakeDB() As String
+        Dim f As String = Path.Combine(Folder, "g.db")
+        Assert.Equal("True", New SQLiteOperation("", False).RunQuery(f, "CREATE TABLE items(id INTEGER PRIMARY KEY, name TEXT, price REAL, note TEXT); INSERT INTO items VALUES(1,'apple',1.5,'red'),(2,'banana',0.5,NULL),(3,'cherry',3,'c'),(4,'date',2,'d'); CREATE VIEW v AS SELECT id, name FROM items WHERE price > 1;", True))
+        Return f
+    End Function
+
+    'データベースを開き、テーブル一覧のテーブルをグリッドで開く
+    Private Shared Function OpenGrid(ByVal db As String, ByVal Table As String) As Form_DataGridView
+        UI.StartProgram()
+        OpenDB(db, "", False, "")
+        Dim te As TabPageEX = Global.WelriTec.My.MyProject.Forms.Form_Tables.TabControl1.SelectedTab
+        Module_Tables.OpenTables(te, Table)
+        UI.Pump()
+        Return te.SelectedForm_DataGridView
+    End Function
+
+    'セルを編集する（グリッドの編集の流れで）
+    Private Shared Sub SetCell(ByVal g As DataGridViewEx, ByVal r As Integer, ByVal c As Integer, ByVal v As Object)
+        g.CurrentCell = g.Rows(r).Cells(c)
+        g.BeginEdit(False)
+        g.CurrentCell.Value = v
+        g.EndEdit()
+    End Sub
+
+    'グリッドでキーを押す
+    Private Shared Sub Press(ByVal g As DataGridViewEx, ByVal k As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New KeyEventArgs(k)})
+        GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New KeyEventArgs(k)})
+    End Sub
+
+    '閉じる（未保存の変更は捨てる）
+    Private Shared Sub CloseGrid(ByVal f As Form_DataGridView)
+        For Each d As DataGridViewEx In f.OpenTableList
+            d.Modified = False
+        Next
+        f.Close()
+        UI.Pump()
+    End Sub
+
+    'セルの編集、Delで NULL、行の削除を、保存ボタン（タブが一つならこのテーブルの保存）で書く。ビューは同じ窓のタブに開く
+    <Fact>
+    Public Sub EditNullAndDeleteRowSavedWithSaveButtonThenView()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   SetCell(g, 0, 1, "apricot")
+                   g.CurrentCell = g.Rows(1).Cells(2)
+                   Press(g, Keys.Delete)
+                   g.ClearSelection()
+                   g.Rows(2).Selected = True
+                   f.ContextMenu_DeleteRow.PerformClick()
+                   Assert.True(Main.btn_Save.Enabled)
+                   Answer(Sub() Main.btn_Save.PerformButtonClick(), OK)
+                   Assert.False(g.Modified)
+                   Module_Tables.OpenTables(f.ParentTabEX, "v")
+                   Assert.Equal(2, f.TabControl1.TabCount)
+                   Assert.True(f.dgv.IsView)
+                   Assert.Equal("1,4", String.Join(",", CType(f.dgv.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r("id"))))
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("1,apricot,1.5,red;2,banana,,;4,date,2,d", Rows(db, "SELECT * FROM items"))
+    End Sub
+    'Ctrl+C はクリップボードの変化を見る MyClipboardViewer を通ってコピーになり、新規行への貼り付けは行を足す。すべて保存で書く
+    <Fact>
+    Public Sub CopyAndPasteAppendsRowsSavedWithSaveAll()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   g.ClearSelection()
+                   For r As Integer = 0 To 1
+                       For c As Integer = 1 To 3
+                           g.Rows(r).Cells(c).Selected = True
+                       Next
+                   Next
+                   Main.GetClipFlg = True
+                   Clipboard.SetDataObject(g.GetClipboardContent())
+                   UI.Pump(40)
+                   Assert.False(Main.GetClipFlg)
+                   Assert.Equal({"apple" & vbTab & "1.5" & vbTab & "red", "banana" & vbTab & "0.5" & vbTab}, CopyString)
+                   g.CurrentCell = g.Rows(g.RowCount - 1).Cells(1)
+                   g.Focus()
+                   f.ToolStripMenuItem7.PerformClick()
+                   Answer(Sub() Main.ToolStripMenuItem19.PerformClick(), OK)
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("1,apple,1.5,red;2,banana,0.5,;3,cherry,3,c;4,date,2,d;5,apple,1.5,red;6,banana,0.5,", Rows(db, "SELECT * FROM items"))
+    End Sub
+    '横の編集欄（Alt+Enterで改行）で書いたセルを保存ボタンで書く。編集の度に保存する設定なら、セルの編集がすぐファイルに入る
+    <Fact>
+    Public Sub SideBoxWithAltEnterThenSequentialSave()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   f.dgv.CurrentCell = f.dgv.Rows(0).Cells(3)
+                   f.TextBox4.Focus()
+                   f.TextBox4.SelectionStart = 3
+                   GetType(Form_Main).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main, {Keys.Return Or Keys.Alt})
+                   f.TextBox4.SelectedText = "wine"
+                   Answer(Sub() f.ToolBtn_ALLSave.PerformClick(), OK)
+                   SequentialSave = True
+                   Try
+                       SetCell(f.dgv, 1, 1, "berry")
+                   Finally
+                       SequentialSave = False
+                   End Try
+                   Assert.Equal("red" & vbCrLf & "wine;berry", Rows(db, "SELECT note FROM items WHERE id = 1 UNION ALL SELECT name FROM items WHERE id = 2"))
+                   CloseGrid(f)
+               End Sub)
+    End Sub
+
+    'すべてのデータを削除して、グリッドの保存ボタンで書く
+    <Fact>
+    Public Sub DeleteAllRowsSavedWithGridButton()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Answer(Sub() f.ToolStripMenuItem8.PerformClick(), OK)
+                   Assert.Equal(1, f.dgv.RowCount)
+                   Answer(Sub() f.ToolBtn_ALLSave.PerformClick(), OK)
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("", Rows(db, "SELECT * FROM items"))
+    End Sub
+    '選択した値でのフィルタ、除外、一つ戻す、解除、フィルタの編集（引用符を含む値のまま）、SQLのWHEREでのフィルタ
+    <Fact>
+    Public Sub FiltersBySelectionEditorAndSql()
+        Dim db As String = MakeDB()
+        Call New SQLiteOperation("", False).RunQuery(db, "INSERT INTO items VALUES(5,'O''Neil',1,NULL)", True)
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   Dim shown As Func(Of String) = Function() String.Join(",", CType(g.DataSource, DataTable).DefaultView.Cast(Of DataRowView).Select(Function(r) r("id")))
+                   g.CurrentCell = g.Rows(1).Cells(1)
+                   f.Menu_NonSelectFilter.PerformClick()
+                   Assert.Equal("1,3,4,5", shown())
+                   g.CurrentCell = g.Rows(3).Cells(1)
+                   f.Menu_FilterON.PerformClick()
+                   Assert.Equal("5", shown())
+                   Answer(Sub() f.Menu_FilterEdit.PerformClick(), Sub(d) CType(d, Dialog_FilterEdit).OK_Button.PerformClick())
+                   Assert.Equal("5", shown())
+                   f.Menu_FilterUnDo.PerformClick()
+                   Assert.Equal("1,3,4,5", shown())
+                   f.Menu_FilterOFF.PerformClick()
+                   Assert.Equal("1,2,3,4,5", shown())
+                   Answer(Sub() f.Menu_SQLFilter.PerformClick(), Sub(d)
+                                                                    CType(d, Dialog_SQLFilter).TextBox1.Text = "price > 1"
+                                                                    CType(d, Dialog_SQLFilter).OK_Button.PerformClick()
+                                                                End Sub)
+                   Assert.Equal("1,3,4", shown())
+                   CloseGrid(f)
+               End Sub)
+    End Sub
+    '見出しのクリックで並べ替え、列内検索（TextBox1）、LIMIT/OFFSETでのページ送り
+    <Fact>
+    Public Sub SortFindInColumnAndPaging()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   Dim col As Func(Of Integer, String) = Function(c) String.Join(",", Enumerable.Range(0, g.RowCount - 1).Select(Function(r) g.Rows(r).Cells(c).Value))
+                   Dim header As Action = Sub() GetType(DataGridView).GetMethod("OnColumnHeaderMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellMouseEventArgs(2, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))})
+                   header()
+                   Assert.Equal("0.5,1.5,2,3", col(2))
+                   header()
+                   Assert.Equal("3,2,1.5,0.5", col(2))
+                   g.CurrentCell = g.Rows(0).Cells(1)
+                   f.TextBox1.Text = "ban"
+                   Assert.Equal("banana", g.CurrentCell.Value)
+                   CloseGrid(f)
+                   Limit = "2"
+                   Try
+                       f = OpenGrid(db, "items")
+                       g = f.dgv
+                       Main.Tool_OffsetValue.Text = "2"
+                       Main.ToolBtn_OffsetUP.PerformClick()
+                       Assert.Equal("cherry,date", col(1))
+                       Main.ToolBtn_OffsetDown.PerformClick()
+                       Assert.Equal("apple,banana", col(1))
+                   Finally
+                       Limit = "0"
+                       LimitOffset = 0
+                   End Try
+                   CloseGrid(f)
+               End Sub)
+    End Sub
+    'BLOB：バイナリビューア（16進、四つの文字コード、画像）、ファイルへの書き出し、ファイルからの読み込み
+    <Fact>
+    Public Sub BlobViewerOutAndIn()
+        Dim bmp As String = Path.Combine(Folder, "a.bmp")
+        Using b As New Drawing.Bitmap(2, 2)
+            b.Save(bmp, Drawing.Imaging.ImageFormat.Bmp)
+        End Using
+        Dim db As String = Path.Combine(Folder, "b.db")
+        Assert.Equal("True", New SQLiteOperation("", False).RunQuery(db, "CREATE TABLE bin(id INTEGER PRIMARY KEY, data BLOB); INSERT INTO bin VALUES(1, x'" & BitConverter.ToString(File.ReadAllBytes(bmp)).Replace("-", "") & "');", True))
+        Dim outFile As String = Path.Combine(Folder, "out.bin")
+        Dim inFile As String = Path.Combine(Folder, "in.txt")
+        File.WriteAllText(inFile, "Hello")
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "bin")
+                   f.dgv.CurrentCell = f.dgv.Rows(0).Cells(1)
+                   Answer(Sub() GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.dgv, {New DataGridViewCellEventArgs(1, 0)}),
+                          Sub(d)
+                              Dim v As Form_BinaryViewer = d
+                              Assert.StartsWith("42 4D", v.Label1.Text)
+                              Assert.True(v.PictureBox1.Visible)
+                              For Each m As ToolStripMenuItem In {v.ToolStripMenuItem2, v.ToolStripMenuItem3, v.ToolStripMenuItem5}
+                                  m.PerformClick()
+                                  Assert.StartsWith("BM", v.Label2.Text)
+                              Next
+                              v.ToolStripMenuItem8.PerformClick()
+                          End Sub)
+                   Answer(Sub() f.ContextMenu_BLOBOUT.PerformClick(), Pick(outFile))
+                   Assert.Equal(File.ReadAllBytes(bmp), File.ReadAllBytes(outFile))
+                   Answer(Sub() f.ContextMenu_BLOBIN.PerformClick(), Pick(inFile))
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("Hello", Rows(db, "SELECT CAST(data AS TEXT) FROM bin"))
+    End Sub
+    'SQL入力欄：F1でテーブル名、F2でフィールドの一覧、実行と履歴、.sqlの保存と読込
+    <Fact>
+    Public Sub SqlPaneWithIntelliSenseHistoryAndFiles()
+        Dim db As String = MakeDB()
+        Dim sql As String = Path.Combine(Folder, "q.sql")
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Main.Menu_ShowSQLWindow.PerformClick()
+                   Assert.True(f.Panel2.Visible)
+                   Dim keyUp As Action(Of Keys) = Sub(k) GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.TextBox2, {New KeyEventArgs(k)})
+                   f.TextBox2.Text = "SELECT * FROM"
+                   f.TextBox2.SelectionStart = f.TextBox2.TextLength
+                   keyUp(Keys.F1)
+                   Assert.Equal("SELECT * FROM [items]", f.TextBox2.Text)
+                   f.TextBox2.AppendText(" WHERE ")
+                   UseIntelliSense = True
+                   Try
+                       keyUp(Keys.F2)
+                   Finally
+                       UseIntelliSense = False
+                   End Try
+                   Assert.Equal(1.0, Global.WelriTec.My.MyProject.Forms.Form_IntelliSense.Opacity)
+                   Assert.Contains("price", Global.WelriTec.My.MyProject.Forms.Form_IntelliSense.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                   Global.WelriTec.My.MyProject.Forms.Form_IntelliSense.Opacity = 0
+                   f.TextBox2.AppendText("price > 1")
+                   f.ToolStripButton1.PerformClick()
+                   Assert.Equal(4, f.dgv.RowCount)
+                   Assert.Contains("SELECT * FROM [items] WHERE price > 1", f.ListBox1.Items.Cast(Of String))
+                   Answer(Sub() f.ToolStripButton2.PerformClick(), Pick(sql), OK)
+                   f.ToolStripButton4.PerformClick()
+                   Answer(Sub() f.ToolStripButton3.PerformClick(), Pick(sql))
+                   Assert.Equal("SELECT * FROM [items] WHERE price > 1", f.TextBox2.Text)
+                   f.TextBox2.Text = ""
+                   f.ListBox1.SelectedIndex = 1
+                   f.ToolStripMenuItem11.PerformClick()
+                   Assert.Equal("SELECT * FROM [items] WHERE price > 1", f.TextBox2.Text)
+                   CloseGrid(f)
+               End Sub)
+    End Sub
+    'グリッドをCSV・タブ区切り（見えている列と行）、XML（スキーマは読込が探す .xsd）に書き出す
+    <Fact>
+    Public Sub GridToCsvTsvAndXml()
+        Dim db As String = MakeDB()
+        Dim csv As String = Path.Combine(Folder, "items.csv")
+        Dim tsv As String = Path.Combine(Folder, "items.txt")
+        Dim xml As String = Path.Combine(Folder, "items.xml")
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   f.dgv.Columns("note").Visible = False
+                   Answer(Sub() Main.Menu_WriteCSVcmma.PerformClick(), Pick(csv), OK)
+                   Answer(Sub() Main.Menu_WriteCSVtab.PerformClick(), Pick(tsv), OK)
+                   Answer(Sub() f.ToolStripMenuItem24.PerformClick(), Pick(xml))
+                   CloseGrid(f)
+               End Sub)
+        Dim sjis As Text.Encoding = Text.Encoding.GetEncoding(932)
+        Assert.Equal({"""id"",""name"",""price""", """1"",""apple"",""1.5""", """2"",""banana"",""0.5""", """3"",""cherry"",""3""", """4"",""date"",""2"""}, File.ReadAllLines(csv, sjis))
+        Assert.Equal("""4""" & vbTab & """date""" & vbTab & """2""", File.ReadAllLines(tsv, sjis)(4))
+        Dim ds As New DataSet
+        ds.ReadXmlSchema(Path.ChangeExtension(xml, ".xsd"))
+        ds.ReadXml(xml)
+        Assert.Equal(GetType(Double), ds.Tables(0).Columns("price").DataType)
+        Assert.Equal("4,date,2", String.Join(",", ds.Tables(0).Rows(3).ItemArray))
+    End Sub
+
+    '見えている列とフィルタからビューを作って開く（列見出しのメニューで列を隠す）
+    <Fact>
+    Public Sub ViewFromVisibleColumnsAndFilter()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim at As Drawing.Rectangle = f.dgv.GetCellDisplayRectangle(3, -1, False)
+                   GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.dgv, {New MouseEventArgs(MouseButtons.Right, 1, at.X + 5, at.Y + 5, 0)})
+                   Assert.True(f.ContextMenuStrip5.Visible)
+                   f.ToolStripMenuItem16.PerformClick()
+                   f.ContextMenuStrip5.Close()
+                   f.dgv.CurrentCell = f.dgv.Rows(0).Cells(2)
+                   f.Menu_Filter7.PerformClick()
+                   Answer(Sub() Main.ToolStripMenuItem5.PerformClick(), OK)
+                   Assert.Equal("itemsのビュー", Trim(f.TabControl1.SelectedTab.Text))
+                   Assert.Equal(3, f.dgv.RowCount)
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("3,cherry,3;4,date,2", Rows(db, "SELECT * FROM [itemsのビュー]"))
+    End Sub
+    '検索と置換（Ctrl+F の検索ボタン）：開くと今のセルの値を持つ。次を検索、すべて置換は Pause で止まる
+    <Fact>
+    Public Sub SearchAndReplaceAllStoppedByPause()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   Dim s As Form_Search = Global.WelriTec.My.MyProject.Forms.Form_Search
+                   g.CurrentCell = g.Rows(0).Cells(1)
+                   Main.btn_Search.PerformClick()
+                   Assert.True(s.Visible)
+                   Assert.Equal("apple", s.ComboBox1.Text)
+                   g.CurrentCell = g.Rows(2).Cells(1)
+                   Main.btn_Search.PerformClick()
+                   Assert.Equal("cherry", s.ComboBox1.Text)
+                   s.ComboBox1.Text = "d"
+                   s.Btn_Search1.PerformClick()
+                   Assert.Equal("date", g.CurrentCell.Value)
+                   s.TabControl1.SelectedIndex = 1
+                   s.ComboBox3.Text = "a"
+                   s.ComboBox5.Text = "A"
+                   '最初の置換で Pause を押す
+                   AddHandler g.CellEndEdit, Sub() GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main, {New KeyEventArgs(Keys.Pause)})
+                   g.CurrentCell = g.Rows(0).Cells(0)
+                   Answer(Sub() s.Btn_ReplaceAll.PerformClick(), OK, OK, OK)
+                   Assert.Equal("Apple", g.Rows(0).Cells(1).Value)
+                   Assert.Equal("banana", g.Rows(1).Cells(1).Value)
+                   s.Close()
+                   Answer(Sub() f.ToolBtn_ALLSave.PerformClick(), OK)
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("Apple,banana,cherry,date", String.Join(",", Rows(db, "SELECT name FROM items").Split(";"c)))
+    End Sub
+End Class
