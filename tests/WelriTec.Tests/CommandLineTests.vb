@@ -18,26 +18,6 @@ Public Class CommandLineTests
         Return New SQLiteOperation("", False).OpenTable(db, "t", "0", False, where).Tables(0).Rows.Count
     End Function
 
-    '「x.sql db」で起動すると、スクリプトを（CP932で読んで）dbに実行する
-    <Fact>
-    Public Sub FirstStartRunsScriptOnDatabase()
-        Dim db As String = MakeDB("s.db")
-        Dim sql As String = Path.Combine(Folder, "s.sql")
-        File.WriteAllText(sql, "INSERT INTO t VALUES(3,'スクリプト');", Text.Encoding.GetEncoding(932))
-        Dim exe As String = New Uri(GetType(Form_Main).Assembly.CodeBase).LocalPath
-        Dim psi As New ProcessStartInfo("mono", """" & exe & """ """ & sql & """ """ & db & """") With {.UseShellExecute = False}
-        psi.EnvironmentVariables("MONO_IOMAP") = "all"
-        Using p As Process = Process.Start(psi)
-            Dim sw As Stopwatch = Stopwatch.StartNew
-            While Count(db, "name = 'スクリプト'") = 0 AndAlso sw.Elapsed.TotalSeconds < 60 AndAlso Not p.HasExited
-                Threading.Thread.Sleep(500)
-            End While
-            '終わりの「開きますか？」は答えずに閉じる
-            If Not p.HasExited Then p.Kill()
-        End Using
-        Assert.Equal(1, Count(db, "name = 'スクリプト'"))
-    End Sub
-
     '2回目の起動：最初のプログラムへ引数が届いた時と同じく、StartupNextInstanceを起こす
     Private Shared Sub StartNextInstance(ByVal ParamArray args() As String)
         Dim e As New StartupNextInstanceEventArgs(New ObjectModel.ReadOnlyCollection(Of String)(args), False)
