@@ -572,12 +572,9 @@ Partial Public Class DataGridViewEx
         End If
 
 
-        ' Moving the current cell to the first row and back, with EndEdit for an edit in the
-        ' first row, ends an edit in progress, so its value reaches the DataTable before the rows
-        ' are read below. Rows(0) means the grid needs at least one row. With no edit in progress
-        ' the current cell stays: on Mono's grid, entering or leaving the new-row line adds rows
-        ' to the table or throws.
-        If Not Me.IsCurrentCellInEditMode Then GoTo ReadRows
+        ' Moving the current cell to the first row, the last row and back ends any edit in
+        ' progress, so its value reaches the DataTable before the rows are read below. Rows(0)
+        ' means the grid needs at least one row.
         Dim sel As DataGridViewCell
         If Me.SelectedCells Is Nothing OrElse Me.SelectedCells.Count = 0 Then
             sel = Me.Rows(0).Cells(0)
@@ -589,13 +586,12 @@ Partial Public Class DataGridViewEx
         Me.CurrentCell = Me.Rows(0).Cells(0)
         Me.CurrentCell.Selected = True
 
-        ' Not through the new-row line, for the same reason.
-        Me.EndEdit()
+        Me.CurrentCell = Me.Rows(Me.RowCount - 1).Cells(0)
+        Me.CurrentCell.Selected = True
 
         Me.CurrentCell = sel
         Me.CurrentCell.Selected = True
 
-ReadRows:
         Dim dt As DataTable = Me.DataSource
         ' Deleted rows are left out because reading a field of a deleted DataRow throws. Rows
         ' whose WelriTec_Command is DBNull have no pending change.
@@ -1084,6 +1080,21 @@ ReadRows:
             Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = DBNull.Value
         End If
         MyBase.OnCellEndEdit(e)
+    End Sub
+
+    ''' <summary>
+    ''' Mono's grid bound to a table adds a row to it as soon as the current cell enters the
+    ''' new-row line, and when the cell leaves the line again it leaves blank rows behind or
+    ''' throws; an edit there throws or is written into the row above. So the bound grid adds no
+    ''' row on entering the line and takes no edit there: under Mono rows are added by pasting.
+    ''' </summary>
+    Protected Overrides Sub OnUserAddedRow(e As DataGridViewRowEventArgs)
+        If Me.DataSource Is Nothing Then MyBase.OnUserAddedRow(e)
+    End Sub
+
+    Protected Overrides Sub OnCellBeginEdit(e As DataGridViewCellCancelEventArgs)
+        e.Cancel = Me.DataSource IsNot Nothing AndAlso e.RowIndex = Me.NewRowIndex
+        If Not e.Cancel Then MyBase.OnCellBeginEdit(e)
     End Sub
 
     ''' <summary>

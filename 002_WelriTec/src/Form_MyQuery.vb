@@ -130,7 +130,8 @@ Public Class Form_MyQuery
         Try
             BindingSource1.DataSource = ds.Tables(0)
             ' Mono's grid keeps the previous result's columns when the source's table changes, so
-            ' the grid is bound again.
+            ' they are cleared and the grid is bound again.
+            DataGridView1.Columns.Clear()
             DataGridView1.DataSource = Nothing
             DataGridView1.DataSource = BindingSource1
             DataGridView1.AllowUserToResizeColumns = True

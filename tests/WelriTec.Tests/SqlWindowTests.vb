@@ -69,13 +69,13 @@ Public Class SqlWindowTests
     Public Sub SqlWindowShowsResultGridAndHistory()
         UI.Run(Sub()
                    Dim db As String = OpenNewDb("SqlWindow.db")
-                   Dim q As Form_MyQuery = RunInSqlWindow(db, "SELECT name, TOWIDE(name) AS w FROM t1 ORDER BY id")
-                   Assert.Equal("ａｂｃ", q.DataGridView1.Rows(0).Cells(1).Value)
-                   Assert.Equal("SELECT name, TOWIDE(name) AS w FROM t1 ORDER BY id;", q.ListBox1.Items(1))
+                   Dim q As Form_MyQuery = RunInSqlWindow(db, "SELECT TOWIDE(name) AS w, id FROM t1 ORDER BY id")
+                   Assert.Equal("ａｂｃ", q.DataGridView1.Rows(0).Cells(0).Value)
+                   Assert.Equal("SELECT TOWIDE(name) AS w, id FROM t1 ORDER BY id;", q.ListBox1.Items(1))
                    ' Rerun from the result window with other columns.
                    q.TextBox1.Text = "SELECT id FROM t1"
                    q.ToolStripButton1.PerformClick()
-                   Assert.Equal("id", q.DataGridView1.Columns(0).HeaderText)
+                   Assert.Equal({"id"}, q.DataGridView1.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
                    q.Close()
                End Sub)
     End Sub
