@@ -1083,18 +1083,43 @@ Partial Public Class DataGridViewEx
     End Sub
 
     ''' <summary>
-    ''' Mono's grid bound to a table adds a row to it as soon as the current cell enters the
-    ''' new-row line, and when the cell leaves the line again it leaves blank rows behind or
-    ''' throws; an edit there throws or is written into the row above. So the bound grid adds no
-    ''' row on entering the line and takes no edit there: under Mono rows are added by pasting.
+    ''' Mono's grid bound to a table: entering the new-row line sets the list position past its
+    ''' end, which the list turns into its last row and the grid follows into the row above; its
+    ''' own adding of the row leaves blank rows behind or throws. So under Mono the cell first goes
+    ''' to the row above, the grid adds no row on entering the line, and an edit there adds the row
+    ''' to the table and goes on in it, raising the events in the order of the .NET grid
+    ''' (CellBeginEdit on the line, then RowsAdded for the next line).
     ''' </summary>
+    Private Shared ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+    Private AddingRow As Boolean
+
+    Protected Overrides Function SetCurrentCellAddressCore(columnIndex As Integer, rowIndex As Integer, setAnchorCellAddress As Boolean, validateCurrentCell As Boolean, throughMouseClick As Boolean) As Boolean
+        Dim cm As CurrencyManager = Nothing
+        If OnMono AndAlso Not AddingRow AndAlso Me.DataSource IsNot Nothing AndAlso rowIndex > 0 AndAlso rowIndex = Me.NewRowIndex Then cm = TryCast(Me.BindingContext(Me.DataSource, Me.DataMember), CurrencyManager)
+        If cm IsNot Nothing AndAlso cm.Count = rowIndex AndAlso cm.Position <> rowIndex - 1 Then
+            AddingRow = True
+            MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex - 1, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+            AddingRow = False
+        End If
+        Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+    End Function
+
     Protected Overrides Sub OnUserAddedRow(e As DataGridViewRowEventArgs)
-        If Me.DataSource Is Nothing Then MyBase.OnUserAddedRow(e)
+        If Not OnMono OrElse Me.DataSource Is Nothing Then MyBase.OnUserAddedRow(e)
     End Sub
 
     Protected Overrides Sub OnCellBeginEdit(e As DataGridViewCellCancelEventArgs)
-        e.Cancel = Me.DataSource IsNot Nothing AndAlso e.RowIndex = Me.NewRowIndex
-        If Not e.Cancel Then MyBase.OnCellBeginEdit(e)
+        If AddingRow Then Return
+        MyBase.OnCellBeginEdit(e)
+        Dim dt As DataTable = TryCast(Me.DataSource, DataTable)
+        If e.Cancel OrElse Not OnMono OrElse dt Is Nothing OrElse e.RowIndex <> Me.NewRowIndex Then Return
+        e.Cancel = True
+        AddingRow = True
+        dt.Rows.Add(dt.NewRow())
+        Me.CurrentCell = Me.Rows(e.RowIndex).Cells(e.ColumnIndex)
+        Me.BeginEdit(False)
+        Me.OnRowsAdded(New DataGridViewRowsAddedEventArgs(Me.NewRowIndex, 1))
+        AddingRow = False
     End Sub
 
     ''' <summary>
@@ -1117,12 +1142,12 @@ Partial Public Class DataGridViewEx
 
     ''' <summary>
     ''' The .NET grid asks CellContextMenuStripNeeded for the menu of a right-clicked cell or header
-    ''' and shows it; Mono's grid does neither, so it is done here.
+    ''' and shows it; Mono's grid does neither, so under Mono it is done here.
     ''' </summary>
     Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
         MyBase.OnMouseUp(e)
         Dim h As HitTestInfo = Me.HitTest(e.X, e.Y)
-        If e.Button = MouseButtons.Right AndAlso h.Type <> DataGridViewHitTestType.None Then
+        If OnMono AndAlso e.Button = MouseButtons.Right AndAlso h.Type <> DataGridViewHitTestType.None Then
             Dim a As New DataGridViewCellContextMenuStripNeededEventArgs(h.ColumnIndex, h.RowIndex)
             Me.OnCellContextMenuStripNeeded(a)
             If a.ContextMenuStrip IsNot Nothing Then a.ContextMenuStrip.Show(Me, e.Location)

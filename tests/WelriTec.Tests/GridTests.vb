@@ -70,6 +70,26 @@ Public Class GridTests
                End Sub)
         Assert.Equal("1,apricot,1.5,red;2,banana,,;4,date,2,d", Rows(db, "SELECT * FROM items"))
     End Sub
+    '新規行に入力すると行が足され（主キーは続きの番号）、同じ行の次のセルもその行に入る。保存ボタンで書く
+    <Fact>
+    Public Sub TypingIntoNewRowAddsRowSavedWithSaveButton()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   g.CurrentCell = g.Rows(0).Cells(1)
+                   g.CurrentCell = g.Rows(g.NewRowIndex).Cells(1)
+                   Assert.Equal(4, g.CurrentCellAddress.Y)
+                   g.BeginEdit(False)
+                   g.EditingControl.Text = "fig"
+                   g.EndEdit()
+                   SetCell(g, 4, 2, 2.5)
+                   Assert.Equal(6, g.RowCount)
+                   Answer(Sub() Main.btn_Save.PerformButtonClick(), OK)
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("5,fig,2.5,", Rows(db, "SELECT * FROM items WHERE id > 4"))
+    End Sub
     'Ctrl+C はクリップボードの変化を見る MyClipboardViewer を通ってコピーになり、新規行への貼り付けは行を足す。すべて保存で書く
     <Fact>
     Public Sub CopyAndPasteAppendsRowsSavedWithSaveAll()
