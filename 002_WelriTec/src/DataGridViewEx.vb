@@ -1079,6 +1079,13 @@ Partial Public Class DataGridViewEx
             NullInEdit = False
             Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = DBNull.Value
         End If
+        If AddedForEdit Then
+            ' Nothing typed into the row added for the edit (below): the .NET grid would add no
+            ' row, so nothing is recorded for it.
+            AddedForEdit = False
+            Dim v As Object = Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
+            If v Is Nothing OrElse v Is DBNull.Value OrElse v.ToString = "" Then Return
+        End If
         MyBase.OnCellEndEdit(e)
     End Sub
 
@@ -1092,6 +1099,7 @@ Partial Public Class DataGridViewEx
     ''' </summary>
     Private Shared ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
     Private AddingRow As Boolean
+    Private AddedForEdit As Boolean
 
     Protected Overrides Function SetCurrentCellAddressCore(columnIndex As Integer, rowIndex As Integer, setAnchorCellAddress As Boolean, validateCurrentCell As Boolean, throughMouseClick As Boolean) As Boolean
         Dim cm As CurrencyManager = Nothing
@@ -1120,6 +1128,7 @@ Partial Public Class DataGridViewEx
         Me.BeginEdit(False)
         Me.OnRowsAdded(New DataGridViewRowsAddedEventArgs(Me.NewRowIndex, 1))
         AddingRow = False
+        AddedForEdit = True
     End Sub
 
     ''' <summary>

@@ -70,7 +70,7 @@ Public Class GridTests
                End Sub)
         Assert.Equal("1,apricot,1.5,red;2,banana,,;4,date,2,d", Rows(db, "SELECT * FROM items"))
     End Sub
-    '新規行に入力すると行が足され（主キーは続きの番号）、同じ行の次のセルもその行に入る。保存ボタンで書く
+    '新規行に入力すると行が足され（主キーは続きの番号）、同じ行の次のセルもその行に入る。何も入力しない編集は行を書かない。保存ボタンで書く
     <Fact>
     Public Sub TypingIntoNewRowAddsRowSavedWithSaveButton()
         Dim db As String = MakeDB()
@@ -85,6 +85,9 @@ Public Class GridTests
                    g.EndEdit()
                    SetCell(g, 4, 2, 2.5)
                    Assert.Equal(6, g.RowCount)
+                   g.CurrentCell = g.Rows(g.NewRowIndex).Cells(1)
+                   g.BeginEdit(False)
+                   g.EndEdit()
                    Answer(Sub() Main.btn_Save.PerformButtonClick(), OK)
                    CloseGrid(f)
                End Sub)
