@@ -1095,7 +1095,9 @@ Partial Public Class DataGridViewEx
     ''' own adding of the row leaves blank rows behind or throws. So under Mono the cell first goes
     ''' to the row above, the grid adds no row on entering the line, and an edit there adds the row
     ''' to the table and goes on in it, raising the events in the order of the .NET grid
-    ''' (CellBeginEdit on the line, then RowsAdded for the next line).
+    ''' (CellBeginEdit on the line, then RowsAdded for the next line). Mono also starts an edit for
+    ''' keys such as Ctrl+S; a row added for an edit that ends with nothing typed stays blank in the
+    ''' grid and is not saved.
     ''' </summary>
     Private Shared ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
     Private AddingRow As Boolean
