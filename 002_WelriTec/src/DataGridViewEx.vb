@@ -1099,7 +1099,6 @@ Partial Public Class DataGridViewEx
     ''' keys such as Ctrl+S; a row added for an edit that ends with nothing typed stays blank in the
     ''' grid and is not saved.
     ''' </summary>
-    Private Shared ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
     Private AddingRow As Boolean
     Private AddedForEdit As Boolean
 

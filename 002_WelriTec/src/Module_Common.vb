@@ -81,6 +81,8 @@ Module Module_Common
     Public TextEditorWinState As FormWindowState = FormWindowState.Normal
     Public TextEditorWrap As Boolean = False
     Public TextEditorEncoding As Integer = 65001
+    '''Mono で動いているか（Mono の WinForms の違いを埋める箇所で使う）
+    Public ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
     Public ShowBeforeFilterMsg As Boolean = True
 
     Public ExcelFieldStr As String = "#$"

@@ -774,7 +774,7 @@ Module Module_Main
             End If
         End If
         Try
-            My.Computer.Network.DownloadFile(DownLoadFileName, saveFile, "", "", Type.GetType("Mono.Runtime") Is Nothing, 60000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
+            My.Computer.Network.DownloadFile(DownLoadFileName, saveFile, "", "", Not OnMono, 60000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
 
         Catch ex As Exception
 
