@@ -11,31 +11,11 @@ Public Class CompareAndTestDataTests
         Return f
     End Function
 
-    Private Function Rows(ByVal db As String, ByVal sql As String) As String
-        Dim dt As DataTable = New SQLiteOperation("", False).RunSQL(db, sql, Nothing).Tables(0)
-        Return String.Join(";", dt.Rows.Cast(Of DataRow).Select(Function(r) String.Join(",", r.ItemArray)))
-    End Function
-
     '比較元と比較先：2は変更、3は比較元だけ、4は比較先だけ
     Private Function MakePair() As String()
         Return {MakeDB("a.db", "CREATE TABLE t(id INTEGER PRIMARY KEY, name TEXT, price REAL); INSERT INTO t VALUES(1,'apple',1.5),(2,'banana',2),(3,'cherry',3),(5,'egg',5);"),
                 MakeDB("b.db", "CREATE TABLE t(id INTEGER PRIMARY KEY, name TEXT, price REAL); INSERT INTO t VALUES(1,'apple',1.5),(2,'BANANA',2.5),(4,'date',4),(5,'egg',5);")}
     End Function
-
-    '開いたら（pickが選ぶ）モーダルの画面にactを行う
-    Private Shared Sub OnModal(ByVal pick As Func(Of Form, Boolean), ByVal act As Action(Of Form))
-        Dim tm As New Timer With {.Interval = 100}
-        AddHandler tm.Tick, Sub()
-                                For Each f As Form In Application.OpenForms
-                                    If f.Modal AndAlso f.Visible AndAlso pick(f) Then
-                                        tm.Stop()
-                                        act(f)
-                                        Exit For
-                                    End If
-                                Next
-                            End Sub
-        tm.Start()
-    End Sub
 
     Private Shared Function NewestMatch() As Form_TableMatch
         Return Global.WelriTec.My.MyProject.Forms.Form_Main.MdiChildren.OfType(Of Form_TableMatch).Last

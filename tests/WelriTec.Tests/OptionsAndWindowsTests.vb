@@ -26,21 +26,6 @@ Public Class OptionsAndWindowsTests
         Return dt.Select("Attribute = '" & attr & "'")(0)(1).ToString
     End Function
 
-    '次に開いた（pickが選ぶ）モーダルの画面にactを行う
-    Private Shared Sub OnModal(ByVal pick As Func(Of Form, Boolean), ByVal act As Action(Of Form))
-        Dim tm As New Timer With {.Interval = 100}
-        AddHandler tm.Tick, Sub()
-                                For Each f As Form In Application.OpenForms
-                                    If f.Modal AndAlso f.Visible AndAlso pick(f) Then
-                                        tm.Stop()
-                                        act(f)
-                                        Exit For
-                                    End If
-                                Next
-                            End Sub
-        tm.Start()
-    End Sub
-
     Private Shared Function Descendants(ByVal c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Descendants(x)))
     End Function

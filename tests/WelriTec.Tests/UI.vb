@@ -72,12 +72,17 @@ Public Module UI
 
     ''' <summary>Closes the next message box (or other modal form) that opens, so a test is not held.</summary>
     Public Sub AnswerNextModal(ByVal result As DialogResult)
+        OnModal(Function(f) True, Sub(f) f.DialogResult = result)
+    End Sub
+
+    ''' <summary>Does act on the next modal form that opens and that pick chooses.</summary>
+    Public Sub OnModal(ByVal pick As Func(Of Form, Boolean), ByVal act As Action(Of Form))
         Dim tm As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler tm.Tick, Sub()
                                 For Each f As Form In Application.OpenForms
-                                    If f.Modal Then
+                                    If f.Modal AndAlso f.Visible AndAlso pick(f) Then
                                         tm.Stop()
-                                        f.DialogResult = result
+                                        act(f)
                                         Exit For
                                     End If
                                 Next
