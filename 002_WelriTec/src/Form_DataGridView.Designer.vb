@@ -27,11 +27,19 @@ Partial Class Form_DataGridView
         Dim TabPage2 As New System.Windows.Forms.TabPage
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip
         Me.ToolBtn_ALLSave = New System.Windows.Forms.ToolStripButton
+        Me.ToolStripButton5 = New System.Windows.Forms.ToolStripButton
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator
+        Me.ToolStripButton6 = New System.Windows.Forms.ToolStripButton
+        Me.ToolStripButton7 = New System.Windows.Forms.ToolStripButton
         Me.ToolStripTextBox1 = New System.Windows.Forms.ToolStripTextBox
         Me.ToolStripLabel1 = New System.Windows.Forms.ToolStripLabel
         Me.ToolStripLabel2 = New System.Windows.Forms.ToolStripLabel
+        Me.ToolStripButton8 = New System.Windows.Forms.ToolStripButton
+        Me.ToolStripButton9 = New System.Windows.Forms.ToolStripButton
+        Me.ToolStripButton10 = New System.Windows.Forms.ToolStripButton
         Me.ToolStripSeparator6 = New System.Windows.Forms.ToolStripSeparator
+        Me.ToolStripButton11 = New System.Windows.Forms.ToolStripButton
+        Me.ToolStripButton_Trigger = New System.Windows.Forms.ToolStripButton
         Me.ToolStripButton1 = New System.Windows.Forms.ToolStripButton
         Me.ToolStripButton2 = New System.Windows.Forms.ToolStripButton
         Me.ToolStripButton3 = New System.Windows.Forms.ToolStripButton
@@ -48,10 +56,15 @@ Partial Class Form_DataGridView
         Me.ProgressBar1 = New System.Windows.Forms.ProgressBar
         Me.Splitter1 = New System.Windows.Forms.Splitter
         Me.Panel2 = New System.Windows.Forms.Panel
+        Me.ToolStrip2 = New System.Windows.Forms.ToolStrip
+        Me.ToolStripButton19 = New System.Windows.Forms.ToolStripButton
         Me.TabControl2 = New System.Windows.Forms.TabControl
         Me.TextBox2 = New System.Windows.Forms.TextBox
         Me.TextBox3 = New System.Windows.Forms.TextBox
         Me.ListBox2 = New System.Windows.Forms.ListBox
+        Me.ToolStrip3 = New System.Windows.Forms.ToolStrip
+        Me.ToolStripButton16 = New System.Windows.Forms.ToolStripButton
+        Me.ToolStripButton15 = New System.Windows.Forms.ToolStripButton
         Me.Splitter2 = New System.Windows.Forms.Splitter
         Me.ListBox1 = New System.Windows.Forms.ListBox
         Me.StatusStrip1 = New System.Windows.Forms.StatusStrip
@@ -66,6 +79,10 @@ Partial Class Form_DataGridView
         Me.ToolStripMenuItem6 = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem7 = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem4 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripSeparator7 = New System.Windows.Forms.ToolStripSeparator
+        Me.ToolStripMenuItem31 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripMenuItem32 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripMenuItem33 = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator
         Me.Menu_FilterON = New System.Windows.Forms.ToolStripMenuItem
         Me.Menu_NonSelectFilter = New System.Windows.Forms.ToolStripMenuItem
@@ -90,8 +107,14 @@ Partial Class Form_DataGridView
         Me.ToolStripSeparator8 = New System.Windows.Forms.ToolStripSeparator
         Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem
         Me.ContextMenuStrip2 = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.ToolStripMenuItem20 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripMenuItem21 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripSeparator9 = New System.Windows.Forms.ToolStripSeparator
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripMenuItem22 = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem24 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripSeparator11 = New System.Windows.Forms.ToolStripSeparator
+        Me.ToolStripMenuItem23 = New System.Windows.Forms.ToolStripMenuItem
         Me.ContextMenuStrip3 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.ContextMenu_DeleteRow = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem8 = New System.Windows.Forms.ToolStripMenuItem
@@ -103,17 +126,24 @@ Partial Class Form_DataGridView
         Me.ContextMenuStrip5 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.ToolStripMenuItem15 = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem16 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripMenuItem17 = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator16 = New System.Windows.Forms.ToolStripSeparator
         Me.ToolStripMenuItem18 = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem19 = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem5 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripMenuItem25 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripSeparator12 = New System.Windows.Forms.ToolStripSeparator
+        Me.ToolStripMenuItem28 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ToolStripMenuItem29 = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.ToolStrip1.SuspendLayout()
         Me.Panel3.SuspendLayout()
         Me.Panel1.SuspendLayout()
         Me.Panel2.SuspendLayout()
+        Me.ToolStrip2.SuspendLayout()
         Me.TabControl2.SuspendLayout()
+        Me.ToolStrip3.SuspendLayout()
         Me.StatusStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -126,7 +156,7 @@ Partial Class Form_DataGridView
         'ToolStrip1
         '
         Me.ToolStrip1.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolBtn_ALLSave, Me.ToolStripSeparator1, Me.ToolStripTextBox1, Me.ToolStripLabel1, Me.ToolStripLabel2, Me.ToolStripSeparator6, Me.ToolStripButton1, Me.ToolStripButton2, Me.ToolStripButton3, Me.ToolStripButton4, Me.ToolStripSeparator2, Me.ToolStripButton12, Me.ToolStripButton13})
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolBtn_ALLSave, Me.ToolStripButton5, Me.ToolStripSeparator1, Me.ToolStripButton6, Me.ToolStripButton7, Me.ToolStripTextBox1, Me.ToolStripLabel1, Me.ToolStripLabel2, Me.ToolStripButton8, Me.ToolStripButton9, Me.ToolStripButton10, Me.ToolStripSeparator6, Me.ToolStripButton11, Me.ToolStripButton_Trigger, Me.ToolStripButton1, Me.ToolStripButton2, Me.ToolStripButton3, Me.ToolStripButton4, Me.ToolStripSeparator2, Me.ToolStripButton12, Me.ToolStripButton13})
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.TabIndex = 0
         '
@@ -136,6 +166,24 @@ Partial Class Form_DataGridView
         Me.ToolBtn_ALLSave.Name = "ToolBtn_ALLSave"
         Me.ToolBtn_ALLSave.Text = "保存"
         Me.ToolBtn_ALLSave.ToolTipText = "変更を保存 (Ctrl+S)"
+        '
+        'ToolStripButton5
+        '
+        Me.ToolStripButton5.Name = "ToolStripButton5"
+        Me.ToolStripButton5.Text = "再読込"
+        Me.ToolStripButton5.ToolTipText = "テーブルを再読み込み"
+        '
+        'ToolStripButton6
+        '
+        Me.ToolStripButton6.Name = "ToolStripButton6"
+        Me.ToolStripButton6.Text = "|<"
+        Me.ToolStripButton6.ToolTipText = "最初の行へ"
+        '
+        'ToolStripButton7
+        '
+        Me.ToolStripButton7.Name = "ToolStripButton7"
+        Me.ToolStripButton7.Text = "<"
+        Me.ToolStripButton7.ToolTipText = "前の行へ"
         '
         'ToolStripTextBox1 (現在の行番号)
         '
@@ -152,6 +200,36 @@ Partial Class Form_DataGridView
         '
         Me.ToolStripLabel2.Name = "ToolStripLabel2"
         Me.ToolStripLabel2.Text = "0"
+        '
+        'ToolStripButton8
+        '
+        Me.ToolStripButton8.Name = "ToolStripButton8"
+        Me.ToolStripButton8.Text = ">"
+        Me.ToolStripButton8.ToolTipText = "次の行へ"
+        '
+        'ToolStripButton9
+        '
+        Me.ToolStripButton9.Name = "ToolStripButton9"
+        Me.ToolStripButton9.Text = ">|"
+        Me.ToolStripButton9.ToolTipText = "最後の行へ"
+        '
+        'ToolStripButton10
+        '
+        Me.ToolStripButton10.Name = "ToolStripButton10"
+        Me.ToolStripButton10.Text = "新規行"
+        Me.ToolStripButton10.ToolTipText = "新規行へ"
+        '
+        'ToolStripButton11
+        '
+        Me.ToolStripButton11.Name = "ToolStripButton11"
+        Me.ToolStripButton11.Text = "SQL"
+        Me.ToolStripButton11.ToolTipText = "SQL入力欄の表示"
+        '
+        'ToolStripButton_Trigger
+        '
+        Me.ToolStripButton_Trigger.Name = "ToolStripButton_Trigger"
+        Me.ToolStripButton_Trigger.Text = "トリガー"
+        Me.ToolStripButton_Trigger.ToolTipText = "トリガーの一覧"
         '
         'ToolStripButton1
         '
@@ -263,11 +341,26 @@ Partial Class Form_DataGridView
         Me.Panel2.Controls.Add(Me.TabControl2)
         Me.Panel2.Controls.Add(Me.Splitter2)
         Me.Panel2.Controls.Add(Me.ListBox1)
+        Me.Panel2.Controls.Add(Me.ToolStrip2)
         Me.Panel2.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.Panel2.Name = "Panel2"
         Me.Panel2.Size = New System.Drawing.Size(640, 150)
         Me.Panel2.TabIndex = 3
         Me.Panel2.Visible = False
+        '
+        'ToolStrip2 (SQL入力部)
+        '
+        Me.ToolStrip2.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.ToolStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton19})
+        Me.ToolStrip2.Name = "ToolStrip2"
+        Me.ToolStrip2.TabIndex = 2
+        '
+        'ToolStripButton19
+        '
+        Me.ToolStripButton19.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.ToolStripButton19.Name = "ToolStripButton19"
+        Me.ToolStripButton19.Text = "×"
+        Me.ToolStripButton19.ToolTipText = "SQL入力欄を閉じる"
         '
         'TabControl2
         '
@@ -295,6 +388,7 @@ Partial Class Form_DataGridView
         '
         TabPage2.Controls.Add(Me.TextBox3)
         TabPage2.Controls.Add(Me.ListBox2)
+        TabPage2.Controls.Add(Me.ToolStrip3)
         TabPage2.Text = "トリガー"
         '
         'TextBox3 (トリガーの定義)
@@ -313,6 +407,25 @@ Partial Class Form_DataGridView
         Me.ListBox2.SelectionMode = System.Windows.Forms.SelectionMode.MultiExtended
         Me.ListBox2.Size = New System.Drawing.Size(150, 100)
         Me.ListBox2.TabIndex = 0
+        '
+        'ToolStrip3 (トリガー)
+        '
+        Me.ToolStrip3.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.ToolStrip3.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton16, Me.ToolStripButton15})
+        Me.ToolStrip3.Name = "ToolStrip3"
+        Me.ToolStrip3.TabIndex = 2
+        '
+        'ToolStripButton16
+        '
+        Me.ToolStripButton16.Name = "ToolStripButton16"
+        Me.ToolStripButton16.Text = "新規作成"
+        Me.ToolStripButton16.ToolTipText = "トリガーを作成"
+        '
+        'ToolStripButton15
+        '
+        Me.ToolStripButton15.Name = "ToolStripButton15"
+        Me.ToolStripButton15.Text = "削除"
+        Me.ToolStripButton15.ToolTipText = "選択中のトリガーを削除"
         '
         'Splitter2
         '
@@ -375,7 +488,7 @@ Partial Class Form_DataGridView
         '
         'ContextMenuStrip1 (セル)
         '
-        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem2, Me.ToolStripMenuItem6, Me.ToolStripMenuItem7, Me.ToolStripMenuItem4, Me.ToolStripSeparator3, Me.Menu_FilterON, Me.Menu_NonSelectFilter, Me.ToolStripMenuItem14, Me.Menu_FilterUnDo, Me.Menu_FilterOFF, Me.Menu_FilterEdit, Me.Menu_SQLFilter, Me.ToolStripSeparator4, Me.ToolStripMenuItem12, Me.ToolStripMenuItem13, Me.ToolStripSeparator5, Me.ContextMenu_BLOBIN, Me.ContextMenu_BLOBOUT, Me.ToolStripSeparator8, Me.ToolStripMenuItem3})
+        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem2, Me.ToolStripMenuItem6, Me.ToolStripMenuItem7, Me.ToolStripMenuItem4, Me.ToolStripSeparator7, Me.ToolStripMenuItem31, Me.ToolStripMenuItem32, Me.ToolStripMenuItem33, Me.ToolStripSeparator3, Me.Menu_FilterON, Me.Menu_NonSelectFilter, Me.ToolStripMenuItem14, Me.Menu_FilterUnDo, Me.Menu_FilterOFF, Me.Menu_FilterEdit, Me.Menu_SQLFilter, Me.ToolStripSeparator4, Me.ToolStripMenuItem12, Me.ToolStripMenuItem13, Me.ToolStripSeparator5, Me.ContextMenu_BLOBIN, Me.ContextMenu_BLOBOUT, Me.ToolStripSeparator8, Me.ToolStripMenuItem3})
         Me.ContextMenuStrip1.Name = "ContextMenuStrip1"
         Me.ToolStripMenuItem2.Name = "ToolStripMenuItem2"
         Me.ToolStripMenuItem2.Text = "切り取り"
@@ -385,6 +498,13 @@ Partial Class Form_DataGridView
         Me.ToolStripMenuItem7.Text = "貼り付け"
         Me.ToolStripMenuItem4.Name = "ToolStripMenuItem4"
         Me.ToolStripMenuItem4.Text = "削除"
+        Me.ToolStripSeparator7.Name = "ToolStripSeparator7"
+        Me.ToolStripMenuItem31.Name = "ToolStripMenuItem31"
+        Me.ToolStripMenuItem31.Text = "今日の日付を入力"
+        Me.ToolStripMenuItem32.Name = "ToolStripMenuItem32"
+        Me.ToolStripMenuItem32.Text = "現在の日時を入力"
+        Me.ToolStripMenuItem33.Name = "ToolStripMenuItem33"
+        Me.ToolStripMenuItem33.Text = "現在の時刻を入力"
         Me.ToolStripSeparator3.Name = "ToolStripSeparator3"
         Me.Menu_FilterON.Name = "Menu_FilterON"
         Me.Menu_FilterON.Tag = "5"
@@ -442,12 +562,22 @@ Partial Class Form_DataGridView
         '
         'ContextMenuStrip2 (タブ)
         '
-        Me.ContextMenuStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem1, Me.ToolStripMenuItem24})
+        Me.ContextMenuStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem20, Me.ToolStripMenuItem21, Me.ToolStripSeparator9, Me.ToolStripMenuItem1, Me.ToolStripMenuItem22, Me.ToolStripMenuItem24, Me.ToolStripSeparator11, Me.ToolStripMenuItem23})
         Me.ContextMenuStrip2.Name = "ContextMenuStrip2"
+        Me.ToolStripMenuItem20.Name = "ToolStripMenuItem20"
+        Me.ToolStripMenuItem20.Text = "このタブを閉じる"
+        Me.ToolStripMenuItem21.Name = "ToolStripMenuItem21"
+        Me.ToolStripMenuItem21.Text = "このタブ以外を閉じる"
+        Me.ToolStripSeparator9.Name = "ToolStripSeparator9"
         Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
         Me.ToolStripMenuItem1.Text = "フィルタを解除"
+        Me.ToolStripMenuItem22.Name = "ToolStripMenuItem22"
+        Me.ToolStripMenuItem22.Text = "CSVファイルに書き出す..."
         Me.ToolStripMenuItem24.Name = "ToolStripMenuItem24"
         Me.ToolStripMenuItem24.Text = "XMLファイルに書き出す..."
+        Me.ToolStripSeparator11.Name = "ToolStripSeparator11"
+        Me.ToolStripMenuItem23.Name = "ToolStripMenuItem23"
+        Me.ToolStripMenuItem23.Text = "保存"
         '
         'ContextMenuStrip3 (行)
         '
@@ -472,12 +602,14 @@ Partial Class Form_DataGridView
         '
         'ContextMenuStrip5 (列見出し)
         '
-        Me.ContextMenuStrip5.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem15, Me.ToolStripMenuItem16, Me.ToolStripSeparator16, Me.ToolStripMenuItem18, Me.ToolStripMenuItem19, Me.ToolStripMenuItem5})
+        Me.ContextMenuStrip5.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem15, Me.ToolStripMenuItem16, Me.ToolStripMenuItem17, Me.ToolStripSeparator16, Me.ToolStripMenuItem18, Me.ToolStripMenuItem19, Me.ToolStripMenuItem5, Me.ToolStripMenuItem25, Me.ToolStripSeparator12, Me.ToolStripMenuItem28, Me.ToolStripMenuItem29})
         Me.ContextMenuStrip5.Name = "ContextMenuStrip5"
         Me.ToolStripMenuItem15.Name = "ToolStripMenuItem15"
         Me.ToolStripMenuItem15.Text = "このフィールドで固定する"
         Me.ToolStripMenuItem16.Name = "ToolStripMenuItem16"
         Me.ToolStripMenuItem16.Text = "このフィールドを非表示"
+        Me.ToolStripMenuItem17.Name = "ToolStripMenuItem17"
+        Me.ToolStripMenuItem17.Text = "すべてのフィールドを表示"
         Me.ToolStripSeparator16.Name = "ToolStripSeparator16"
         Me.ToolStripMenuItem18.Name = "ToolStripMenuItem18"
         Me.ToolStripMenuItem18.Text = "並べ替え"
@@ -485,6 +617,13 @@ Partial Class Form_DataGridView
         Me.ToolStripMenuItem19.Text = "降順で並べ替え"
         Me.ToolStripMenuItem5.Name = "ToolStripMenuItem5"
         Me.ToolStripMenuItem5.Text = "列幅を内容に合わせる"
+        Me.ToolStripMenuItem25.Name = "ToolStripMenuItem25"
+        Me.ToolStripMenuItem25.Text = "列幅の設定..."
+        Me.ToolStripSeparator12.Name = "ToolStripSeparator12"
+        Me.ToolStripMenuItem28.Name = "ToolStripMenuItem28"
+        Me.ToolStripMenuItem28.Text = "フィールド名をコピー"
+        Me.ToolStripMenuItem29.Name = "ToolStripMenuItem29"
+        Me.ToolStripMenuItem29.Text = "このフィールドのフィルタを解除"
         '
         'Form_DataGridView
         '
@@ -506,7 +645,12 @@ Partial Class Form_DataGridView
         Me.Panel3.PerformLayout()
         Me.Panel1.ResumeLayout(False)
         Me.Panel2.ResumeLayout(False)
+        Me.Panel2.PerformLayout()
+        Me.ToolStrip2.ResumeLayout(False)
+        Me.ToolStrip2.PerformLayout()
         Me.TabControl2.ResumeLayout(False)
+        Me.ToolStrip3.ResumeLayout(False)
+        Me.ToolStrip3.PerformLayout()
         Me.StatusStrip1.ResumeLayout(False)
         Me.StatusStrip1.PerformLayout()
         Me.ResumeLayout(False)
@@ -529,6 +673,28 @@ Partial Class Form_DataGridView
         AddHandler Me.ToolStripMenuItem18.Click, AddressOf Me.ToolStripMenuItem18_Click
         AddHandler Me.ToolStripMenuItem19.Click, AddressOf Me.ToolStripMenuItem19_Click
         AddHandler Me.ListBox2.SelectedIndexChanged, AddressOf Me.ListBox2_SelectedIndexChanged
+        AddHandler Me.ToolStripButton5.Click, AddressOf Me.ToolStripButton5_Click
+        AddHandler Me.ToolStripButton6.Click, AddressOf Me.ToolStripButton6_Click
+        AddHandler Me.ToolStripButton7.Click, AddressOf Me.ToolStripButton7_Click
+        AddHandler Me.ToolStripButton8.Click, AddressOf Me.ToolStripButton8_Click
+        AddHandler Me.ToolStripButton9.Click, AddressOf Me.ToolStripButton9_Click
+        AddHandler Me.ToolStripButton10.Click, AddressOf Me.ToolStripButton10_Click
+        AddHandler Me.ToolStripButton11.Click, AddressOf Me.ToolStripButton11_Click
+        AddHandler Me.ToolStripButton19.Click, AddressOf Me.ToolStripButton19_Click
+        AddHandler Me.ToolStripButton_Trigger.Click, AddressOf Me.ToolStripButton_Trigger_Click_1
+        AddHandler Me.ToolStripButton16.Click, AddressOf Me.ToolStripButton16_Click
+        AddHandler Me.ToolStripButton15.Click, AddressOf Me.ToolStripButton15_Click
+        AddHandler Me.ToolStripMenuItem17.Click, AddressOf Me.ToolStripMenuItem17_Click
+        AddHandler Me.ToolStripMenuItem25.Click, AddressOf Me.ToolStripMenuItem25_Click
+        AddHandler Me.ToolStripMenuItem28.Click, AddressOf Me.ToolStripMenuItem28_Click
+        AddHandler Me.ToolStripMenuItem29.Click, AddressOf Me.ToolStripMenuItem29_Click
+        AddHandler Me.ToolStripMenuItem20.Click, AddressOf Me.ToolStripMenuItem20_Click
+        AddHandler Me.ToolStripMenuItem21.Click, AddressOf Me.ToolStripMenuItem21_Click
+        AddHandler Me.ToolStripMenuItem22.Click, AddressOf Me.ToolStripMenuItem22_Click
+        AddHandler Me.ToolStripMenuItem23.Click, AddressOf Me.ToolStripMenuItem23_Click
+        AddHandler Me.ToolStripMenuItem31.Click, AddressOf Me.ToolStripMenuItem31_Click
+        AddHandler Me.ToolStripMenuItem32.Click, AddressOf Me.ToolStripMenuItem32_Click
+        AddHandler Me.ToolStripMenuItem33.Click, AddressOf Me.ToolStripMenuItem33_Click
 
     End Sub
 
@@ -588,4 +754,32 @@ Partial Class Form_DataGridView
     Friend WithEvents Menu_Filter5 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Menu_Filter6 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Menu_Filter7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripButton5 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton6 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton7 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton8 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton9 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton10 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton11 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton_Trigger As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton19 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton16 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton15 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStrip3 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripMenuItem17 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem20 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem21 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem22 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem23 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem25 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem28 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem29 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem31 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem32 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem33 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
 End Class
