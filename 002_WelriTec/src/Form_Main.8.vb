@@ -564,7 +564,7 @@ Partial Public Class Form_Main
 
 #Region "データセーブ"
 
-    Private Sub ToolStripMenuItem19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem19.Click
+    Private Sub ToolStripMenuItem19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem19.Click, Menu_ALLSave.Click
 
         Dim bUpdate As Boolean = False
 
