@@ -1151,6 +1151,22 @@ Partial Public Class DataGridViewEx
     End Sub
 
     ''' <summary>
+    ''' The .NET grid leaves the current cell and the selection as they are on a right click in a
+    ''' cell (the form selects the cell itself when fewer than two are selected); Mono's grid takes
+    ''' the right button as the left, so the cell menu would act on the clicked cell alone. Under
+    ''' Mono a right click in a cell raises CellMouseDown only.
+    ''' </summary>
+    Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+        Dim h As HitTestInfo = Me.HitTest(e.X, e.Y)
+        If OnMono AndAlso e.Button = MouseButtons.Right AndAlso h.Type = DataGridViewHitTestType.Cell Then
+            Dim r As Rectangle = Me.GetCellDisplayRectangle(h.ColumnIndex, h.RowIndex, False)
+            Me.OnCellMouseDown(New DataGridViewCellMouseEventArgs(h.ColumnIndex, h.RowIndex, e.X - r.X, e.Y - r.Y, e))
+        Else
+            MyBase.OnMouseDown(e)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' The .NET grid asks CellContextMenuStripNeeded for the menu of a right-clicked cell or header
     ''' and shows it; Mono's grid does neither, so under Mono it is done here.
     ''' </summary>
