@@ -334,6 +334,67 @@ Public Class GridTests
                End Sub)
         Assert.Equal("3,cherry,3;4,date,2", Rows(db, "SELECT * FROM [itemsのビュー]"))
     End Sub
+    'グリッドのボタンとメニュー：SQL入力欄の表示と×、行の移動、列の非表示と全表示・列幅、トリガーの一覧・作成・削除、
+    '二つ選んだセル（右クリックで選択は残る）への今日の日付、ファイル→すべて保存
+    <Fact>
+    Public Sub GridButtonsMenusTriggersDateAndSaveAll()
+        Dim db As String = MakeDB()
+        Call New SQLiteOperation("", False).RunQuery(db, "CREATE TRIGGER t1 AFTER DELETE ON items BEGIN SELECT 1; END;", True)
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   Dim mouse As Action(Of String, Integer, Integer) = Sub(m, c, r)
+                                                                          Dim at As Drawing.Rectangle = g.GetCellDisplayRectangle(c, r, False)
+                                                                          GetType(Control).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New MouseEventArgs(MouseButtons.Right, 1, at.X + 5, at.Y + 5, 0)})
+                                                                      End Sub
+                   f.ToolStripButton11.PerformClick()
+                   Assert.True(f.Panel2.Visible)
+                   f.ToolStripButton19.PerformClick()
+                   Assert.False(f.Panel2.Visible)
+                   Dim rowAfter As Func(Of ToolStripButton, Integer) = Function(b)
+                                                                           b.PerformClick()
+                                                                           Return g.CurrentCell.RowIndex
+                                                                       End Function
+                   Assert.Equal({4, 0, 1, 0}, {rowAfter(f.ToolStripButton9), rowAfter(f.ToolStripButton6), rowAfter(f.ToolStripButton8), rowAfter(f.ToolStripButton7)})
+                   mouse("OnMouseUp", 3, -1)
+                   f.ToolStripMenuItem16.PerformClick()
+                   f.ToolStripMenuItem17.PerformClick()
+                   Answer(Sub() f.ToolStripMenuItem25.PerformClick(), Sub(d)
+                                                                         CType(d, Dialog_ColumnProperty).NumericUpDown1.Value = 150
+                                                                         CType(d, Dialog_ColumnProperty).OK_Button.PerformClick()
+                                                                     End Sub)
+                   f.ContextMenuStrip5.Close()
+                   Assert.True(g.Columns(3).Visible)
+                   Assert.Equal(150, g.Columns(3).Width)
+                   f.ToolStripButton_Trigger.PerformClick()
+                   Assert.True(f.Panel2.Visible AndAlso f.TabControl2.SelectedIndex = 1)
+                   Assert.Equal({"t1"}, f.ListBox2.Items.Cast(Of String))
+                   Answer(Sub() f.ToolStripButton16.PerformClick(), Sub(d)
+                                                                       Dim m As Dialog_MakeTrigger = d
+                                                                       m.TextBox2.Text = "t2"
+                                                                       m.TextBox1.Text = "SELECT 2"
+                                                                       m.OK_Button.PerformClick()
+                                                                   End Sub)
+                   Assert.Equal("t1;t2", Rows(db, "SELECT name FROM sqlite_master WHERE type = 'trigger' ORDER BY name"))
+                   f.ListBox2.SelectedIndex = 0
+                   Answer(Sub() f.ToolStripButton15.PerformClick(), OK, OK)
+                   Assert.Equal("t2", Rows(db, "SELECT name FROM sqlite_master WHERE type = 'trigger'"))
+                   g.ClearSelection()
+                   g.Rows(0).Cells(3).Selected = True
+                   g.Rows(1).Cells(3).Selected = True
+                   mouse("OnMouseDown", 3, 1)
+                   mouse("OnMouseUp", 3, 1)
+                   Assert.True(f.ContextMenuStrip1.Visible)
+                   f.ToolStripMenuItem31.PerformClick()
+                   f.ContextMenuStrip1.Close()
+                   Main.Menu_File.ShowDropDown()
+                   Answer(Sub() Main.Menu_ALLSave.PerformClick(), OK)
+                   Main.Menu_File.HideDropDown()
+                   CloseGrid(f)
+               End Sub)
+        Dim today As String = Format(Now, "yyyy-MM-dd")
+        Assert.Equal(today & ";" & today & ";c", Rows(db, "SELECT note FROM items WHERE id < 4"))
+    End Sub
     '検索と置換（Ctrl+F の検索ボタン）：開くと今のセルの値を持つ。次を検索、すべて置換は Pause で止まる
     <Fact>
     Public Sub SearchAndReplaceAllStoppedByPause()
