@@ -858,6 +858,7 @@ Public Class Form_FieldEdit
         Dim cname As String
 
         'クリックされたセルをvalueから選択
+        If DataGridView1.SelectedCells.Count = 0 Then Exit Sub
         r = DataGridView1.SelectedCells(0).RowIndex 'インデックスをrに入れる
         cname = DataGridView1.Rows(r).Cells(0).Value
 

@@ -235,6 +235,15 @@ Public Class Form_Fields
         End If
     End Sub
 
+    'Monoの表はユーザーが入力した行にRowsAddedを起こさず（UserAddedRowは何度も起こす）、CellEndEditの時にはその行をまだ数えていないゆえ、
+    'まだ数えていない行のときだけRowsAddedと同じことをし、フィールド名を読み直す
+    Private Sub DataGridView1_UserAddedRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs) Handles DataGridView1.UserAddedRow
+        If ForignKeys IsNot Nothing AndAlso ForignKeys.Count < DataGridView1.NewRowIndex Then
+            DataGridView1_RowsAdded(sender, New DataGridViewRowsAddedEventArgs(DataGridView1.NewRowIndex, 1))
+            SetFieldNames()
+        End If
+    End Sub
+
     Private Sub DataGridView1_RowsRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs) Handles DataGridView1.RowsRemoved
         If (DataGridView1.AllowUserToAddRows() And DataGridView1.Rows.Count > 1) _
                 OrElse (Not DataGridView1.AllowUserToAddRows And DataGridView1.Rows.Count >= 1) Then
@@ -398,6 +407,7 @@ Public Class Form_Fields
     End Sub
 
     Private Sub DataGridView1_SelectionChanged(sender As Object, e As System.EventArgs) Handles DataGridView1.SelectionChanged
+        If DataGridView1.SelectedCells.Count = 0 Then Exit Sub
         Dim row As Integer = DataGridView1.SelectedCells(0).RowIndex
         If DataGridView1.Rows(row).Cells(0).Value IsNot DBNull.Value AndAlso DataGridView1.Rows(row).Cells(0).Value <> "" Then
             Button3.Enabled = True

@@ -32,16 +32,32 @@ Public Class OpenDatabaseTests
                End Sub
     End Function
 
-    'Form_Fieldsに行（名前、型、文字数、重複、NULL、初期値、主キー、インデックス、コメント）を入れてOK
+    'Form_Fieldsに行（名前、型、文字数、重複、NULL、初期値、主キー、インデックス、コメント）を入れてOK。
+    '名前はユーザーのように新しい行に入力する（Monoの表はそこでRowsAddedを起こさない）
     Private Shared Function FieldRows(ByVal ParamArray rows As Object()()) As Action(Of Form)
         Return Sub(f)
-                   Dim ff As Form_Fields = f
+                   Dim ff As Form_Fields = f, g As DataGridView = ff.DataGridView1
                    For Each r As Object() In rows
-                       ff.DataGridView1.Rows.Add(r)
+                       g.CurrentCell = g.Rows(g.NewRowIndex).Cells(0)
+                       g.BeginEdit(True)
+                       g.EditingControl.Text = r(0)
+                       g.NotifyCurrentCellDirty(True)
+                       g.EndEdit()
+                       For i As Integer = 1 To 8
+                           g.Rows(g.NewRowIndex - 1).Cells(i).Value = r(i)
+                       Next
                    Next
+                   Unselect(g)
                    ff.Button1.PerformClick()
                End Sub
     End Function
+
+    '表の選択をすべて外す（Monoではクリックで選択のないままSelectionChangedが起きる）
+    Private Shared Sub Unselect(ByVal g As DataGridView)
+        g.ClearSelection()
+        g.Rows(0).Selected = True
+        g.Rows(0).Selected = False
+    End Sub
 
     'Form_Tablesでそのファイルのタブを選ぶ（閉じる）
     Private Shared Sub SelectDB(ByVal file As String)
@@ -229,6 +245,7 @@ Public Class OpenDatabaseTests
                    Answer(Sub() Tables.ToolMenu_FieldEdit.PerformClick(),
                           Sub(f)
                               Dim fe As Form_FieldEdit = f
+                              Unselect(fe.DataGridView1)
                               fe.DataGridView1.CurrentCell = fe.DataGridView1.Rows(1).Cells(0)
                               fe.Button6.PerformClick()
                               fe.Button1.PerformClick()
