@@ -69,7 +69,7 @@ Public Class Form1
             End If
 
             Dim IntNewVer As Integer = ChangeVer2Int(StrNewVer)
-            Dim paseVer As String = GetVersion(Application.StartupPath & "\WelriTec.exe")
+            Dim paseVer As Integer = GetVersion(Application.StartupPath & "\WelriTec.exe")
             If IntNewVer > paseVer Then
                 Dim CsvFileName As String = Application.StartupPath & "\welritecautomaticupdate.xml"
                 NotifyIcon1.Text = "更新ファイルをダウンロードしています..."

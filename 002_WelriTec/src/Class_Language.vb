@@ -23,11 +23,7 @@ Public Class Class_Language
         End Set
     End Property
 
-    ''' <summary>
-    ''' Has no %1 and begins with the particle は, so it only reads correctly when placed directly
-    ''' after a name.
-    ''' </summary>
-    Private _Openning As String = "はすでに開いています。"
+    Private _Openning As String = "%1はすでに開いています。"
     Public Property Openning() As String
         Get
             Return _Openning

@@ -32,6 +32,10 @@ Public Class Dialog_ImportMDF
     End Sub
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        If ListBox1.SelectedItems.Count = 0 Then
+            MsgBox("テーブルを選択してください。", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub

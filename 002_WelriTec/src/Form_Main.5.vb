@@ -154,11 +154,9 @@ Partial Public Class Form_Main
                             .Label1.Text = CStr(ProgressCount) & "/" & CStr(dt.Rows.Count)
                         End With
                         Application.DoEvents()
-                        Dim InsertStr As String = "<tr>" & vbCrLf &
-                                        "<td>" & row.Item(0) & "</td>"
+                        Dim InsertStr As String = "<tr>"
 
-                        ' Starts at 1 because column 0 was already written on the line above.
-                        For i As Integer = 1 To dt.Columns.Count - 1
+                        For i As Integer = 0 To dt.Columns.Count - 1
                             If Not IsDBNull(row.Item(i)) Then
                                 InsertStr &= vbCrLf &
                                                 "<td>" & TextToHtml.GetHTML((row.Item(i))) & "</td>"

@@ -64,7 +64,7 @@ Public Class PupAutomaticUpdateTests
         Return String.Concat(System.Security.Cryptography.MD5.Create().ComputeHash(System.Text.Encoding.UTF8.GetBytes(text)).Select(Function(b) b.ToString("x2")))
     End Function
 
-    'サイトのfolderに、版1.2.4.0のwelritec2.txtと、新しいa.txtとlib\b.txt・古いc.txtを載せた更新リストを置く
+    'サイトのfolderに、版1.2.4.0のwelritec2.txtと、新しいa.txtとlib\b.txt（版10.0.0.0：桁の多い版も数で比べる）・古いc.txtを載せた更新リストを置く
     Private Sub MakeSite(ByVal folder As String)
         Dim dir As String = SiteDir & "/" & folder & "/WelriTec/"
         Directory.CreateDirectory(dir & "lib")
@@ -74,7 +74,7 @@ Public Class PupAutomaticUpdateTests
         For Each c As String In {"Version", "FileName", "md5"}
             dt.Columns.Add(c)
         Next
-        For Each f As String() In {({"1020400", "a.txt", "new a"}), ({"1020400", "lib\b.txt", "new b"}), ({"1020300", "c.txt", "old c"})}
+        For Each f As String() In {({"1020400", "a.txt", "new a"}), ({"10000000", "lib\b.txt", "new b"}), ({"1020300", "c.txt", "old c"})}
             File.WriteAllText(dir & f(1).Replace("\", "/"), f(2))
             dt.Rows.Add(f(0), f(1), Md5Of(f(2)))
         Next
