@@ -32,6 +32,8 @@ Partial Public Class Form_Main
 #Region "フォームイベント"
 
     Private Sub Form_Main_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        ' Mono raises Shown also for a window that Load has closed (a one-shot start); Windows does not.
+        If Me.IsDisposed Then Exit Sub
         Me.Refresh()
 
         MenuStrip1.BackColor = SystemColors.Control

@@ -18,6 +18,22 @@ Public Class CommandLineTests
         Return New SQLiteOperation("", False).OpenTable(db, "t", "0", False, where).Tables(0).Rows.Count
     End Function
 
+    '最初の起動（system.dbが無く、スタート画面あり）で一度だけの処理（空のスクリプト）をして窓を閉じると、プロセスも終わる
+    <Fact>
+    Public Sub OneShotFirstStartEndsProcess()
+        Dim sql As String = Path.Combine(Folder, "e.sql")
+        File.WriteAllText(sql, "")
+        Dim exe As String = New Uri(GetType(Form_Main).Assembly.CodeBase).LocalPath
+        File.Delete(Path.Combine(Path.GetDirectoryName(exe), "system", "system.db"))
+        Dim psi As New ProcessStartInfo("mono", """" & exe & """ """ & sql & """ """ & MakeDB("e.db") & """") With {.UseShellExecute = False}
+        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        Using p As Process = Process.Start(psi)
+            Dim ended As Boolean = p.WaitForExit(30000)
+            If Not ended Then p.Kill()
+            Assert.True(ended)
+        End Using
+    End Sub
+
     '2回目の起動：最初のプログラムへ引数が届いた時と同じく、StartupNextInstanceを起こす
     Private Shared Sub StartNextInstance(ByVal ParamArray args() As String)
         Dim e As New StartupNextInstanceEventArgs(New ObjectModel.ReadOnlyCollection(Of String)(args), False)
