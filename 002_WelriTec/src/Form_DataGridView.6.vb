@@ -654,6 +654,12 @@ Partial Public Class Form_DataGridView
     End Sub
 
     Private Sub Form_DataGridView_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        ' Mono raises Shown inside Show(), before the caller's ADD has set dgv; as on Windows, it
+        ' is handled once the caller is done, and not for a window closed by then.
+        If OnMono AndAlso sender IsNot Nothing Then
+            BeginInvoke(New MethodInvoker(Sub() If Not IsDisposed Then Form_DataGridView_Shown(Nothing, e)))
+            Exit Sub
+        End If
 
         If dgv IsNot Nothing Then
             tbBtn = New TabPage

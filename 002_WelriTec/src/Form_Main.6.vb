@@ -333,6 +333,9 @@ Partial Public Class Form_Main
         Me.Panel3.Visible = False
         Form_Tables.MdiParent = Me
         Form_Tables.WindowState = FormWindowState.Normal
+        ' Docking left the window off screen with Opacity 0; undocked, it is shown in the MDI area.
+        Form_Tables.Location = Point.Empty
+        Form_Tables.Opacity = 1
         If Form_Tables.tbl_tm Is Nothing Then
             Form_Tables.tbl_tm = New ToolStripMenuItemEX(Form_Tables)
             Menu_Window.DropDownItems.Add(Form_Tables.tbl_tm)

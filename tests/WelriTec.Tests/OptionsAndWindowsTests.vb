@@ -126,7 +126,7 @@ Public Class OptionsAndWindowsTests
                End Sub)
     End Sub
 
-    'テーブル一覧を切り離すとウィンドウ一覧に載り、そこから選べ、並べて表示でき、戻すと一覧から消える
+    'テーブル一覧を切り離すと画面に見え、ウィンドウ一覧に載り、そこから選べ、並べて表示でき、戻すと一覧から消える
     <Fact>
     Public Sub TablePanelUndocksIntoWindowListAndDocksBack()
         Dim a As String = MakeDB("wa.db")
@@ -136,6 +136,7 @@ Public Class OptionsAndWindowsTests
                    Dim tables As Form_Tables = Global.WelriTec.My.MyProject.Forms.Form_Tables
                    Main.ToolBtn_UnDocking.PerformClick()
                    Assert.Same(Main, tables.MdiParent)
+                   Assert.True(tables.Left >= 0 AndAlso tables.Opacity = 1)
                    Main.Menu_Window.ShowDropDown()
                    Dim item As ToolStripMenuItemEX = Main.Menu_Window.DropDownItems.OfType(Of ToolStripMenuItemEX).Single(Function(i) i.ParentWindow Is tables)
                    Assert.Equal(tables.Text, item.Text)
@@ -168,7 +169,7 @@ Public Class OptionsAndWindowsTests
                End Sub)
     End Sub
 
-    'グリッドのタブを閉じるボタンで閉じ、最後のタブを閉じるとウィンドウも閉じる。タブの右クリックでメニューが出る
+    'グリッドの窓はメインウィンドウのタブを持つ。グリッドのタブを閉じるボタンで閉じ、最後のタブを閉じるとウィンドウも閉じる。タブの右クリックでメニューが出る
     <Fact>
     Public Sub GridTabsCloseByTheirButtons()
         Dim a As String = MakeDB("ga.db")
@@ -180,6 +181,7 @@ Public Class OptionsAndWindowsTests
                    Dim grid As Form_DataGridView = Main.MdiChildren.OfType(Of Form_DataGridView).Single(Function(g) g.ParentTabEX.SQLiteFileName = a)
                    Dim tabs As TabuControl = grid.TabControl1
                    Assert.Equal(2, tabs.TabCount)
+                   Assert.Contains(Main.TabControl2.TabPages.Cast(Of TabPage), Function(p) grid.Name.Equals(p.Tag))
                    '行のあるタブのセルを選んで右クリック
                    tabs.SelectedIndex = 0
                    UI.Pump()
