@@ -287,7 +287,8 @@ Public Class Form1
         If Button1.Text = "非表示" Then
             Me.Opacity = 0
         ElseIf Button1.Text = "WelriTecを起動" Then
-            Process.Start(Application.StartupPath & "\WelriTec.exe")
+            ' Monoは「\」入りのパスで起動したexeの.config（DLLの割り当て）を読まないため、区切りは環境のものにする
+            Process.Start(IO.Path.Combine(Application.StartupPath, "WelriTec.exe"))
             Me.Close()
         ElseIf Button1.Text.StartsWith("閉じる") Then
             Me.Close()

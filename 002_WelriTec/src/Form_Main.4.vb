@@ -403,7 +403,8 @@ Partial Public Class Form_Main
         ' The updater starts whenever VerUpFlg is set and the exe exists, even if the dialog was
         ' cancelled.
         If VerUpFlg = True AndAlso IO.File.Exists(Application.StartupPath & "\PupAutomaticUpdate.exe") = True Then
-            Process.Start(Application.StartupPath & "\PupAutomaticUpdate.exe")
+            ' Monoは「\」入りのパスで起動したexeの.config（バインドリダイレクト）を読まないため、区切りは環境のものにする
+            Process.Start(IO.Path.Combine(Application.StartupPath, "PupAutomaticUpdate.exe"))
         End If
     End Sub
 #End Region
