@@ -2,6 +2,10 @@ Imports FirebirdSql.Data.FirebirdClient
 
 Module Module_FireBird
 
+    ' The file is opened by Firebird's embedded engine, with no server: its client library is
+    ' fbembed on Windows, Debian's libfbclient.so.2 under Mono.
+    Private ReadOnly FDBConnection As String = "ServerType = 1; User = SYSDBA; Pooling = false; ClientLibrary = " & If(OnMono, "libfbclient.so.2", "fbembed") & "; Database = "
+
 #Region " Information Schema "
 
     ''' <summary>
@@ -12,7 +16,7 @@ Module Module_FireBird
     Public Function GetTables4FDB(ByVal FDBFilename As String) As List(Of String)
         Dim tbls As List(Of String) = New List(Of String)
 
-        Dim fbcon As FbConnection = New FbConnection("Database = " & FDBFilename)
+        Dim fbcon As FbConnection = New FbConnection(FDBConnection & FDBFilename)
 
         ' Any failure, including opening the file, leaves the list with whatever was added so far.
         Try
@@ -41,7 +45,7 @@ Module Module_FireBird
     ''' <param name="FDBFileName">Firebird filename.</param>
     ''' <returns>Table names as list.</returns>
     Public Function GetFDBTableNames(ByVal FDBFileName As String) As List(Of String)
-        Dim fbcon As FbConnection = New FbConnection("Database = " & FDBFileName)
+        Dim fbcon As FbConnection = New FbConnection(FDBConnection & FDBFileName)
         Dim tbls As DataTable
 
         Try
@@ -77,7 +81,7 @@ Module Module_FireBird
     Public Function GetFDBFieldsToSQLiteFiled(ByVal FDBFileName As String, ByVal TableName As String) As List(Of SQLite.Field)
 
         Dim FDBFiels As New List(Of SQLite.Field)
-        Dim fbcon As FbConnection = New FbConnection("Database = " & FDBFileName)
+        Dim fbcon As FbConnection = New FbConnection(FDBConnection & FDBFileName)
 
         Try
 
@@ -227,7 +231,7 @@ Module Module_FireBird
     ''' <returns>Dataset.</returns>
     Public Function OpenFDB(ByVal FDBFileName As String, ByVal Table As String) As DataSet
 
-        Dim fbcon As FbConnection = New FbConnection("Database = " & FDBFileName)
+        Dim fbcon As FbConnection = New FbConnection(FDBConnection & FDBFileName)
 
         Dim sqlcommand As String = "SELECT * FROM " & Table
 

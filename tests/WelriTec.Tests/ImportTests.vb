@@ -189,6 +189,27 @@ Public Class ImportTests
         Assert.Equal("1,りんご,integer;2,,integer", Rows(db, "SELECT id, 品名, typeof(id) FROM 売上"))
     End Sub
 
+    'Firebirdのファイル（組み込みのFirebirdで作る、テーブル2つ）の2つ目のテーブルを新しいデータベースに
+    <Fact>
+    Public Sub FdbTableIntoNewDatabase()
+        Dim fdb As String = Path.Combine(Folder, "shop.fdb")
+        Dim cs As String = "ServerType=1;User=SYSDBA;Pooling=false;ClientLibrary=libfbclient.so.2;Database=" & fdb
+        FirebirdSql.Data.FirebirdClient.FbConnection.CreateDatabase(cs)
+        Using c As New FirebirdSql.Data.FirebirdClient.FbConnection(cs)
+            c.Open()
+            For Each q As String In {"CREATE TABLE ITEMS(ID INTEGER NOT NULL PRIMARY KEY, NAME VARCHAR(10))", "CREATE TABLE SALES(ID INTEGER, QTY INTEGER)",
+                                     "INSERT INTO ITEMS VALUES(1,'pen')", "INSERT INTO SALES VALUES(1,3)", "INSERT INTO SALES VALUES(2,5)"}
+                Call New FirebirdSql.Data.FirebirdClient.FbCommand(q, c).ExecuteNonQuery()
+            Next
+        End Using
+        Dim db As String = Path.Combine(Folder, "shop.db")
+        UI.Run(Sub()
+                   UI.StartProgram()
+                   Answer(Sub() Main.ToolStripMenuItem3.PerformClick(), ImportFile(fdb, 1), Pick(db), SelectTable("SALES"), Fields, OK)
+               End Sub)
+        Assert.Equal("1,3;2,5", Rows(db, "SELECT * FROM SALES"))
+    End Sub
+
     '/mdb の変換：XMLとXSDから新しいデータベース（テーブルごと）
     <Fact>
     Public Sub ConvertXmlToDatabase()
