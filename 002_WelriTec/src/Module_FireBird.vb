@@ -3,7 +3,8 @@ Imports FirebirdSql.Data.FirebirdClient
 Module Module_FireBird
 
     ' The file is opened by Firebird's embedded engine, with no server: its client library is
-    ' fbembed on Windows, Debian's libfbclient.so.2 under Mono.
+    ' fbembed on Windows, Debian's libfbclient.so.2 under Mono. Without pooling each Close detaches;
+    ' pooled connections left for the process's exit keep it from ending under Mono.
     Private ReadOnly FDBConnection As String = "ServerType = 1; User = SYSDBA; Pooling = false; ClientLibrary = " & If(OnMono, "libfbclient.so.2", "fbembed") & "; Database = "
 
 #Region " Information Schema "
