@@ -25,7 +25,8 @@ Namespace Excel
             End Get
         End Property
         Public Function Open(ByVal FileName As String) As Workbook
-            Dim wb As New Workbook(Me, New XLWorkbook(FileName))
+            ' Read from the bytes, as ClosedXML refuses an "xls" name also on opening.
+            Dim wb As New Workbook(Me, New XLWorkbook(New IO.MemoryStream(IO.File.ReadAllBytes(FileName))))
             MyBase.Add(wb)
             Return wb
         End Function
@@ -53,7 +54,10 @@ Namespace Excel
             Worksheets = New Sheets(Me)
         End Sub
         Public Sub SaveAs(ByVal FileName As String)
-            Book.SaveAs(FileName)
+            ' ClosedXML refuses an "xls" name, so the .xlsx content is written through a stream.
+            Using s As IO.FileStream = IO.File.Create(FileName)
+                Book.SaveAs(s)
+            End Using
         End Sub
         Public Sub Close()
             Book.Dispose()

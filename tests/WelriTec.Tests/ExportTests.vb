@@ -45,10 +45,10 @@ Public Class ExportTests
         Assert.Equal("1,みかん,1.5;2,ki""wi,", String.Join(";", ds.Tables("fruits").Rows.Cast(Of DataRow).Select(Function(r) String.Join(",", r.ItemArray))))
     End Sub
 
-    'Excel：保存したブックをインポートの読込（Form_ReadExcel）で読み戻す
+    'Excel：既定の.xlsの名前で保存したブックをインポートの読込（Form_ReadExcel）で読み戻す
     <Fact>
     Public Sub ExcelReadBackByImport()
-        Dim xlsx As String = Path.Combine(Folder, "out.xlsx")
+        Dim xlsx As String = Path.Combine(Folder, "out.xls")
         Export(6, Pick(xlsx), OK)
         UI.Run(Sub()
                    Dim r As New Form_ReadExcel(xlsx)
