@@ -37,6 +37,12 @@ Public Class GridTests
         GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New KeyEventArgs(k)})
     End Sub
 
+    'グリッドのセル（行-1は列見出し）でマウスの右ボタンを押す・離す（m：OnMouseDown、OnMouseUp）
+    Private Shared Sub RightMouse(ByVal g As DataGridViewEx, ByVal m As String, ByVal c As Integer, ByVal r As Integer)
+        Dim at As Drawing.Rectangle = g.GetCellDisplayRectangle(c, r, False)
+        GetType(Control).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New MouseEventArgs(MouseButtons.Right, 1, at.X + 5, at.Y + 5, 0)})
+    End Sub
+
     '閉じる（未保存の変更は捨てる）
     Private Shared Sub CloseGrid(ByVal f As Form_DataGridView)
         For Each d As DataGridViewEx In f.OpenTableList
@@ -320,8 +326,7 @@ Public Class GridTests
         Dim db As String = MakeDB()
         UI.Run(Sub()
                    Dim f As Form_DataGridView = OpenGrid(db, "items")
-                   Dim at As Drawing.Rectangle = f.dgv.GetCellDisplayRectangle(3, -1, False)
-                   GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.dgv, {New MouseEventArgs(MouseButtons.Right, 1, at.X + 5, at.Y + 5, 0)})
+                   RightMouse(f.dgv, "OnMouseUp", 3, -1)
                    Assert.True(f.ContextMenuStrip5.Visible)
                    f.ToolStripMenuItem16.PerformClick()
                    f.ContextMenuStrip5.Close()
@@ -343,10 +348,6 @@ Public Class GridTests
         UI.Run(Sub()
                    Dim f As Form_DataGridView = OpenGrid(db, "items")
                    Dim g As DataGridViewEx = f.dgv
-                   Dim mouse As Action(Of String, Integer, Integer) = Sub(m, c, r)
-                                                                          Dim at As Drawing.Rectangle = g.GetCellDisplayRectangle(c, r, False)
-                                                                          GetType(Control).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New MouseEventArgs(MouseButtons.Right, 1, at.X + 5, at.Y + 5, 0)})
-                                                                      End Sub
                    f.ToolStripButton11.PerformClick()
                    Assert.True(f.Panel2.Visible)
                    f.ToolStripButton19.PerformClick()
@@ -356,7 +357,7 @@ Public Class GridTests
                                                                            Return g.CurrentCell.RowIndex
                                                                        End Function
                    Assert.Equal({4, 0, 1, 0}, {rowAfter(f.ToolStripButton9), rowAfter(f.ToolStripButton6), rowAfter(f.ToolStripButton8), rowAfter(f.ToolStripButton7)})
-                   mouse("OnMouseUp", 3, -1)
+                   RightMouse(g, "OnMouseUp", 3, -1)
                    f.ToolStripMenuItem16.PerformClick()
                    f.ToolStripMenuItem17.PerformClick()
                    Answer(Sub() f.ToolStripMenuItem25.PerformClick(), Sub(d)
@@ -382,8 +383,8 @@ Public Class GridTests
                    g.ClearSelection()
                    g.Rows(0).Cells(3).Selected = True
                    g.Rows(1).Cells(3).Selected = True
-                   mouse("OnMouseDown", 3, 1)
-                   mouse("OnMouseUp", 3, 1)
+                   RightMouse(g, "OnMouseDown", 3, 1)
+                   RightMouse(g, "OnMouseUp", 3, 1)
                    Assert.True(f.ContextMenuStrip1.Visible)
                    f.ToolStripMenuItem31.PerformClick()
                    f.ContextMenuStrip1.Close()
