@@ -24,35 +24,6 @@ Public Class SqlWindowTests
         Return New SQLiteOperation("", False).RunSQL(db, sql).Tables(0).Rows(0)(0)
     End Function
 
-    ''' <summary>Answers the modal forms that open next, in turn, with the given actions.</summary>
-    Private Sub AnswerModals(ByVal ParamArray acts() As Action(Of Form))
-        Dim done As New List(Of Form)
-        Dim tm As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler tm.Tick, Sub()
-                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                    If f.Modal AndAlso f.Visible AndAlso Not done.Contains(f) Then
-                                        done.Add(f)
-                                        If done.Count = acts.Length Then tm.Stop()
-                                        acts(done.Count - 1)(f)
-                                        Exit For
-                                    End If
-                                Next
-                            End Sub
-        tm.Start()
-    End Sub
-
-    Private Function Answer(ByVal result As DialogResult) As Action(Of Form)
-        Return Sub(f) f.DialogResult = result
-    End Function
-
-    ''' <summary>Types the file name into the open or save dialog and accepts it.</summary>
-    Private Function ChooseFile(ByVal fileName As String) As Action(Of Form)
-        Return Sub(f)
-                   f.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
-                   DirectCast(f.AcceptButton, Button).PerformClick()
-               End Sub
-    End Function
-
     Private Function RunInSqlWindow(ByVal db As String, ByVal sql As String) As Form_MyQuery
         Main.Menu_Query.PerformClick()
         Dim w As Form_RunSQL = Global.WelriTec.My.MyProject.Forms.Form_RunSQL
@@ -101,8 +72,7 @@ Public Class SqlWindowTests
                    Dim q As Form_MyQuery = RunInSqlWindow(db, "SELECT id, name FROM t1 ORDER BY id")
                    Dim csv As String = Path.Combine(Path.GetTempPath(), "SqlWindow.csv")
                    If File.Exists(csv) Then File.Delete(csv)
-                   AnswerModals(ChooseFile(csv), Answer(DialogResult.OK))
-                   q.ToolStripMenuItem9.PerformClick()
+                   Answer(Sub() q.ToolStripMenuItem9.PerformClick(), Pick(csv), OK)
                    Dim lines As String() = File.ReadAllLines(csv, Encoding.GetEncoding(932))
                    Assert.Equal({"""id"",""name""", """1"",""abc""", """2"",""デフ"""}, lines)
                    q.Close()
@@ -114,11 +84,10 @@ Public Class SqlWindowTests
         UI.Run(Sub()
                    Dim db As String = OpenNewDb("SqlWindowIntelliSense.db")
                    File.Copy(Path.Combine(Path.GetDirectoryName(New Uri(GetType(Form_Main).Assembly.CodeBase).LocalPath), "IntelliSense.db"), Path.Combine(Application.StartupPath, "IntelliSense.db"), True)
-                   AnswerModals(Sub(f)
-                                    Global.WelriTec.My.MyProject.Forms.Form_Option.CheckBox6.Checked = True
-                                    f.DialogResult = DialogResult.OK
-                                End Sub)
-                   Main.Menu_Option.PerformClick()
+                   Answer(Sub() Main.Menu_Option.PerformClick(), Sub(f)
+                                                                      Global.WelriTec.My.MyProject.Forms.Form_Option.CheckBox6.Checked = True
+                                                                      f.DialogResult = DialogResult.OK
+                                                                  End Sub)
                    Main.Menu_Query.PerformClick()
                    Dim w As Form_RunSQL = Global.WelriTec.My.MyProject.Forms.Form_RunSQL
                    ' The second line: the row is counted from the line feeds (Mono's TextBox numbers lines from 1).
@@ -135,8 +104,8 @@ Public Class SqlWindowTests
     Public Sub RunQueryRollsBackAndReturnsTheError()
         UI.Run(Sub()
                    Dim db As String = OpenNewDb("SqlWindowError.db")
-                   AnswerModals(Answer(DialogResult.OK))
-                   Dim r As String = New SQLiteOperation("", False).RunQuery(db, "INSERT INTO t1 VALUES(3,'x'); INSERT INTO nosuch VALUES(1);", True)
+                   Dim r As String = Nothing
+                   Answer(Sub() r = New SQLiteOperation("", False).RunQuery(db, "INSERT INTO t1 VALUES(3,'x'); INSERT INTO nosuch VALUES(1);", True), OK)
                    Assert.Contains("nosuch", r)
                    Assert.Equal(2L, Scalar(db, "SELECT COUNT(*) FROM t1"))
                End Sub)
@@ -148,8 +117,7 @@ Public Class SqlWindowTests
                    Dim db As String = OpenNewDb("SqlWindowFile.db")
                    Dim sql As String = Path.Combine(Path.GetTempPath(), "SqlWindowSjis.sql")
                    File.WriteAllText(sql, "INSERT INTO t1 VALUES(3,'シフトJIS');", Encoding.GetEncoding(932))
-                   AnswerModals(ChooseFile(sql), Answer(DialogResult.OK))
-                   Main.Menu_ReadSQL.PerformClick()
+                   Answer(Sub() Main.Menu_ReadSQL.PerformClick(), Pick(sql), OK)
                    Assert.Equal("シフトJIS", Scalar(db, "SELECT name FROM t1 WHERE id = 3"))
                End Sub)
     End Sub
@@ -161,8 +129,7 @@ Public Class SqlWindowTests
                    Dim sql As String = Path.Combine(Path.GetTempPath(), "SqlWindowUtf8.sql")
                    File.WriteAllText(sql, "INSERT INTO t1 VALUES(3,'ユニコード');", New UTF8Encoding(False))
                    Dim data As New DataObject(DataFormats.FileDrop, New String() {sql})
-                   AnswerModals(Answer(DialogResult.No))
-                   GetType(Form).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main, {New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+                   Answer(Sub() GetType(Form).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main, {New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)}), Sub(f) f.DialogResult = DialogResult.No)
                    Assert.Equal("ユニコード", Scalar(db, "SELECT name FROM t1 WHERE id = 3"))
                End Sub)
     End Sub
@@ -174,17 +141,17 @@ Public Class SqlWindowTests
                    Dim grow As String = "CREATE TABLE big(x); WITH RECURSIVE c(i) AS (SELECT 1 UNION ALL SELECT i + 1 FROM c WHERE i < 2000) INSERT INTO big SELECT randomblob(100) FROM c; DELETE FROM big;"
                    Call New SQLiteOperation("", False).RunQuery(db, grow, False)
                    Dim before As Long = New FileInfo(db).Length
-                   AnswerModals(Answer(DialogResult.OK))
-                   Main.Menu_Optimization.PerformClick()
+                   Answer(Sub() Main.Menu_Optimization.PerformClick(), OK)
                    Assert.True(New FileInfo(db).Length < before / 10)
                    ' The user's list: added in Dialog_VacumeFileList, run from its menu item, stored in UserVacume.
                    Call New SQLiteOperation("", False).RunQuery(db, Replace(grow, "CREATE TABLE big(x); ", ""), False)
-                   AnswerModals(Sub(f)
-                                    DirectCast(f, Dialog_VacumeFileList).ListView1.Items.Add(db)
-                                    DirectCast(f, Dialog_VacumeFileList).OK_Button.PerformClick()
-                                End Sub, Answer(DialogResult.OK))
-                   Main.ToolStripMenuItem11.PerformClick()
-                   Main.ToolStripMenuItem10.DropDownItems(Main.ToolStripMenuItem10.DropDownItems.Count - 1).PerformClick()
+                   Answer(Sub()
+                              Main.ToolStripMenuItem11.PerformClick()
+                              Main.ToolStripMenuItem10.DropDownItems(Main.ToolStripMenuItem10.DropDownItems.Count - 1).PerformClick()
+                          End Sub, Sub(f)
+                                       DirectCast(f, Dialog_VacumeFileList).ListView1.Items.Add(db)
+                                       DirectCast(f, Dialog_VacumeFileList).OK_Button.PerformClick()
+                                   End Sub, OK)
                    Assert.True(New FileInfo(db).Length < before / 10)
                    SetSettings()
                    Assert.Equal(db, Scalar(Module_Common.SystemFile, "SELECT FileName FROM UserVacume"))
