@@ -9,6 +9,11 @@ Public Class Dialog_ImportMDF
         End Get
     End Property
 
+    ''' <summary>
+    ''' 一括インポート（すべてのテーブルを変換）のときTrue。テーブルを選ばずにOKできる
+    ''' </summary>
+    Public AllTables As Boolean
+
     Public ReadOnly Property SelectedTables As List(Of String)
         Get
             Return ListBox1.SelectedItems.Cast(Of String).ToList
@@ -32,7 +37,7 @@ Public Class Dialog_ImportMDF
     End Sub
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        If ListBox1.SelectedItems.Count = 0 Then
+        If Not AllTables AndAlso ListBox1.SelectedItems.Count = 0 Then
             MsgBox("テーブルを選択してください。", MsgBoxStyle.Exclamation)
             Exit Sub
         End If

@@ -495,13 +495,15 @@ Public Class Form_Tables
                 If Not Tocsv Then
                     strFormTableSQL = ce.GetTableSQL(SelectedListView.TabEX.SQLiteFileName, sli.Text)
                     ' Splices the new name into the stored CREATE statement at the first match of
-                    ' the old name, dropping the quote on each side of it when it has one (q). For
+                    ' the old name after "CREATE TABLE " (13 characters, as SQLite stores it), so a
+                    ' name such as AB is not found inside TABLE. The quote on each side of the name
+                    ' is dropped when it has one (q). For
                     ' "CREATE TABLE [t](a)" InStr gives 15, Substring(0, 13) keeps "CREATE TABLE ",
                     ' and Substring(16) keeps "(a)"; for "CREATE TABLE t(a)" nothing is dropped.
-                    Dim q As Integer = If(InStr("[""`'", strFormTableSQL.Chars(InStr(strFormTableSQL, sli.Text, CompareMethod.Binary) - 2)) > 0, 1, 0)
-                    strFormTableSQL = Replace(Replace(strFormTableSQL.Substring(0, InStr(strFormTableSQL, sli.Text, CompareMethod.Binary) - 1 - q), "[[", "["), "]]", "]") _
+                    Dim q As Integer = If(InStr("[""`'", strFormTableSQL.Chars(InStr(14, strFormTableSQL, sli.Text, CompareMethod.Binary) - 2)) > 0, 1, 0)
+                    strFormTableSQL = Replace(Replace(strFormTableSQL.Substring(0, InStr(14, strFormTableSQL, sli.Text, CompareMethod.Binary) - 1 - q), "[[", "["), "]]", "]") _
                     & "[" & Replace(TName, "]", "]]") & "]" _
-                    & Replace(Replace(strFormTableSQL.Substring(InStr(strFormTableSQL, sli.Text, CompareMethod.Binary) - 1 + sli.Text.Length + q), "[[", "["), "]]", "]")
+                    & Replace(Replace(strFormTableSQL.Substring(InStr(14, strFormTableSQL, sli.Text, CompareMethod.Binary) - 1 + sli.Text.Length + q), "[[", "["), "]]", "]")
                 Else
                     'Find Colnames
                     Dim FieldCol As New List(Of SQLite.Field)

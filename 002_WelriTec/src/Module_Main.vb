@@ -206,6 +206,7 @@ Module Module_Main
         ElseIf Path.GetExtension(FileName).ToLower = ".mdf" Then
             Dim IMP As New Dialog_ImportMDF(FileName)
             IMP.Text = "一括インポート(※テーブルの選択は不要です。)"
+            IMP.AllTables = True
             Dim ret As DialogResult = IMP.ShowDialog
             If ret <> DialogResult.Cancel Then
                 Dim ConnectionString As String

@@ -229,4 +229,13 @@ Public Class ImportTests
         Assert.Equal("3,integer", Rows(db, "SELECT n, typeof(n) FROM a"))
         Assert.Equal("x", Rows(db, "SELECT s FROM b"))
     End Sub
+
+    '.mdf の一括変換（/mdb）はテーブルを選ばずにOKでき、保存先の選択へ進む（ここで取り消す）
+    <Fact>
+    Public Sub ConvertMdfNeedsNoTableChosen()
+        UI.Run(Sub()
+                   UI.StartProgram()
+                   Answer(Sub() Assert.True(ConversionFile(Path.Combine(Folder, "a.mdf"))), Sub(f) CType(f, Dialog_ImportMDF).OK_Button.PerformClick(), Sub(f) f.DialogResult = DialogResult.Cancel)
+               End Sub)
+    End Sub
 End Class

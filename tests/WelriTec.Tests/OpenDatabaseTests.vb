@@ -165,11 +165,11 @@ Public Class OpenDatabaseTests
         Assert.Equal("CREATE TABLE [first] ([id] INTEGER," & vbCrLf & "[name] VARCHAR(20) NOT NULL DEFAULT 'x' UNIQUE," & vbCrLf & "PRIMARY KEY(id)" & vbCrLf & ")", Rows(n, "SELECT sql FROM sqlite_master WHERE type = 'table'"))
     End Sub
 
-    '2つ目のデータベースで：インデックス付きの新しいテーブル、名前の変更、コピー（名前を括らずに作ったテーブル）、削除、インデックスの再作成
+    '2つ目のデータベースで：インデックス付きの新しいテーブル、名前の変更、コピー（名前を括らずに作った、TABLE の中にもある名前のテーブル）、削除、インデックスの再作成
     <Fact>
     Public Sub TableCreateRenameCopyDelete()
         Dim a As String = MakeDB("a.db"), b As String = MakeDB("b.db")
-        Call New SQLiteOperation("", False).RunQuery(b, "CREATE TABLE c(x INTEGER);", True)
+        Call New SQLiteOperation("", False).RunQuery(b, "CREATE TABLE AB(x INTEGER);", True)
         UI.Run(Sub()
                    UI.StartProgram()
                    OpenDB(a, "", False, "")
@@ -177,18 +177,18 @@ Public Class OpenDatabaseTests
                    Answer(Sub() Tables.ToolMenu_NEWTable.PerformClick(), Input("t"), FieldRows({"k", "INTEGER", Nothing, "OK", "OK", Nothing, False, True, ""}), OK)
                    SelectItem(Tables.SelectedListView, "t")
                    Answer(Sub() Tables.ToolMenu_TBNameEdit.PerformClick(), Input("t2"), OK)
-                   Assert.Equal("c,items,orders,t2", ListItems(Main.TabControl1.SelectedTab.Controls(0)))
-                   SelectItem(Tables.SelectedListView, "c")
+                   Assert.Equal("AB,items,orders,t2", ListItems(Main.TabControl1.SelectedTab.Controls(0)))
+                   SelectItem(Tables.SelectedListView, "AB")
                    Answer(Sub() Tables.ConTextMenu_CopyTable.PerformClick())
-                   Assert.Equal("c,items,orders,t2,cのコピー(1)", ListItems(Tables.SelectedListView))
-                   SelectItem(Tables.SelectedListView, "cのコピー(1)")
+                   Assert.Equal("AB,items,orders,t2,ABのコピー(1)", ListItems(Tables.SelectedListView))
+                   SelectItem(Tables.SelectedListView, "ABのコピー(1)")
                    Answer(Sub() Tables.ToolMenu_DeleteTable.PerformClick(), OK)
                    SelectItem(Tables.SelectedListView, "items")
                    Answer(Sub() Tables.ToolStripButton_REINDEX.PerformClick(), OK)
                    CloseDB(a)
                    CloseDB(b)
                End Sub)
-        Assert.Equal("index,Index_t_0;table,c;table,items;table,orders;table,t2", Rows(b, "SELECT type, name FROM sqlite_master WHERE type <> 'view' AND name NOT LIKE 'sqlite%' ORDER BY 1,2"))
+        Assert.Equal("index,Index_t_0;table,AB;table,items;table,orders;table,t2", Rows(b, "SELECT type, name FROM sqlite_master WHERE type <> 'view' AND name NOT LIKE 'sqlite%' ORDER BY 1,2"))
         Assert.Equal("items,orders", Rows(a, "SELECT group_concat(name) FROM sqlite_master WHERE type = 'table'"))
     End Sub
 
