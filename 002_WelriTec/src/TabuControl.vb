@@ -186,6 +186,9 @@ Public Class TabuControl
             CB.Dispose()
             Me.SelectedIndex = NewSelected
             Me.TabPages(NewSelected).Dispose()
+            ' Mono keeps the index of a closed page that was not the last: the page now there is
+            ' shown and SelectedIndexChanged raised, as .NET does.
+            If OnMono AndAlso NewSelected < Me.TabCount Then Me.SelectedTab.Show() : Me.OnSelectedIndexChanged(EventArgs.Empty)
             If Me.TabCount = 0 Then
                 RaiseEvent TabEmpty(Me)
             End If

@@ -429,4 +429,20 @@ Public Class GridTests
                End Sub)
         Assert.Equal("Apple,banana,cherry,date", String.Join(",", Rows(db, "SELECT name FROM items").Split(";"c)))
     End Sub
+    'このタブ以外を閉じる：残ったタブの表とグリッドが窓の題、行数、選択中のグリッドになる
+    <Fact>
+    Public Sub CloseOtherTabsLeavesRemainingTabSelected()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Module_Tables.OpenTables(f.ParentTabEX, "v")
+                   Dim v As DataGridViewEx = f.dgv
+                   f.ToolStripMenuItem21.PerformClick()
+                   UI.Pump()
+                   Assert.Equal({Trim(v.Tab.Text), "3"}, {f.Text, f.ToolStripLabel2.Text})
+                   Assert.Same(v, f.SelectedDGV)
+                   Assert.True(v.Visible)
+                   CloseGrid(f)
+               End Sub)
+    End Sub
 End Class
