@@ -298,6 +298,8 @@ Public Class TabuControl
             Else
                 blWhl = False
             End If
+            ' Mono hands a right click in a tab page's grid on to this control's menu as well.
+            If OnMono Then Me.ContextMenuStrip = Nothing
         End If
     End Sub
     ''' <summary>
