@@ -644,8 +644,9 @@ Partial Public Class Form_DataGridView
         Dim dlg As New Dialog_ColumnProperty(dgv.FieldsInfo(HeaderIndex))
         If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
             If dlg.CheckBox1.Checked = True Then
-                ' Checked sizes the column to its widest cell content, header included.
-                dgv.Columns(HeaderIndex).Width = dgv.Columns(HeaderIndex).GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, True)
+                ' Checked sizes the column to its widest cell content, header included (Mono's
+                ' GetPreferredWidth gives 5 for every column, so there the grid sizes it).
+                If OnMono Then dgv.AutoResizeColumn(HeaderIndex, DataGridViewAutoSizeColumnMode.AllCells) Else dgv.Columns(HeaderIndex).Width = dgv.Columns(HeaderIndex).GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, True)
             Else
                 dgv.Columns(HeaderIndex).Width = dlg.NumericUpDown1.Value
             End If

@@ -672,8 +672,9 @@ Partial Public Class Form_DataGridView : Inherits System.Windows.Forms.Form
 #Region "列幅変更"
 
     Private Sub ToolStripMenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem5.Click
-        ' Fits the width to all cell contents, the header included.
-        dgv.Columns(HeaderIndex).Width = (dgv.Columns(HeaderIndex).GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, True))
+        ' Fits the width to all cell contents, the header included (Mono's GetPreferredWidth
+        ' gives 5 for every column, so there the grid sizes it).
+        If OnMono Then dgv.AutoResizeColumn(HeaderIndex, DataGridViewAutoSizeColumnMode.AllCells) Else dgv.Columns(HeaderIndex).Width = (dgv.Columns(HeaderIndex).GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, True))
     End Sub
 
 #End Region
