@@ -62,6 +62,12 @@ Partial Public Class DataGridViewEx
     End Function
 
     Protected Overrides Function ProcessDataGridViewKey(ByVal e As System.Windows.Forms.KeyEventArgs) As System.Boolean
+        ' Mono's Escape cancels the edit without CellEndEdit: in a row added for the edit it ends
+        ' as an edit with nothing typed (OnCellEndEdit).
+        If OnMono AndAlso AddedForEdit AndAlso e.KeyCode = Keys.Escape AndAlso MyBase.ProcessDataGridViewKey(e) Then
+            Me.OnCellEndEdit(New DataGridViewCellEventArgs(Me.CurrentCell.ColumnIndex, Me.CurrentCell.RowIndex))
+            Return True
+        End If
 
         If MovStyle = MoveStyle.RIGHT Then
             If ((e.KeyCode = Keys.Enter) And Not (MovStyle = MoveStyle.DOWN)) Then
@@ -1081,10 +1087,13 @@ Partial Public Class DataGridViewEx
         End If
         If AddedForEdit Then
             ' Nothing typed into the row added for the edit (below): the .NET grid would add no
-            ' row, so nothing is recorded for it.
+            ' row, so the row is taken out again and nothing is recorded for it.
             AddedForEdit = False
             Dim v As Object = Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
-            If v Is Nothing OrElse v Is DBNull.Value OrElse v.ToString = "" Then Return
+            If v Is Nothing OrElse v Is DBNull.Value OrElse v.ToString = "" Then
+                CType(Me.Rows(e.RowIndex).DataBoundItem, DataRowView).Row.Delete()
+                Return
+            End If
         End If
         MyBase.OnCellEndEdit(e)
     End Sub
@@ -1096,8 +1105,7 @@ Partial Public Class DataGridViewEx
     ''' to the row above, the grid adds no row on entering the line, and an edit there adds the row
     ''' to the table and goes on in it, raising the events in the order of the .NET grid
     ''' (CellBeginEdit on the line, then RowsAdded for the next line). Mono also starts an edit for
-    ''' keys such as Ctrl+S; a row added for an edit that ends with nothing typed stays blank in the
-    ''' grid and is not saved.
+    ''' keys such as Ctrl+S; a row added for an edit that ends with nothing typed is taken out again.
     ''' </summary>
     Private AddingRow As Boolean
     Private AddedForEdit As Boolean

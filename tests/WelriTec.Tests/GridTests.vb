@@ -445,4 +445,24 @@ Public Class GridTests
                    CloseGrid(f)
                End Sub)
     End Sub
+    '新規行ボタンの後の Escape は行を残さない。その後新規行に入力した行は保存ボタンで INSERT になる
+    <Fact>
+    Public Sub NewRowButtonThenEscapeLeavesNoRow()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   f.ToolStripButton10.PerformClick()
+                   GetType(DataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {Keys.Escape})
+                   Assert.Equal(5, g.RowCount)
+                   g.CurrentCell = g.Rows(g.NewRowIndex).Cells(1)
+                   g.BeginEdit(False)
+                   g.EditingControl.Text = "fig"
+                   g.EndEdit()
+                   Assert.DoesNotContain("UPDATE", g.GetSQL)
+                   Answer(Sub() Main.btn_Save.PerformButtonClick(), OK)
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("5,fig,,", Rows(db, "SELECT * FROM items WHERE id > 4"))
+    End Sub
 End Class
