@@ -577,7 +577,9 @@ Partial Public Class Form_DataGridView
                     dgv.Modified = True
                 End If
 
-                dgv.Rows.Remove(DelRow)
+                ' Mono's grid takes a bound row off the grid but leaves it in the table, so there
+                ' the table's row is deleted, which takes the grid's row with it.
+                If OnMono Then CType(DelRow.DataBoundItem, DataRowView).Delete() Else dgv.Rows.Remove(DelRow)
             Else
                 EndReLine = True
             End If

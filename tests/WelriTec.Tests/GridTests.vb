@@ -465,4 +465,21 @@ Public Class GridTests
                End Sub)
         Assert.Equal("5,fig,,", Rows(db, "SELECT * FROM items WHERE id > 4"))
     End Sub
+    '行見出しのメニューで削除した行は、保存の後もグリッドに戻らない
+    <Fact>
+    Public Sub DeletedRowsStayGoneAfterSave()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   g.ClearSelection()
+                   g.Rows(1).Selected = True
+                   g.Rows(3).Selected = True
+                   f.ContextMenu_DeleteRow.PerformClick()
+                   Answer(Sub() Main.btn_Save.PerformButtonClick(), OK)
+                   Assert.Equal("1,3", String.Join(",", Enumerable.Range(0, g.RowCount - 1).Select(Function(r) g.Rows(r).Cells(0).Value)))
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("1;3", Rows(db, "SELECT id FROM items"))
+    End Sub
 End Class
