@@ -28,7 +28,7 @@ Public Class Dialog_Import
             RadioButton2.Enabled = False
         End If
         '追加先は選択中のデータベースのテーブル
-        RadioButton3.Enabled = ComboBox1.Items.Contains(Form_Main.SelectedDB)
+        RadioButton3.Enabled = Form_Main.SelectedDB IsNot Nothing AndAlso ComboBox1.Items.Contains(Form_Main.SelectedDB)
     End Sub
 
     Private Sub RadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged, RadioButton2.CheckedChanged, RadioButton3.CheckedChanged

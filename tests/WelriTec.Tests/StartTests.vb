@@ -13,4 +13,19 @@ Public Class StartTests
                    Assert.NotEqual("0,0", dt.Select("Attribute = 'WindowSize'")(0)(1).ToString)
                End Sub)
     End Sub
+
+    'データベースを開く前の ファイル → インポート（ファイルから、サーバーから）：エラーなしに開き、新しいデータベースだけを選べる
+    <Fact>
+    Public Sub ImportBeforeAnyDatabaseOffersNewDatabaseOnly()
+        UI.Run(Sub()
+                   UI.StartProgram()
+                   For Each m As ToolStripMenuItem In {Main.ToolStripMenuItem3, Main.ToolStripMenuItem4}
+                       Answer(Sub() m.PerformClick(), Sub(f)
+                                                          Dim r() As RadioButton = {1, 2, 3}.Select(Function(n) CType(f.Controls.Find("RadioButton" & n, True)(0), RadioButton)).ToArray
+                                                          Assert.Equal({True, False, False}, {r(0).Checked, r(1).Enabled, r(2).Enabled})
+                                                          f.DialogResult = DialogResult.Cancel
+                                                      End Sub)
+                   Next
+               End Sub)
+    End Sub
 End Class
