@@ -292,7 +292,7 @@ Partial Public Class Form_DataGridView
         If e.Button = Windows.Forms.MouseButtons.Right And dgv.SelectedCells.Count < 2 Then
             'update 0.1.2.1
             dgv.Rows(e.RowIndex).Cells(e.ColumnIndex).Selected = True
-            dgv.CurrentCell = dgv.SelectedCells(0)
+            dgv.CurrentCell = dgv.Rows(e.RowIndex).Cells(e.ColumnIndex)
         End If
 
         ' Clicking outside the selection commits any pending edit.

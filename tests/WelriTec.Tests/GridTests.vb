@@ -161,7 +161,7 @@ Public Class GridTests
                End Sub)
         Assert.Equal("", Rows(db, "SELECT * FROM items"))
     End Sub
-    '選択した値でのフィルタ、除外、一つ戻す、解除、フィルタの編集（引用符を含む値のまま）、SQLのWHEREでのフィルタ
+    '右クリックしたセルの値でのフィルタ、除外、一つ戻す、解除、フィルタの編集（引用符を含む値のまま）、SQLのWHEREでのフィルタ
     <Fact>
     Public Sub FiltersBySelectionEditorAndSql()
         Dim db As String = MakeDB()
@@ -170,7 +170,8 @@ Public Class GridTests
                    Dim f As Form_DataGridView = OpenGrid(db, "items")
                    Dim g As DataGridViewEx = f.dgv
                    Dim shown As Func(Of String) = Function() String.Join(",", CType(g.DataSource, DataTable).DefaultView.Cast(Of DataRowView).Select(Function(r) r("id")))
-                   g.CurrentCell = g.Rows(1).Cells(1)
+                   g.CurrentCell = g.Rows(0).Cells(1)
+                   RightMouse(g, "OnMouseDown", 1, 1)
                    f.Menu_NonSelectFilter.PerformClick()
                    Assert.Equal("1,3,4,5", shown())
                    g.CurrentCell = g.Rows(3).Cells(1)
