@@ -1074,6 +1074,24 @@ Partial Public Class DataGridViewEx
     End Sub
 
     ''' <summary>
+    ''' Mono shows NULL as empty text, with no regard to NullValue, and its EndEdit cannot parse
+    ''' empty text back into a number cell, where the .NET grid turns its NullValue back into NULL.
+    ''' So under Mono an edit left empty that fails to parse ends with NULL, as Delete does (below),
+    ''' and the grid takes the focus the editor had, as after an edit that ends well.
+    ''' </summary>
+    Protected Overrides Sub OnDataError(displayErrorDialogIfNoHandler As Boolean, e As DataGridViewDataErrorEventArgs)
+        If OnMono AndAlso Me.IsCurrentCellInEditMode AndAlso "".Equals(Me.CurrentCell.EditedFormattedValue) Then
+            Dim HadFocus As Boolean = Me.EditingControl.Focused
+            Me.CancelEdit()
+            NullInEdit = True
+            Me.OnCellEndEdit(New DataGridViewCellEventArgs(Me.CurrentCell.ColumnIndex, Me.CurrentCell.RowIndex))
+            If HadFocus Then Me.Focus()
+        Else
+            MyBase.OnDataError(displayErrorDialogIfNoHandler, e)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Mono's EndEdit writes the edit text back with no regard to NullValue, which would turn a
     ''' NULL set during the edit (Delete) into "" or a parse error, so the old text stays in the
     ''' editor and NULL is set again here, before CellEndEdit records the change.

@@ -483,4 +483,20 @@ Public Class GridTests
                End Sub)
         Assert.Equal("1;3", Rows(db, "SELECT id FROM items"))
     End Sub
+    '数値のセルを空にした編集はメッセージなしに NULL を入れ、保存ボタンで書く
+    <Fact>
+    Public Sub EmptiedNumberCellSavedAsNull()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   g.CurrentCell = g.Rows(1).Cells(2)
+                   g.BeginEdit(False)
+                   g.EditingControl.Text = ""
+                   Answer(Sub() g.EndEdit())
+                   Answer(Sub() Main.btn_Save.PerformButtonClick(), OK)
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("2,banana,,", Rows(db, "SELECT * FROM items WHERE id = 2"))
+    End Sub
 End Class
