@@ -1105,11 +1105,13 @@ Partial Public Class DataGridViewEx
         End If
         If AddedForEdit Then
             ' Nothing typed into the row added for the edit (below): the .NET grid would add no
-            ' row, so the row is taken out again and nothing is recorded for it.
+            ' row, so the row is taken out again and nothing is recorded for it. Mono raises no
+            ' SelectionChanged for the row taken out, where the form counts the rows.
             AddedForEdit = False
             Dim v As Object = Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
             If v Is Nothing OrElse v Is DBNull.Value OrElse v.ToString = "" Then
                 CType(Me.Rows(e.RowIndex).DataBoundItem, DataRowView).Row.Delete()
+                Me.OnSelectionChanged(EventArgs.Empty)
                 Return
             End If
         End If

@@ -584,6 +584,9 @@ Partial Public Class Form_DataGridView
                 EndReLine = True
             End If
         Next
+        ' The .NET grid raises SelectionChanged, where the rows are counted, as it takes the rows
+        ' out; Mono's grid does not.
+        If OnMono Then dgv_SelectionChanged(dgv, EventArgs.Empty)
         ' MultiSelect is switched off for a moment so that selecting the new-row line clears the
         ' previous selection.
         dgv.MultiSelect = False

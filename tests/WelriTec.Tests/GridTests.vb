@@ -446,7 +446,7 @@ Public Class GridTests
                    CloseGrid(f)
                End Sub)
     End Sub
-    '新規行ボタンの後の Escape は行を残さない。その後新規行に入力した行は保存ボタンで INSERT になる
+    '新規行ボタンの後の Escape は行を残さない（行数の表示も戻る）。その後新規行に入力した行は保存ボタンで INSERT になる
     <Fact>
     Public Sub NewRowButtonThenEscapeLeavesNoRow()
         Dim db As String = MakeDB()
@@ -456,6 +456,7 @@ Public Class GridTests
                    f.ToolStripButton10.PerformClick()
                    GetType(DataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {Keys.Escape})
                    Assert.Equal(5, g.RowCount)
+                   Assert.Equal("4", f.ToolStripLabel2.Text)
                    g.CurrentCell = g.Rows(g.NewRowIndex).Cells(1)
                    g.BeginEdit(False)
                    g.EditingControl.Text = "fig"
@@ -466,7 +467,7 @@ Public Class GridTests
                End Sub)
         Assert.Equal("5,fig,,", Rows(db, "SELECT * FROM items WHERE id > 4"))
     End Sub
-    '行見出しのメニューで削除した行は、保存の後もグリッドに戻らない
+    '行見出しのメニューで削除した行は、保存の後もグリッドに戻らない。行数の表示は削除の後の行数
     <Fact>
     Public Sub DeletedRowsStayGoneAfterSave()
         Dim db As String = MakeDB()
@@ -477,6 +478,7 @@ Public Class GridTests
                    g.Rows(1).Selected = True
                    g.Rows(3).Selected = True
                    f.ContextMenu_DeleteRow.PerformClick()
+                   Assert.Equal("2", f.ToolStripLabel2.Text)
                    Answer(Sub() Main.btn_Save.PerformButtonClick(), OK)
                    Assert.Equal("1,3", String.Join(",", Enumerable.Range(0, g.RowCount - 1).Select(Function(r) g.Rows(r).Cells(0).Value)))
                    CloseGrid(f)
