@@ -63,9 +63,10 @@ Partial Public Class DataGridViewEx
 
     Protected Overrides Function ProcessDataGridViewKey(ByVal e As System.Windows.Forms.KeyEventArgs) As System.Boolean
         ' Mono's Escape cancels the edit without CellEndEdit: in a row added for the edit it ends
-        ' as an edit with nothing typed (OnCellEndEdit).
+        ' as an edit with nothing typed (OnCellEndEdit), and the cell stays in the new-row line.
         If OnMono AndAlso AddedForEdit AndAlso e.KeyCode = Keys.Escape AndAlso MyBase.ProcessDataGridViewKey(e) Then
             Me.OnCellEndEdit(New DataGridViewCellEventArgs(Me.CurrentCell.ColumnIndex, Me.CurrentCell.RowIndex))
+            Me.CurrentCell = Me.Rows(Me.NewRowIndex).Cells(Me.CurrentCell.ColumnIndex)
             Return True
         End If
 
@@ -92,6 +93,9 @@ Partial Public Class DataGridViewEx
             End If
         End If
 
+        ' Keys that take the cell down out of a row added for an edit end the edit first: it may
+        ' take the row out, and Mono's grid goes on with the row it chose before.
+        If OnMono AndAlso AddedForEdit AndAlso Me.IsCurrentCellInEditMode AndAlso (e.KeyCode = Keys.Enter OrElse e.KeyCode = Keys.Down OrElse e.KeyCode = Keys.PageDown) AndAlso Not Me.EndEdit() Then Return True
         Return MyBase.ProcessDataGridViewKey(e)
     End Function
 
@@ -1112,8 +1116,14 @@ Partial Public Class DataGridViewEx
             If v Is Nothing OrElse v Is DBNull.Value OrElse v.ToString = "" Then
                 CType(Me.Rows(e.RowIndex).DataBoundItem, DataRowView).Row.Delete()
                 Me.OnSelectionChanged(EventArgs.Empty)
-                Return
+            Else
+                MyBase.OnCellEndEdit(e)
             End If
+            ' Where the row is taken out (above, or by the form for a key it rejects), Mono's grid
+            ' moves the cell into the new-row line and its EndEdit would add another one, so the
+            ' cell goes to the row above.
+            If e.RowIndex > 0 AndAlso e.RowIndex = Me.NewRowIndex Then Me.CurrentCell = Me.Rows(e.RowIndex - 1).Cells(e.ColumnIndex)
+            Return
         End If
         MyBase.OnCellEndEdit(e)
     End Sub
@@ -1131,6 +1141,9 @@ Partial Public Class DataGridViewEx
     Private AddedForEdit As Boolean
 
     Protected Overrides Function SetCurrentCellAddressCore(columnIndex As Integer, rowIndex As Integer, setAnchorCellAddress As Boolean, validateCurrentCell As Boolean, throughMouseClick As Boolean) As Boolean
+        ' Ending the edit may take the added row out again, and Mono's grid takes the cell to go to
+        ' before it ends the edit, so here the edit ends first.
+        If OnMono AndAlso AddedForEdit AndAlso Me.IsCurrentCellInEditMode AndAlso Not Me.EndEdit() Then Return False
         Dim cm As CurrencyManager = Nothing
         If OnMono AndAlso Not AddingRow AndAlso Me.DataSource IsNot Nothing AndAlso rowIndex > 0 AndAlso rowIndex = Me.NewRowIndex Then cm = TryCast(Me.BindingContext(Me.DataSource, Me.DataMember), CurrencyManager)
         If cm IsNot Nothing AndAlso cm.Count = rowIndex AndAlso cm.Position <> rowIndex - 1 Then

@@ -209,7 +209,9 @@ Partial Public Class Form_DataGridView
 
                         If WhereStr2 = WhereStr And Not dgv.Rows(i).Index = e.RowIndex Then
                             MsgBox("主キーが設定されているフィールドには重複した値を入力できません。", MsgBoxStyle.Exclamation)
-                            dgv.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = BeforeChagedValue
+                            ' Nothing stands for a NULL cell (a row added in the new-row line has no
+                            ' value before the edit), which the bound table takes as DBNull only.
+                            dgv.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = If(BeforeChagedValue Is Nothing, DBNull.Value, BeforeChagedValue)
                             ' Rows.Count - 2 is the last data row above the grid's new-row line.
                             ' If the rejected row is left entirely empty after the revert, it is
                             ' removed instead of staying as a blank row.
@@ -222,7 +224,8 @@ Partial Public Class Form_DataGridView
                                     End If
                                 Next
                                 If Not Flg Then
-                                    dgv.Rows.Remove(dgv.Rows(e.RowIndex))
+                                    ' Mono's grid leaves a bound row in the table (see 行を削除).
+                                    If OnMono Then CType(dgv.Rows(e.RowIndex).DataBoundItem, DataRowView).Delete() Else dgv.Rows.Remove(dgv.Rows(e.RowIndex))
                                 End If
                             End If
                             GoTo 終了

@@ -501,4 +501,21 @@ Public Class GridTests
                End Sub)
         Assert.Equal("2,banana,,", Rows(db, "SELECT * FROM items WHERE id = 2"))
     End Sub
+    '新規行に既にある主キーを入力すると、メッセージの後も窓は開いたまま、行は足されず、保存するものは残らない
+    <Fact>
+    Public Sub DuplicateKeyInNewRowAddsNoRow()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   g.CurrentCell = g.Rows(g.NewRowIndex).Cells(0)
+                   g.BeginEdit(False)
+                   g.EditingControl.Text = "3"
+                   Answer(Sub() GetType(DataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {Keys.Tab}), OK)
+                   Assert.False(f.IsDisposed)
+                   Assert.Equal(5, g.RowCount)
+                   Assert.Equal("", g.GetSQL.Trim)
+                   CloseGrid(f)
+               End Sub)
+    End Sub
 End Class
