@@ -1114,7 +1114,7 @@ Partial Public Class DataGridViewEx
             AddedForEdit = False
             Dim v As Object = Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
             If v Is Nothing OrElse v Is DBNull.Value OrElse v.ToString = "" Then
-                CType(Me.Rows(e.RowIndex).DataBoundItem, DataRowView).Row.Delete()
+                CType(Me.Rows(e.RowIndex).DataBoundItem, DataRowView).Delete()
                 Me.OnSelectionChanged(EventArgs.Empty)
             Else
                 MyBase.OnCellEndEdit(e)
@@ -1133,9 +1133,11 @@ Partial Public Class DataGridViewEx
     ''' end, which the list turns into its last row and the grid follows into the row above; its
     ''' own adding of the row leaves blank rows behind or throws. So under Mono the cell first goes
     ''' to the row above, the grid adds no row on entering the line, and an edit there adds the row
-    ''' to the table and goes on in it, raising the events in the order of the .NET grid
-    ''' (CellBeginEdit on the line, then RowsAdded for the next line). Mono also starts an edit for
-    ''' keys such as Ctrl+S; a row added for an edit that ends with nothing typed is taken out again.
+    ''' to the table's view (AddNew: as on .NET it stays at the end of a sorted view until it is
+    ''' left, and then goes into the table) and goes on in it, raising the events in the order of
+    ''' the .NET grid (CellBeginEdit on the line, then RowsAdded for the next line). Mono also starts
+    ''' an edit for keys such as Ctrl+S; a row added for an edit that ends with nothing typed is
+    ''' taken out again.
     ''' </summary>
     Private AddingRow As Boolean
     Private AddedForEdit As Boolean
@@ -1151,7 +1153,12 @@ Partial Public Class DataGridViewEx
             MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex - 1, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
             AddingRow = False
         End If
-        Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+        Dim r As Boolean = MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+        ' The row added for an edit goes into the table when it is left (or the next one is added),
+        ' and the table's view reports it added again: Mono's grid adds a row for that, one too many.
+        Dim dt As DataTable = TryCast(Me.DataSource, DataTable)
+        If OnMono AndAlso dt IsNot Nothing AndAlso Me.RowCount - 1 > dt.DefaultView.Count AndAlso Me.CurrentCellAddress.Y < Me.NewRowIndex - 1 Then Me.Rows.RemoveAt(Me.NewRowIndex - 1)
+        Return r
     End Function
 
     Protected Overrides Sub OnUserAddedRow(e As DataGridViewRowEventArgs)
@@ -1165,7 +1172,7 @@ Partial Public Class DataGridViewEx
         If e.Cancel OrElse Not OnMono OrElse dt Is Nothing OrElse e.RowIndex <> Me.NewRowIndex Then Return
         e.Cancel = True
         AddingRow = True
-        dt.Rows.Add(dt.NewRow())
+        dt.DefaultView.AddNew()
         Me.CurrentCell = Me.Rows(e.RowIndex).Cells(e.ColumnIndex)
         Me.BeginEdit(False)
         Me.OnRowsAdded(New DataGridViewRowsAddedEventArgs(Me.NewRowIndex, 1))

@@ -518,4 +518,23 @@ Public Class GridTests
                    CloseGrid(f)
                End Sub)
     End Sub
+    '並べ替えたグリッドの新規行に入力した行は、入力のとおり INSERT され、他の行は変わらない
+    <Fact>
+    Public Sub NewRowOfSortedGridInsertedAsTyped()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   For i As Integer = 1 To 2
+                       GetType(DataGridView).GetMethod("OnColumnHeaderMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellMouseEventArgs(2, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))})
+                   Next
+                   SetCell(g, g.NewRowIndex, 0, 8)
+                   SetCell(g, 4, 1, "kiwi")
+                   g.CurrentCell = g.Rows(0).Cells(1)
+                   Assert.Equal(6, g.RowCount)
+                   Answer(Sub() Main.btn_Save.PerformButtonClick(), OK)
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("1,apple,1.5,red;2,banana,0.5,;3,cherry,3,c;4,date,2,d;8,kiwi,,", Rows(db, "SELECT * FROM items"))
+    End Sub
 End Class
