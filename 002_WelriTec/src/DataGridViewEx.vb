@@ -1141,6 +1141,7 @@ Partial Public Class DataGridViewEx
     ''' </summary>
     Private AddingRow As Boolean
     Private AddedForEdit As Boolean
+    Private AddedRowView As DataRowView
 
     Protected Overrides Function SetCurrentCellAddressCore(columnIndex As Integer, rowIndex As Integer, setAnchorCellAddress As Boolean, validateCurrentCell As Boolean, throughMouseClick As Boolean) As Boolean
         ' Ending the edit may take the added row out again, and Mono's grid takes the cell to go to
@@ -1157,7 +1158,10 @@ Partial Public Class DataGridViewEx
         ' The row added for an edit goes into the table when it is left (or the next one is added),
         ' and the table's view reports it added again: Mono's grid adds a row for that, one too many.
         Dim dt As DataTable = TryCast(Me.DataSource, DataTable)
-        If OnMono AndAlso dt IsNot Nothing AndAlso Me.RowCount - 1 > dt.DefaultView.Count AndAlso Me.CurrentCellAddress.Y < Me.NewRowIndex - 1 Then Me.Rows.RemoveAt(Me.NewRowIndex - 1)
+        If OnMono AndAlso AddedRowView IsNot Nothing AndAlso Not AddedRowView.IsNew AndAlso AddedRowView.Row.RowState <> DataRowState.Detached AndAlso dt IsNot Nothing AndAlso Me.RowCount - 1 > dt.DefaultView.Count AndAlso Me.CurrentCellAddress.Y < Me.NewRowIndex - 1 Then
+            Me.Rows.RemoveAt(Me.NewRowIndex - 1)
+            AddedRowView = Nothing
+        End If
         Return r
     End Function
 
@@ -1172,7 +1176,7 @@ Partial Public Class DataGridViewEx
         If e.Cancel OrElse Not OnMono OrElse dt Is Nothing OrElse e.RowIndex <> Me.NewRowIndex Then Return
         e.Cancel = True
         AddingRow = True
-        dt.DefaultView.AddNew()
+        AddedRowView = dt.DefaultView.AddNew()
         Me.CurrentCell = Me.Rows(e.RowIndex).Cells(e.ColumnIndex)
         Me.BeginEdit(False)
         Me.OnRowsAdded(New DataGridViewRowsAddedEventArgs(Me.NewRowIndex, 1))

@@ -467,20 +467,23 @@ Public Class GridTests
                End Sub)
         Assert.Equal("5,fig,,", Rows(db, "SELECT * FROM items WHERE id > 4"))
     End Sub
-    '行見出しのメニューで削除した行は、保存の後もグリッドに戻らない。行数の表示は削除の後の行数
+    '行見出しのメニューで削除した行だけがグリッドから消え（今のセルが下の行でも）、保存の後も戻らない。行数の表示は削除の後の行数
     <Fact>
     Public Sub DeletedRowsStayGoneAfterSave()
         Dim db As String = MakeDB()
         UI.Run(Sub()
                    Dim f As Form_DataGridView = OpenGrid(db, "items")
                    Dim g As DataGridViewEx = f.dgv
+                   Dim shown As Func(Of String) = Function() String.Join(",", Enumerable.Range(0, g.RowCount - 1).Select(Function(r) g.Rows(r).Cells(0).Value))
+                   g.CurrentCell = g.Rows(2).Cells(1)
                    g.ClearSelection()
                    g.Rows(1).Selected = True
                    g.Rows(3).Selected = True
                    f.ContextMenu_DeleteRow.PerformClick()
                    Assert.Equal("2", f.ToolStripLabel2.Text)
+                   Assert.Equal("1,3", shown())
                    Answer(Sub() Main.btn_Save.PerformButtonClick(), OK)
-                   Assert.Equal("1,3", String.Join(",", Enumerable.Range(0, g.RowCount - 1).Select(Function(r) g.Rows(r).Cells(0).Value)))
+                   Assert.Equal("1,3", shown())
                    CloseGrid(f)
                End Sub)
         Assert.Equal("1;3", Rows(db, "SELECT id FROM items"))
