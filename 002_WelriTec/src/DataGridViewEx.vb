@@ -338,6 +338,9 @@ Partial Public Class DataGridViewEx
             Me.Columns("WelriTec_Command").Visible = False
             Me.Columns("WelriTec_Where").Visible = False
             Me.Modified = False
+            ' The deletes are in the file now: the next save writes only what is done after.
+            Me.DeleteItemsSQL.Clear()
+            Me.AllDeleteFlg = False
             If ShowMsg Then MsgBox(Trim(Me.Tab.Text) & "の変更を保存しました。", MsgBoxStyle.Information)
 
             ToolBtn_ALLSaveEnable()
@@ -601,6 +604,9 @@ Partial Public Class DataGridViewEx
 
         Me.CurrentCell = sel
         Me.CurrentCell.Selected = True
+        ' Under Mono a row typed into the new-row line goes into the table when a row above is
+        ' entered (SetCurrentCellAddressCore), which the moves above cannot do for the only row.
+        If OnMono Then Me.BindingContext(Me.DataSource, Me.DataMember).EndCurrentEdit()
 
         Dim dt As DataTable = Me.DataSource
         ' Deleted rows are left out because reading a field of a deleted DataRow throws. Rows

@@ -56,7 +56,10 @@ Partial Public Class Form_DataGridView
         Dim tbName As String = Trim(SelectedDGV.Tab.Text)
         If MsgBox(tbName & "内のデータをすべて削除します。よろしいですか？", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question) = MsgBoxResult.Ok Then
             SelectedDGV.AllDeleteFlg = True
-            SelectedDGV.DataSource = CType(SelectedDGV.DataSource, DataTable).Clone()
+            ' Mono's grid, bound anew, would show the hidden helper columns again, so the rows are
+            ' cleared in place. As it lets them go it clears the current cell and then the selection,
+            ' and SelectionChanged fails on the missing cell: the selection goes first.
+            If OnMono Then SelectedDGV.ClearSelection() : CType(SelectedDGV.DataSource, DataTable).Rows.Clear() Else SelectedDGV.DataSource = CType(SelectedDGV.DataSource, DataTable).Clone()
             DirectCast(SelectedDGV.DataSource, System.Data.DataTable).AcceptChanges()
             dgv.DeleteItemsSQL = New List(Of String)
             dgv.Modified = True

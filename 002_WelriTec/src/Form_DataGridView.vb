@@ -332,6 +332,7 @@ Partial Public Class Form_DataGridView
                 dtvT.RowFilter = d.IndiviFilter
                 PlusColumns(d)
                 d.DeleteItemsSQL.Clear()
+                d.AllDeleteFlg = False
                 d.Modified = False
                 ToolBtn_ALLSaveEnable()
                 If d.PrimaryName IsNot Nothing AndAlso d.PrimaryName.Length > 0 Then

@@ -540,4 +540,55 @@ Public Class GridTests
                End Sub)
         Assert.Equal("1,apple,1.5,red;2,banana,0.5,;3,cherry,3,c;4,date,2,d;8,kiwi,,", Rows(db, "SELECT * FROM items"))
     End Sub
+    '行の削除やすべてのデータを削除の後は、保存（または再読込）の後の保存はその後の変更だけを書き、間に保存した行は残る
+    <Fact>
+    Public Sub SavesAfterDeletesKeepRowsSavedBetween()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   g.ClearSelection()
+                   g.Rows(2).Selected = True
+                   f.ContextMenu_DeleteRow.PerformClick()
+                   Answer(Sub() f.ToolBtn_ALLSave.PerformClick(), OK)
+                   SetCell(g, g.NewRowIndex, 0, 3)
+                   Answer(Sub() f.ToolBtn_ALLSave.PerformClick(), OK)
+                   SetCell(g, 0, 3, "pink")
+                   Answer(Sub() f.ToolBtn_ALLSave.PerformClick(), OK)
+                   Assert.Equal("1;2;3;4", Rows(db, "SELECT id FROM items"))
+                   Answer(Sub() f.ToolStripMenuItem8.PerformClick(), OK)
+                   Answer(Sub() f.ToolBtn_ALLSave.PerformClick(), OK)
+                   SetCell(g, g.NewRowIndex, 0, 7)
+                   Answer(Sub() f.ToolBtn_ALLSave.PerformClick(), OK)
+                   SetCell(g, 0, 1, "kiwi")
+                   Answer(Sub() f.ToolBtn_ALLSave.PerformClick(), OK)
+                   Assert.Equal("7,kiwi,,", Rows(db, "SELECT * FROM items"))
+                   Answer(Sub() f.ToolStripMenuItem8.PerformClick(), OK)
+                   Answer(Sub() f.ToolStripButton5.PerformClick(), Sub(d) d.DialogResult = DialogResult.Yes)
+                   SetCell(g, 0, 3, "sour")
+                   Answer(Sub() f.ToolBtn_ALLSave.PerformClick(), OK)
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("7,kiwi,,sour", Rows(db, "SELECT * FROM items"))
+    End Sub
+    '行を選んだ行見出しのメニューのすべてのデータを削除はグリッドを空にし（補助の列は隠れたまま）、保存でテーブルも空になる。その後入れた行は保存される
+    <Fact>
+    Public Sub DeleteAllFromRowHeaderMenuEmptiesGrid()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   g.ClearSelection()
+                   g.Rows(1).Selected = True
+                   Answer(Sub() f.ToolStripMenuItem8.PerformClick(), OK)
+                   Assert.Equal(1, g.RowCount)
+                   Assert.Equal(4, g.Columns.Cast(Of DataGridViewColumn).Count(Function(c) c.Visible))
+                   Answer(Sub() f.ToolBtn_ALLSave.PerformClick(), OK)
+                   Assert.Equal("", Rows(db, "SELECT * FROM items"))
+                   SetCell(g, g.NewRowIndex, 1, "kiwi")
+                   Answer(Sub() f.ToolBtn_ALLSave.PerformClick(), OK)
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("5,kiwi,,", Rows(db, "SELECT * FROM items"))
+    End Sub
 End Class
