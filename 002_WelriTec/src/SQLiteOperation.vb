@@ -971,7 +971,7 @@ Partial Public Class SQLiteOperation
         If bl_New = True Then New_s = "New=True;"
 
 
-        Dim walMode As String = ""
+        Dim walMode As String = "Journal Mode=Delete;"
         If wal = True Then walMode = "Journal Mode=WAL;"
 
         Dim legacyFormat_s As String = ""
@@ -986,7 +986,7 @@ Partial Public Class SQLiteOperation
             Text_ = "UTF8Encoding=False;"
         End If
         If UseUTF16 = True Then
-            Text_ += "UTF16Encoding=True;"
+            Text_ += "UseUTF16Encoding=True;"
         Else
             Text_ += "UTF16Encoding=False;"
         End If
@@ -1500,11 +1500,11 @@ Partial Public Class SQLiteOperation
 
     Public Sub New(ByVal Password_ As String, ByVal Legacy As Boolean, ByVal UseForein As Boolean)
         Me.New(Password_, _
-               False, _
-               False, _
+               InStr(Enc, "UTF8Encoding=True") > 0, _
+               InStr(Enc, "UTF16Encoding=True") > 0, _
                True, _
                2000, _
-               SynchronousType.Normal, _
+               If(Syn = "Full", SynchronousType.Full, If(Syn = "Off", SynchronousType.Off, SynchronousType.Normal)), _
                1024, _
                True, _
                False, _

@@ -59,6 +59,15 @@ Public Class OpenDatabaseTests
         g.Rows(0).Selected = False
     End Sub
 
+    'オプション（ツール → オプション）で設定を変えてOK
+    Private Shared Sub SetOption(ByVal change As Action(Of Form_Option))
+        OnModal(Function(f) TypeOf f Is Form_Option, Sub(f)
+                                                         change(f)
+                                                         CType(f, Form_Option).OK_Button.PerformClick()
+                                                     End Sub)
+        Main.Menu_Option.PerformClick()
+    End Sub
+
     'Form_Tablesでそのファイルのタブを選ぶ（閉じる）
     Private Shared Sub SelectDB(ByVal file As String)
         Tables.TabControl1.SelectedIndex = Tables.TabControl1.TabPages.Cast(Of TabPageEX).ToList.FindIndex(Function(t) t.SQLiteFileName = file)
@@ -163,6 +172,45 @@ Public Class OpenDatabaseTests
                    CloseDB(n)
                End Sub)
         Assert.Equal("CREATE TABLE [first] ([id] INTEGER," & vbCrLf & "[name] VARCHAR(20) NOT NULL DEFAULT 'x' UNIQUE," & vbCrLf & "PRIMARY KEY(id)" & vbCrLf & ")", Rows(n, "SELECT sql FROM sqlite_master WHERE type = 'table'"))
+    End Sub
+
+    '文字コードにUTF-16を選んだ後に新規作成したデータベースはUTF-16で作られる
+    <Fact>
+    Public Sub NewDatabaseTakesChosenEncoding()
+        Dim n As String = Path.Combine(Folder, "u.db")
+        UI.Run(Sub()
+                   UI.StartProgram()
+                   SetOption(Sub(o) o.ComboBox3.SelectedIndex = 2)
+                   Try
+                       Answer(Sub() Main.Menu_NewDB.PerformClick(), Input("first"), FieldRows({"id", "INTEGER", Nothing, "OK", "OK", Nothing, True, False, ""}), Pick(n))
+                       CloseDB(n)
+                   Finally
+                       SetOption(Sub(o) o.ComboBox3.SelectedIndex = 0)
+                   End Try
+               End Sub)
+        Assert.Equal("UTF-16le", Rows(n, "PRAGMA encoding"))
+    End Sub
+
+    'ジャーナルモードをWALからDELETEに戻すと、WALで作ったファイルもプログラムで開いた後はDELETEになる
+    <Fact>
+    Public Sub JournalModeBackToDelete()
+        Dim a As String = Path.Combine(Folder, "a.db")
+        UI.Run(Sub()
+                   UI.StartProgram()
+                   SetOption(Sub(o) o.ComboBox6.SelectedIndex = 1)
+                   Try
+                       MakeDB("a.db")
+                   Finally
+                       SetOption(Sub(o) o.ComboBox6.SelectedIndex = 0)
+                   End Try
+                   OpenDB(a, "", False, "")
+                   CloseDB(a)
+               End Sub)
+        '読むだけの接続（ジャーナルモードを指定しない）で確かめる
+        Using c As New System.Data.SQLite.SQLiteConnection("Data Source=" & a)
+            c.Open()
+            Assert.Equal("delete", New System.Data.SQLite.SQLiteCommand("PRAGMA journal_mode", c).ExecuteScalar())
+        End Using
     End Sub
 
     '2つ目のデータベースで：インデックス付きの新しいテーブル、名前の変更、コピー（名前を括らずに作った、TABLE の中にもある名前のテーブル）、削除、インデックスの再作成
