@@ -836,6 +836,9 @@ Partial Public Class DataGridViewEx
                 ' which drops the settings made on them before.
                 Me.BindingContext = New BindingContext
                 Me.CreateControl()
+                ' Mono's grid keeps its rows at the default font's height and draws no text in a row too
+                ' low for the font: the rows get the height the default row has for its font.
+                If OnMono AndAlso DfltFnt IsNot Nothing Then Me.RowTemplate.Height = DfltFnt.Height + 9
                 Me.DataSource = dt
                 Me._Comments = sqlift.GetComments(Me.SQLiteFileName, TBName)
 
@@ -870,6 +873,8 @@ Partial Public Class DataGridViewEx
         If Not DfltFnt Is Nothing Then
             Me.Font = DfltFnt
             Me.ForeColor = FntColor
+            ' Mono's grid does not carry its Font to the cell and header styles as the .NET grid does.
+            If OnMono Then Me.DefaultCellStyle.Font = DfltFnt : Me.ColumnHeadersDefaultCellStyle.Font = DfltFnt : Me.RowHeadersDefaultCellStyle.Font = DfltFnt
         End If
         Me.AllowDrop = True
         Me.SortType = SortOrder.None

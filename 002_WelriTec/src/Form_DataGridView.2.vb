@@ -681,6 +681,8 @@ FindPath:
             End If
 
             dgv.AutoResizeColumnHeadersHeight()
+            ' Mono sizes the headers to the text height alone, too low for it to draw a larger font.
+            If OnMono Then dgv.ColumnHeadersHeight = Math.Max(dgv.ColumnHeadersHeight, dgv.ColumnHeadersDefaultCellStyle.Font.Height + 5)
         End If
 
     End Sub
