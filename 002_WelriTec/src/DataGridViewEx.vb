@@ -1153,11 +1153,36 @@ Partial Public Class DataGridViewEx
     Private AddingRow As Boolean
     Private AddedForEdit As Boolean
     Private AddedRowView As DataRowView
+    Private HeldRowView As DataRowView
+    Private SelectFrom As Integer = -1, SelectTo As Integer
+
+    ''' <summary>
+    ''' After a held row left above the cell gone to (see SetCurrentCellAddressCore), Mono's grid
+    ''' selects the cell at the row index it first asked for, the row below; the cell gone to is
+    ''' selected instead.
+    ''' </summary>
+    Protected Overrides Sub SetSelectedCellCore(columnIndex As Integer, rowIndex As Integer, selected As Boolean)
+        If selected AndAlso rowIndex = SelectFrom AndAlso Me.CurrentCellAddress.Y = SelectTo Then rowIndex = SelectTo : SelectFrom = -1
+        MyBase.SetSelectedCellCore(columnIndex, rowIndex, selected)
+    End Sub
 
     Protected Overrides Function SetCurrentCellAddressCore(columnIndex As Integer, rowIndex As Integer, setAnchorCellAddress As Boolean, validateCurrentCell As Boolean, throughMouseClick As Boolean) As Boolean
-        ' Ending the edit may take the added row out again, and Mono's grid takes the cell to go to
-        ' before it ends the edit, so here the edit ends first.
-        If OnMono AndAlso AddedForEdit AndAlso Me.IsCurrentCellInEditMode AndAlso Not Me.EndEdit() Then Return False
+        ' Ending the edit may take the added row out again, or save it (編集の度に保存する) and so
+        ' renew the grid's rows, and Mono's grid takes the cell to go to before it ends the edit, so
+        ' here the edit ends first.
+        If OnMono AndAlso (AddedForEdit OrElse SequentialSave) AndAlso Me.IsCurrentCellInEditMode AndAlso Not Me.EndEdit() Then Return False
+        ' A row held in edit (see OnCellBeginEdit) ends it when the cell goes to another row, before
+        ' the grid goes on: a row that leaves the filter then is taken out, and the cell goes to the
+        ' row it was going to.
+        If HeldRowView IsNot Nothing AndAlso (rowIndex < 0 OrElse Me.Rows(rowIndex).DataBoundItem IsNot HeldRowView) Then
+            Dim rv As DataRowView = HeldRowView
+            SelectFrom = -1
+            Dim target As DataGridViewRow = If(rowIndex < 0, Nothing, Me.Rows(rowIndex))
+            If Not Me.EndEdit() Then Return False
+            HeldRowView = Nothing
+            rv.EndEdit()
+            If target IsNot Nothing AndAlso target.Index >= 0 AndAlso target.Index <> rowIndex Then SelectFrom = rowIndex : rowIndex = target.Index : SelectTo = rowIndex
+        End If
         Dim cm As CurrencyManager = Nothing
         If OnMono AndAlso Not AddingRow AndAlso Me.DataSource IsNot Nothing AndAlso rowIndex > 0 AndAlso rowIndex = Me.NewRowIndex Then cm = TryCast(Me.BindingContext(Me.DataSource, Me.DataMember), CurrencyManager)
         If cm IsNot Nothing AndAlso cm.Count = rowIndex AndAlso cm.Position <> rowIndex - 1 Then
@@ -1184,6 +1209,11 @@ Partial Public Class DataGridViewEx
         If AddingRow Then Return
         MyBase.OnCellBeginEdit(e)
         Dim dt As DataTable = TryCast(Me.DataSource, DataTable)
+        ' The .NET grid keeps an edited row's values proposed until the row is left; Mono's grid
+        ' does not, and a row that no longer matches the filter is taken out while its cell is edited.
+        ' (編集の度に保存する saves, and so ends, the row's edit as the cell's edit ends.)
+        Dim rv As DataRowView = If(OnMono AndAlso Not SequentialSave AndAlso Not e.Cancel AndAlso dt IsNot Nothing AndAlso e.RowIndex <> Me.NewRowIndex, TryCast(Me.Rows(e.RowIndex).DataBoundItem, DataRowView), Nothing)
+        If rv IsNot Nothing AndAlso Not rv.IsNew Then HeldRowView = rv : rv.BeginEdit()
         If e.Cancel OrElse Not OnMono OrElse dt Is Nothing OrElse e.RowIndex <> Me.NewRowIndex Then Return
         e.Cancel = True
         AddingRow = True

@@ -591,4 +591,59 @@ Public Class GridTests
                End Sub)
         Assert.Equal("5,kiwi,,", Rows(db, "SELECT * FROM items"))
     End Sub
+    '編集の度に保存する（オプションで選ぶ）：編集はすぐファイルに入り、Tab で次のセルに移った後もグリッドは使える
+    <Fact>
+    Public Sub SequentialSaveThenTabMovesOn()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   Answer(Sub() Main.Menu_Option.PerformClick(), Sub(d)
+                                                                      CType(d, Form_Option).CheckBox1.Checked = True
+                                                                      CType(d, Form_Option).OK_Button.PerformClick()
+                                                                  End Sub)
+                   Try
+                       g.CurrentCell = g.Rows(0).Cells(1)
+                       g.BeginEdit(False)
+                       g.EditingControl.Text = "apricot"
+                       GetType(DataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {Keys.Tab})
+                   Finally
+                       SequentialSave = False
+                   End Try
+                   Assert.Equal("apricot", Rows(db, "SELECT name FROM items WHERE id = 1"))
+                   Assert.Equal(New Drawing.Point(2, 0), g.CurrentCellAddress)
+                   SetCell(g, 1, 1, "berry")
+                   Answer(Sub() f.ToolBtn_ALLSave.PerformClick(), OK)
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("apricot;berry", Rows(db, "SELECT name FROM items WHERE id < 3"))
+    End Sub
+    'フィルタ中に編集した行を隠さない を切（オプションで選ぶ）にすると、フィルタに合わなくなるよう編集した行は Enter でグリッドから消え（セルは次の行へ移り、そのセルが選ばれる）、保存ボタンで書く
+    <Fact>
+    Public Sub EditedRowLeavesFilterAndIsSaved()
+        Dim db As String = MakeDB()
+        Call New SQLiteOperation("", False).RunQuery(db, "INSERT INTO items VALUES(5,'elder',1,'red')", True)
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   Answer(Sub() Main.Menu_Option.PerformClick(), Sub(d)
+                                                                      CType(d, Form_Option).CheckBox5.Checked = False
+                                                                      CType(d, Form_Option).OK_Button.PerformClick()
+                                                                  End Sub)
+                   g.CurrentCell = g.Rows(0).Cells(3)
+                   RightMouse(g, "OnMouseDown", 3, 0)
+                   f.Menu_FilterON.PerformClick()
+                   Assert.Equal(3, g.RowCount)
+                   g.CurrentCell = g.Rows(0).Cells(3)
+                   g.BeginEdit(False)
+                   g.EditingControl.Text = "blue"
+                   Answer(Sub() GetType(DataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {Keys.Enter}))
+                   Assert.Equal("5", String.Join(",", Enumerable.Range(0, g.RowCount - 1).Select(Function(r) g.Rows(r).Cells(0).Value)))
+                   Assert.Equal(New Drawing.Point(3, 0), g.CurrentCellAddress)
+                   Assert.Equal({g.CurrentCell}, g.SelectedCells.Cast(Of DataGridViewCell))
+                   Answer(Sub() f.ToolBtn_ALLSave.PerformClick(), OK)
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("blue;red", Rows(db, "SELECT note FROM items WHERE id IN (1, 5)"))
+    End Sub
 End Class
