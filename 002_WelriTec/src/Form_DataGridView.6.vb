@@ -623,8 +623,8 @@ Partial Public Class Form_DataGridView
     End Sub
 
     Private Sub ToolStripMenuItem18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        ' None is handled like Ascending inside MySort, so this sorts descending.
-        MySort(HeaderIndex, SortOrder.None)
+        ' MySort applies the opposite of the order passed, so Descending sorts ascending.
+        MySort(HeaderIndex, SortOrder.Descending)
     End Sub
 
     Private Sub ToolStripMenuItem19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

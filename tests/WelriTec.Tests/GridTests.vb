@@ -646,4 +646,18 @@ Public Class GridTests
                End Sub)
         Assert.Equal("blue;red", Rows(db, "SELECT note FROM items WHERE id IN (1, 5)"))
     End Sub
+    '列見出しのメニューの並べ替えは昇順に並べる
+    <Fact>
+    Public Sub HeaderMenuSortSortsAscending()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   RightMouse(g, "OnMouseUp", 2, -1)
+                   f.ToolStripMenuItem18.PerformClick()
+                   f.ContextMenuStrip5.Close()
+                   Assert.Equal("0.5,1.5,2,3", String.Join(",", Enumerable.Range(0, g.RowCount - 1).Select(Function(r) g.Rows(r).Cells(2).Value)))
+                   CloseGrid(f)
+               End Sub)
+    End Sub
 End Class
