@@ -185,9 +185,10 @@ Partial Public Class Form_DataGridView
                     Dim table As DataTable = _SQLiteOperation.RunSQL(SQLiteFileName, sqlstring, Nothing).Tables(0)
 
                     table.TableName = Name
+                    ' As in the opened table, a ROWID column stands before the helper columns, which
+                    ' the saves count with it (PlusColumnCount).
+                    If Not table.Columns.Contains("ROWID") Then table.Columns.Add("ROWID")
                     SelectedDGV.DataSource = table
-
-                    PlusColumns(SelectedDGV)
 
                     Dim DType(table.Columns.Count - 1) As SQLite.Data.Type
                     For i As Integer = 0 To table.Columns.Count - 1
@@ -197,6 +198,8 @@ Partial Public Class Form_DataGridView
                             End If
                         Next
                     Next
+
+                    PlusColumns(SelectedDGV)
 
                     If AutoVaccum = True Then
                         _SQLiteOperation.Vacuum(SQLiteFileName)

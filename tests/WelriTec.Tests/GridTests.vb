@@ -660,4 +660,20 @@ Public Class GridTests
                    CloseGrid(f)
                End Sub)
     End Sub
+    'SQL入力欄のSELECTは開いた時のとおり主キーの見出しを太字にし、出した行の編集は保存ボタンで書く
+    <Fact>
+    Public Sub RowEditedAfterSqlPaneSelectSaved()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Main.Menu_ShowSQLWindow.PerformClick()
+                   f.TextBox2.Text = "SELECT * FROM items WHERE price > 1"
+                   f.ToolStripButton1.PerformClick()
+                   Assert.True(f.dgv.Columns(0).HeaderCell.Style.Font?.Bold)
+                   SetCell(f.dgv, 1, 3, "violet")
+                   Answer(Sub() Main.btn_Save.PerformButtonClick(), OK)
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("3,cherry,3,violet", Rows(db, "SELECT * FROM items WHERE id = 3"))
+    End Sub
 End Class
