@@ -64,9 +64,15 @@ Partial Public Class DataGridViewEx
     Protected Overrides Function ProcessDataGridViewKey(ByVal e As System.Windows.Forms.KeyEventArgs) As System.Boolean
         ' Mono's Escape cancels the edit without CellEndEdit: in a row added for the edit it ends
         ' as an edit with nothing typed (OnCellEndEdit), and the cell stays in the new-row line.
-        If OnMono AndAlso AddedForEdit AndAlso e.KeyCode = Keys.Escape AndAlso MyBase.ProcessDataGridViewKey(e) Then
-            Me.OnCellEndEdit(New DataGridViewCellEventArgs(Me.CurrentCell.ColumnIndex, Me.CurrentCell.RowIndex))
-            Me.CurrentCell = Me.Rows(Me.NewRowIndex).Cells(Me.CurrentCell.ColumnIndex)
+        ' The edit's text box is let go of, as the form does on CellEndEdit, and the grid takes the
+        ' focus the hidden editor kept, so the cell menu, copy and keys act on the cells again.
+        If OnMono AndAlso e.KeyCode = Keys.Escape AndAlso Me.IsCurrentCellInEditMode AndAlso MyBase.ProcessDataGridViewKey(e) Then
+            If AddedForEdit Then
+                Me.OnCellEndEdit(New DataGridViewCellEventArgs(Me.CurrentCell.ColumnIndex, Me.CurrentCell.RowIndex))
+                Me.CurrentCell = Me.Rows(Me.NewRowIndex).Cells(Me.CurrentCell.ColumnIndex)
+            End If
+            _EditTextBox = Nothing
+            Me.Focus()
             Return True
         End If
 
