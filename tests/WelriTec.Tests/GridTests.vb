@@ -598,10 +598,7 @@ Public Class GridTests
         UI.Run(Sub()
                    Dim f As Form_DataGridView = OpenGrid(db, "items")
                    Dim g As DataGridViewEx = f.dgv
-                   Answer(Sub() Main.Menu_Option.PerformClick(), Sub(d)
-                                                                      CType(d, Form_Option).CheckBox1.Checked = True
-                                                                      CType(d, Form_Option).OK_Button.PerformClick()
-                                                                  End Sub)
+                   SetOption(Sub(o) o.CheckBox1.Checked = True)
                    Try
                        g.CurrentCell = g.Rows(0).Cells(1)
                        g.BeginEdit(False)
@@ -626,10 +623,7 @@ Public Class GridTests
         UI.Run(Sub()
                    Dim f As Form_DataGridView = OpenGrid(db, "items")
                    Dim g As DataGridViewEx = f.dgv
-                   Answer(Sub() Main.Menu_Option.PerformClick(), Sub(d)
-                                                                      CType(d, Form_Option).CheckBox5.Checked = False
-                                                                      CType(d, Form_Option).OK_Button.PerformClick()
-                                                                  End Sub)
+                   SetOption(Sub(o) o.CheckBox5.Checked = False)
                    g.CurrentCell = g.Rows(0).Cells(3)
                    RightMouse(g, "OnMouseDown", 3, 0)
                    f.Menu_FilterON.PerformClick()

@@ -73,6 +73,14 @@ Friend Module Answers
                End Sub
     End Function
 
+    'オプション（ツール → オプション）で設定を変えてOK
+    Public Sub SetOption(ByVal change As Action(Of Form_Option))
+        Answer(Sub() Main.Menu_Option.PerformClick(), Sub(f)
+                                                           change(f)
+                                                           CType(f, Form_Option).OK_Button.PerformClick()
+                                                       End Sub)
+    End Sub
+
     Public ReadOnly Property Main As Form_Main
         Get
             Return Global.WelriTec.My.MyProject.Forms.Form_Main

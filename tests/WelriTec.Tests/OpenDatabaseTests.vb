@@ -59,15 +59,6 @@ Public Class OpenDatabaseTests
         g.Rows(0).Selected = False
     End Sub
 
-    'オプション（ツール → オプション）で設定を変えてOK
-    Private Shared Sub SetOption(ByVal change As Action(Of Form_Option))
-        OnModal(Function(f) TypeOf f Is Form_Option, Sub(f)
-                                                         change(f)
-                                                         CType(f, Form_Option).OK_Button.PerformClick()
-                                                     End Sub)
-        Main.Menu_Option.PerformClick()
-    End Sub
-
     'Form_Tablesでそのファイルのタブを選ぶ（閉じる）
     Private Shared Sub SelectDB(ByVal file As String)
         Tables.TabControl1.SelectedIndex = Tables.TabControl1.TabPages.Cast(Of TabPageEX).ToList.FindIndex(Function(t) t.SQLiteFileName = file)
