@@ -402,7 +402,7 @@ Partial Public Class Form_DataGridView
                 ToolStripMenuItem3.Enabled = dgv.Modified 'ビューの場合
 
                 If dgv.CurrentCell IsNot Nothing AndAlso dgv.FieldsInfo(dgv.CurrentCell.ColumnIndex).DataType <> Data.Type.BLOB Then
-                    If dgv.CurrentCell.Value IsNot DBNull.Value Then
+                    If dgv.CurrentCell.Value IsNot DBNull.Value AndAlso dgv.CurrentCell.Value IsNot Nothing Then
                         Dim targetValue As String
                         targetValue = dgv.CurrentCell.Value
                         ' The checks run in order: mail, then URL, then path. A URL holding
@@ -484,7 +484,7 @@ FindPath:
 
                 Else
                     If dgv.SelectedCells.Count = 1 Then
-                        If dgv.CurrentCell.Value IsNot DBNull.Value Then
+                        If dgv.CurrentCell.Value IsNot DBNull.Value AndAlso dgv.CurrentCell.Value IsNot Nothing Then
                             FilterString = dgv.CurrentCell.Value.ToString
                         Else
                             ' NULL is shown as "(null)" in the menu text.

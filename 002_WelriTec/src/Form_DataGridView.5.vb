@@ -144,7 +144,6 @@ Partial Public Class Form_DataGridView
     Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
         If TextBox2.Text <> "" Then
             Run_SQL(TextBox2.Text)
-            ListBox1.Items.Add(TextBox2.Text)
         End If
     End Sub
 

@@ -284,7 +284,7 @@ Public Class GridTests
                    f.TextBox2.AppendText("price > 1")
                    f.ToolStripButton1.PerformClick()
                    Assert.Equal(4, f.dgv.RowCount)
-                   Assert.Contains("SELECT * FROM [items] WHERE price > 1", f.ListBox1.Items.Cast(Of String))
+                   Assert.Single(f.ListBox1.Items.Cast(Of String).Where(Function(q) q = "SELECT * FROM [items] WHERE price > 1"))
                    Answer(Sub() f.ToolStripButton2.PerformClick(), Pick(sql), OK)
                    f.ToolStripButton4.PerformClick()
                    Answer(Sub() f.ToolStripButton3.PerformClick(), Pick(sql))
@@ -669,5 +669,19 @@ Public Class GridTests
                    CloseGrid(f)
                End Sub)
         Assert.Equal("3,cherry,3,violet", Rows(db, "SELECT * FROM items WHERE id = 3"))
+    End Sub
+    '新しい行（* の行）のセルを右クリックしてもセルのメニューが開く
+    <Fact>
+    Public Sub CellMenuOpensOnNewRowLine()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   f.dgv.CurrentCell = f.dgv.Rows(0).Cells(1)
+                   RightMouse(f.dgv, "OnMouseDown", 1, f.dgv.NewRowIndex)
+                   RightMouse(f.dgv, "OnMouseUp", 1, f.dgv.NewRowIndex)
+                   Assert.True(f.ContextMenuStrip1.Visible)
+                   f.ContextMenuStrip1.Close()
+                   CloseGrid(f)
+               End Sub)
     End Sub
 End Class
