@@ -124,7 +124,7 @@ Partial Public Class Form_DataGridView : Inherits System.Windows.Forms.Form
             ' grid's edit cycle and is committed by EndEdit.
             dgv.CurrentCell = c
             dgv.BeginEdit(False)
-            c.Value = datetime
+            dgv.CurrentCell.Value = datetime
             dgv.EndEdit()
         Next i
 
@@ -140,7 +140,7 @@ Partial Public Class Form_DataGridView : Inherits System.Windows.Forms.Form
             Dim c As DataGridViewCell = CellLst(i)
             dgv.CurrentCell = c
             dgv.BeginEdit(False)
-            c.Value = datetime
+            dgv.CurrentCell.Value = datetime
             dgv.EndEdit()
         Next i
     End Sub
@@ -155,7 +155,7 @@ Partial Public Class Form_DataGridView : Inherits System.Windows.Forms.Form
             Dim c As DataGridViewCell = CellLst(i)
             dgv.CurrentCell = c
             dgv.BeginEdit(False)
-            c.Value = datetime
+            dgv.CurrentCell.Value = datetime
             dgv.EndEdit()
         Next i
     End Sub

@@ -670,9 +670,9 @@ Public Class GridTests
                End Sub)
         Assert.Equal("3,cherry,3,violet", Rows(db, "SELECT * FROM items WHERE id = 3"))
     End Sub
-    '新しい行（* の行）のセルを右クリックしてもセルのメニューが開く
+    '新しい行（* の行）のセルを右クリックしてもセルのメニューが開き、今日の日付を入力で行が加わって保存される
     <Fact>
-    Public Sub CellMenuOpensOnNewRowLine()
+    Public Sub CellMenuOnNewRowLineEntersDate()
         Dim db As String = MakeDB()
         UI.Run(Sub()
                    Dim f As Form_DataGridView = OpenGrid(db, "items")
@@ -680,8 +680,11 @@ Public Class GridTests
                    RightMouse(f.dgv, "OnMouseDown", 1, f.dgv.NewRowIndex)
                    RightMouse(f.dgv, "OnMouseUp", 1, f.dgv.NewRowIndex)
                    Assert.True(f.ContextMenuStrip1.Visible)
+                   f.ToolStripMenuItem31.PerformClick()
                    f.ContextMenuStrip1.Close()
+                   Answer(Sub() Main.btn_Save.PerformButtonClick(), OK)
                    CloseGrid(f)
                End Sub)
+        Assert.Equal(Format(Now, "yyyy-MM-dd"), Rows(db, "SELECT name FROM items WHERE id = 5"))
     End Sub
 End Class
