@@ -568,7 +568,9 @@ Public Class Form_TestData
                         End If
                     End If
                 Next
-                .Close()
+                ' Mono's form drops a Close while another modal form (this dialog) is active, so the
+                ' progress form would stay on top: under Mono it is disposed, as Close does on .NET.
+                If OnMono Then .Dispose() Else .Close()
             End With
 
             'テーブルの中身を更新
