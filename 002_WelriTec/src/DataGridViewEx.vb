@@ -608,7 +608,9 @@ Partial Public Class DataGridViewEx
         Me.CurrentCell = Me.Rows(Me.RowCount - 1).Cells(0)
         Me.CurrentCell.Selected = True
 
-        Me.CurrentCell = sel
+        ' Under Mono a held row (SetCurrentCellAddressCore) ends on the moves above, and one that no
+        ' longer matches the filter is taken out with its cells.
+        If Not OnMono OrElse sel.DataGridView Is Me Then Me.CurrentCell = sel
         Me.CurrentCell.Selected = True
         ' Under Mono a row typed into the new-row line goes into the table when a row above is
         ' entered (SetCurrentCellAddressCore), which the moves above cannot do for the only row.
@@ -1173,13 +1175,10 @@ Partial Public Class DataGridViewEx
     End Sub
 
     Protected Overrides Function SetCurrentCellAddressCore(columnIndex As Integer, rowIndex As Integer, setAnchorCellAddress As Boolean, validateCurrentCell As Boolean, throughMouseClick As Boolean) As Boolean
-        ' Ending the edit may take the added row out again, or save it (編集の度に保存する) and so
-        ' renew the grid's rows, and Mono's grid takes the cell to go to before it ends the edit, so
-        ' here the edit ends first.
-        If OnMono AndAlso (AddedForEdit OrElse SequentialSave) AndAlso Me.IsCurrentCellInEditMode AndAlso Not Me.EndEdit() Then Return False
         ' A row held in edit (see OnCellBeginEdit) ends it when the cell goes to another row, before
         ' the grid goes on: a row that leaves the filter then is taken out, and the cell goes to the
-        ' row it was going to.
+        ' row it was going to. The row to go to is taken first, as the save of 編集の度に保存する
+        ' (below) may take the row out.
         If HeldRowView IsNot Nothing AndAlso (rowIndex < 0 OrElse Me.Rows(rowIndex).DataBoundItem IsNot HeldRowView) Then
             Dim rv As DataRowView = HeldRowView
             SelectFrom = -1
@@ -1189,6 +1188,10 @@ Partial Public Class DataGridViewEx
             rv.EndEdit()
             If target IsNot Nothing AndAlso target.Index >= 0 AndAlso target.Index <> rowIndex Then SelectFrom = rowIndex : rowIndex = target.Index : SelectTo = rowIndex
         End If
+        ' Ending the edit may take the added row out again, or save it (編集の度に保存する) and so
+        ' renew the grid's rows, and Mono's grid takes the cell to go to before it ends the edit, so
+        ' here the edit ends first.
+        If OnMono AndAlso (AddedForEdit OrElse SequentialSave) AndAlso Me.IsCurrentCellInEditMode AndAlso Not Me.EndEdit() Then Return False
         Dim cm As CurrencyManager = Nothing
         If OnMono AndAlso Not AddingRow AndAlso Me.DataSource IsNot Nothing AndAlso rowIndex > 0 AndAlso rowIndex = Me.NewRowIndex Then cm = TryCast(Me.BindingContext(Me.DataSource, Me.DataMember), CurrencyManager)
         If cm IsNot Nothing AndAlso cm.Count = rowIndex AndAlso cm.Position <> rowIndex - 1 Then
@@ -1217,8 +1220,7 @@ Partial Public Class DataGridViewEx
         Dim dt As DataTable = TryCast(Me.DataSource, DataTable)
         ' The .NET grid keeps an edited row's values proposed until the row is left; Mono's grid
         ' does not, and a row that no longer matches the filter is taken out while its cell is edited.
-        ' (編集の度に保存する saves, and so ends, the row's edit as the cell's edit ends.)
-        Dim rv As DataRowView = If(OnMono AndAlso Not SequentialSave AndAlso Not e.Cancel AndAlso dt IsNot Nothing AndAlso e.RowIndex <> Me.NewRowIndex, TryCast(Me.Rows(e.RowIndex).DataBoundItem, DataRowView), Nothing)
+        Dim rv As DataRowView = If(OnMono AndAlso Not e.Cancel AndAlso dt IsNot Nothing AndAlso e.RowIndex <> Me.NewRowIndex, TryCast(Me.Rows(e.RowIndex).DataBoundItem, DataRowView), Nothing)
         If rv IsNot Nothing AndAlso Not rv.IsNew Then HeldRowView = rv : rv.BeginEdit()
         If e.Cancel OrElse Not OnMono OrElse dt Is Nothing OrElse e.RowIndex <> Me.NewRowIndex Then Return
         e.Cancel = True

@@ -687,4 +687,33 @@ Public Class GridTests
                End Sub)
         Assert.Equal(Format(Now, "yyyy-MM-dd"), Rows(db, "SELECT name FROM items WHERE id = 5"))
     End Sub
+    '編集の度に保存する（オプションで選ぶ）とフィルタ：フィルタに合わなくなるよう編集した行は Enter ですぐファイルに入り、グリッドから消え、グリッドは使える
+    <Fact>
+    Public Sub SequentialSaveEditLeavesFilter()
+        Dim db As String = MakeDB()
+        Call New SQLiteOperation("", False).RunQuery(db, "INSERT INTO items VALUES(5,'elder',1,'purple'),(6,'fig',2,'purple')", True)
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   SetOption(Sub(o) o.CheckBox1.Checked = True)
+                   Try
+                       g.CurrentCell = g.Rows(4).Cells(3)
+                       RightMouse(g, "OnMouseDown", 3, 4)
+                       f.Menu_FilterON.PerformClick()
+                       Assert.Equal(3, g.RowCount)
+                       g.CurrentCell = g.Rows(0).Cells(3)
+                       g.BeginEdit(False)
+                       g.EditingControl.Text = "white"
+                       Answer(Sub() GetType(DataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {Keys.Enter}))
+                       Assert.Equal("white", Rows(db, "SELECT note FROM items WHERE id = 5"))
+                       Assert.Equal("6", String.Join(",", Enumerable.Range(0, g.RowCount - 1).Select(Function(r) g.Rows(r).Cells(0).Value)))
+                       Assert.Equal(New Drawing.Point(3, 0), g.CurrentCellAddress)
+                       SetCell(g, 0, 1, "grape")
+                       Assert.Equal("grape", Rows(db, "SELECT name FROM items WHERE id = 6"))
+                   Finally
+                       SequentialSave = False
+                   End Try
+                   CloseGrid(f)
+               End Sub)
+    End Sub
 End Class
