@@ -1226,6 +1226,10 @@ Partial Public Class DataGridViewEx
         e.Cancel = True
         AddingRow = True
         AddedRowView = dt.DefaultView.AddNew()
+        ' The row added before goes into the table here, and the one too many that Mono's grid adds
+        ' for it (see SetCurrentCellAddressCore) is taken out there only where the list moves its
+        ' position, which it does not in a view that had one row.
+        If Me.RowCount - 1 > dt.DefaultView.Count Then Me.Rows.RemoveAt(Me.NewRowIndex - 1)
         Me.CurrentCell = Me.Rows(e.RowIndex).Cells(e.ColumnIndex)
         Me.BeginEdit(False)
         Me.OnRowsAdded(New DataGridViewRowsAddedEventArgs(Me.NewRowIndex, 1))

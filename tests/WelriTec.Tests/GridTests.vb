@@ -716,4 +716,24 @@ Public Class GridTests
                    CloseGrid(f)
                End Sub)
     End Sub
+    '空のテーブルの新規行に続けて入力した行は、それぞれ一行になり（余分な行は出ない）、保存ボタンで書く
+    <Fact>
+    Public Sub RowsTypedIntoEmptyTableSaved()
+        Dim db As String = MakeDB()
+        Call New SQLiteOperation("", False).RunQuery(db, "DELETE FROM items", True)
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   For Each s As String In {"kiwi", "lime", "mango"}
+                       g.CurrentCell = g.Rows(g.NewRowIndex).Cells(1)
+                       g.BeginEdit(False)
+                       g.EditingControl.Text = s
+                       Answer(Sub() GetType(DataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {Keys.Enter}))
+                   Next
+                   Assert.Equal(4, g.RowCount)
+                   Answer(Sub() f.ToolBtn_ALLSave.PerformClick(), OK)
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("kiwi;lime;mango", Rows(db, "SELECT name FROM items"))
+    End Sub
 End Class
