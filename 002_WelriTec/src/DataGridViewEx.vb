@@ -101,7 +101,7 @@ Partial Public Class DataGridViewEx
 
         ' Keys that take the cell down out of a row added for an edit end the edit first: it may
         ' take the row out, and Mono's grid goes on with the row it chose before.
-        If OnMono AndAlso AddedForEdit AndAlso Me.IsCurrentCellInEditMode AndAlso (e.KeyCode = Keys.Enter OrElse e.KeyCode = Keys.Down OrElse e.KeyCode = Keys.PageDown) AndAlso Not Me.EndEdit() Then Return True
+        If OnMono AndAlso AddedForEdit AndAlso Me.IsCurrentCellInEditMode AndAlso (e.KeyCode = Keys.Enter OrElse e.KeyCode = Keys.Down OrElse e.KeyCode = Keys.PageDown) AndAlso Not EndEditBeforeMove() Then Return True
         Return MyBase.ProcessDataGridViewKey(e)
     End Function
 
@@ -1174,6 +1174,19 @@ Partial Public Class DataGridViewEx
         MyBase.SetSelectedCellCore(columnIndex, rowIndex, selected)
     End Sub
 
+    ''' <summary>
+    ''' The save of 編集の度に保存する renews the grid's rows; when the edited row was the last one in
+    ''' the filter none are left, and Mono's EndEdit, which reads its current cell after CellEndEdit,
+    ''' fails there with nothing more to do.
+    ''' </summary>
+    Private Function EndEditBeforeMove() As Boolean
+        Try
+            Return Me.EndEdit()
+        Catch ex As NullReferenceException When OnMono AndAlso Me.CurrentCell Is Nothing
+            Return True
+        End Try
+    End Function
+
     Protected Overrides Function SetCurrentCellAddressCore(columnIndex As Integer, rowIndex As Integer, setAnchorCellAddress As Boolean, validateCurrentCell As Boolean, throughMouseClick As Boolean) As Boolean
         ' A row held in edit (see OnCellBeginEdit) ends it when the cell goes to another row, before
         ' the grid goes on: a row that leaves the filter then is taken out, and the cell goes to the
@@ -1183,7 +1196,7 @@ Partial Public Class DataGridViewEx
             Dim rv As DataRowView = HeldRowView
             SelectFrom = -1
             Dim target As DataGridViewRow = If(rowIndex < 0, Nothing, Me.Rows(rowIndex))
-            If Not Me.EndEdit() Then Return False
+            If Not EndEditBeforeMove() Then Return False
             HeldRowView = Nothing
             rv.EndEdit()
             If target IsNot Nothing AndAlso target.Index >= 0 AndAlso target.Index <> rowIndex Then SelectFrom = rowIndex : rowIndex = target.Index : SelectTo = rowIndex
@@ -1191,7 +1204,7 @@ Partial Public Class DataGridViewEx
         ' Ending the edit may take the added row out again, or save it (編集の度に保存する) and so
         ' renew the grid's rows, and Mono's grid takes the cell to go to before it ends the edit, so
         ' here the edit ends first.
-        If OnMono AndAlso (AddedForEdit OrElse SequentialSave) AndAlso Me.IsCurrentCellInEditMode AndAlso Not Me.EndEdit() Then Return False
+        If OnMono AndAlso (AddedForEdit OrElse SequentialSave) AndAlso Me.IsCurrentCellInEditMode AndAlso Not EndEditBeforeMove() Then Return False
         Dim cm As CurrencyManager = Nothing
         If OnMono AndAlso Not AddingRow AndAlso Me.DataSource IsNot Nothing AndAlso rowIndex > 0 AndAlso rowIndex = Me.NewRowIndex Then cm = TryCast(Me.BindingContext(Me.DataSource, Me.DataMember), CurrencyManager)
         If cm IsNot Nothing AndAlso cm.Count = rowIndex AndAlso cm.Position <> rowIndex - 1 Then
@@ -1203,7 +1216,7 @@ Partial Public Class DataGridViewEx
         ' The row added for an edit goes into the table when it is left (or the next one is added),
         ' and the table's view reports it added again: Mono's grid adds a row for that, one too many.
         Dim dt As DataTable = TryCast(Me.DataSource, DataTable)
-        If OnMono AndAlso AddedRowView IsNot Nothing AndAlso Not AddedRowView.IsNew AndAlso AddedRowView.Row.RowState <> DataRowState.Detached AndAlso dt IsNot Nothing AndAlso Me.RowCount - 1 > dt.DefaultView.Count AndAlso Me.CurrentCellAddress.Y < Me.NewRowIndex - 1 Then
+        If OnMono AndAlso AddedRowView IsNot Nothing AndAlso Not AddedRowView.IsNew AndAlso AddedRowView.Row.RowState <> DataRowState.Detached AndAlso dt IsNot Nothing AndAlso Me.RowCount - 1 > dt.DefaultView.Count AndAlso rowIndex >= 0 AndAlso Me.CurrentCellAddress.Y < Me.NewRowIndex - 1 Then
             Me.Rows.RemoveAt(Me.NewRowIndex - 1)
             AddedRowView = Nothing
         End If

@@ -736,4 +736,33 @@ Public Class GridTests
                End Sub)
         Assert.Equal("kiwi;lime;mango", Rows(db, "SELECT name FROM items"))
     End Sub
+    '編集の度に保存するとフィルタ：新しい行に入力した行も、フィルタに残る最後の行も、合わなくなればファイルに入ってグリッドから消え、残った新しい行の行にも続けて入力できる
+    <Fact>
+    Public Sub SequentialSaveNewRowAndLastRowLeaveFilter()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   SetOption(Sub(o) o.CheckBox1.Checked = True)
+                   Dim type As Action(Of Integer, Integer, String, Keys) = Sub(r, c, v, k)
+                                                                               g.CurrentCell = g.Rows(r).Cells(c)
+                                                                               g.BeginEdit(False)
+                                                                               g.EditingControl.Text = v
+                                                                               Answer(Sub() GetType(DataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {k}))
+                                                                           End Sub
+                   Try
+                       g.CurrentCell = g.Rows(0).Cells(3)
+                       RightMouse(g, "OnMouseDown", 3, 0)
+                       f.Menu_FilterON.PerformClick()
+                       type(1, 1, "kiwi", Keys.Tab)
+                       type(0, 3, "white", Keys.Enter)
+                       type(0, 1, "lime", Keys.Enter)
+                       Assert.Equal(1, g.RowCount)
+                   Finally
+                       SequentialSave = False
+                   End Try
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("1,apple,1.5,white;5,kiwi,,;6,lime,,", Rows(db, "SELECT * FROM items WHERE id IN (1, 5, 6)"))
+    End Sub
 End Class
