@@ -31,6 +31,14 @@ Public Class GridTests
         g.EndEdit()
     End Sub
 
+    'セルの編集欄に打ち込み、キー（Enter、Tab）で終える（画面は出ない）
+    Private Shared Sub TypeIn(ByVal g As DataGridViewEx, ByVal r As Integer, ByVal c As Integer, ByVal v As String, ByVal k As Keys)
+        g.CurrentCell = g.Rows(r).Cells(c)
+        g.BeginEdit(False)
+        g.EditingControl.Text = v
+        Answer(Sub() GetType(DataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {k}))
+    End Sub
+
     'グリッドでキーを押す
     Private Shared Sub Press(ByVal g As DataGridViewEx, ByVal k As Keys)
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New KeyEventArgs(k)})
@@ -600,10 +608,7 @@ Public Class GridTests
                    Dim g As DataGridViewEx = f.dgv
                    SetOption(Sub(o) o.CheckBox1.Checked = True)
                    Try
-                       g.CurrentCell = g.Rows(0).Cells(1)
-                       g.BeginEdit(False)
-                       g.EditingControl.Text = "apricot"
-                       GetType(DataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {Keys.Tab})
+                       TypeIn(g, 0, 1, "apricot", Keys.Tab)
                    Finally
                        SequentialSave = False
                    End Try
@@ -628,10 +633,7 @@ Public Class GridTests
                    RightMouse(g, "OnMouseDown", 3, 0)
                    f.Menu_FilterON.PerformClick()
                    Assert.Equal(3, g.RowCount)
-                   g.CurrentCell = g.Rows(0).Cells(3)
-                   g.BeginEdit(False)
-                   g.EditingControl.Text = "blue"
-                   Answer(Sub() GetType(DataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {Keys.Enter}))
+                   TypeIn(g, 0, 3, "blue", Keys.Enter)
                    Assert.Equal("5", String.Join(",", Enumerable.Range(0, g.RowCount - 1).Select(Function(r) g.Rows(r).Cells(0).Value)))
                    Assert.Equal(New Drawing.Point(3, 0), g.CurrentCellAddress)
                    Assert.Equal({g.CurrentCell}, g.SelectedCells.Cast(Of DataGridViewCell))
@@ -701,10 +703,7 @@ Public Class GridTests
                        RightMouse(g, "OnMouseDown", 3, 4)
                        f.Menu_FilterON.PerformClick()
                        Assert.Equal(3, g.RowCount)
-                       g.CurrentCell = g.Rows(0).Cells(3)
-                       g.BeginEdit(False)
-                       g.EditingControl.Text = "white"
-                       Answer(Sub() GetType(DataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {Keys.Enter}))
+                       TypeIn(g, 0, 3, "white", Keys.Enter)
                        Assert.Equal("white", Rows(db, "SELECT note FROM items WHERE id = 5"))
                        Assert.Equal("6", String.Join(",", Enumerable.Range(0, g.RowCount - 1).Select(Function(r) g.Rows(r).Cells(0).Value)))
                        Assert.Equal(New Drawing.Point(3, 0), g.CurrentCellAddress)
@@ -725,10 +724,7 @@ Public Class GridTests
                    Dim f As Form_DataGridView = OpenGrid(db, "items")
                    Dim g As DataGridViewEx = f.dgv
                    For Each s As String In {"kiwi", "lime", "mango"}
-                       g.CurrentCell = g.Rows(g.NewRowIndex).Cells(1)
-                       g.BeginEdit(False)
-                       g.EditingControl.Text = s
-                       Answer(Sub() GetType(DataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {Keys.Enter}))
+                       TypeIn(g, g.NewRowIndex, 1, s, Keys.Enter)
                    Next
                    Assert.Equal(4, g.RowCount)
                    Answer(Sub() f.ToolBtn_ALLSave.PerformClick(), OK)
@@ -744,19 +740,13 @@ Public Class GridTests
                    Dim f As Form_DataGridView = OpenGrid(db, "items")
                    Dim g As DataGridViewEx = f.dgv
                    SetOption(Sub(o) o.CheckBox1.Checked = True)
-                   Dim type As Action(Of Integer, Integer, String, Keys) = Sub(r, c, v, k)
-                                                                               g.CurrentCell = g.Rows(r).Cells(c)
-                                                                               g.BeginEdit(False)
-                                                                               g.EditingControl.Text = v
-                                                                               Answer(Sub() GetType(DataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {k}))
-                                                                           End Sub
                    Try
                        g.CurrentCell = g.Rows(0).Cells(3)
                        RightMouse(g, "OnMouseDown", 3, 0)
                        f.Menu_FilterON.PerformClick()
-                       type(1, 1, "kiwi", Keys.Tab)
-                       type(0, 3, "white", Keys.Enter)
-                       type(0, 1, "lime", Keys.Enter)
+                       TypeIn(g, 1, 1, "kiwi", Keys.Tab)
+                       TypeIn(g, 0, 3, "white", Keys.Enter)
+                       TypeIn(g, 0, 1, "lime", Keys.Enter)
                        Assert.Equal(1, g.RowCount)
                    Finally
                        SequentialSave = False
