@@ -51,6 +51,13 @@ Public Class GridTests
         GetType(Control).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New MouseEventArgs(MouseButtons.Right, 1, at.X + 5, at.Y + 5, 0)})
     End Sub
 
+    'セルを右クリックし、セルのメニューの「…と等しい」でその値のフィルタをかける
+    Private Shared Sub FilterOnCell(ByVal f As Form_DataGridView, ByVal r As Integer, ByVal c As Integer)
+        f.dgv.CurrentCell = f.dgv.Rows(r).Cells(c)
+        RightMouse(f.dgv, "OnMouseDown", c, r)
+        f.Menu_FilterON.PerformClick()
+    End Sub
+
     '閉じる（未保存の変更は捨てる）
     Private Shared Sub CloseGrid(ByVal f As Form_DataGridView)
         For Each d As DataGridViewEx In f.OpenTableList
@@ -629,9 +636,7 @@ Public Class GridTests
                    Dim f As Form_DataGridView = OpenGrid(db, "items")
                    Dim g As DataGridViewEx = f.dgv
                    SetOption(Sub(o) o.CheckBox5.Checked = False)
-                   g.CurrentCell = g.Rows(0).Cells(3)
-                   RightMouse(g, "OnMouseDown", 3, 0)
-                   f.Menu_FilterON.PerformClick()
+                   FilterOnCell(f, 0, 3)
                    Assert.Equal(3, g.RowCount)
                    TypeIn(g, 0, 3, "blue", Keys.Enter)
                    Assert.Equal("5", String.Join(",", Enumerable.Range(0, g.RowCount - 1).Select(Function(r) g.Rows(r).Cells(0).Value)))
@@ -699,9 +704,7 @@ Public Class GridTests
                    Dim g As DataGridViewEx = f.dgv
                    SetOption(Sub(o) o.CheckBox1.Checked = True)
                    Try
-                       g.CurrentCell = g.Rows(4).Cells(3)
-                       RightMouse(g, "OnMouseDown", 3, 4)
-                       f.Menu_FilterON.PerformClick()
+                       FilterOnCell(f, 4, 3)
                        Assert.Equal(3, g.RowCount)
                        TypeIn(g, 0, 3, "white", Keys.Enter)
                        Assert.Equal("white", Rows(db, "SELECT note FROM items WHERE id = 5"))
@@ -741,9 +744,7 @@ Public Class GridTests
                    Dim g As DataGridViewEx = f.dgv
                    SetOption(Sub(o) o.CheckBox1.Checked = True)
                    Try
-                       g.CurrentCell = g.Rows(0).Cells(3)
-                       RightMouse(g, "OnMouseDown", 3, 0)
-                       f.Menu_FilterON.PerformClick()
+                       FilterOnCell(f, 0, 3)
                        TypeIn(g, 1, 1, "kiwi", Keys.Tab)
                        TypeIn(g, 0, 3, "white", Keys.Enter)
                        TypeIn(g, 0, 1, "lime", Keys.Enter)
