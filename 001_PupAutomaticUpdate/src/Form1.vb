@@ -73,7 +73,16 @@ Public Class Form1
             If IntNewVer > paseVer Then
                 Dim CsvFileName As String = Application.StartupPath & "\welritecautomaticupdate.xml"
                 NotifyIcon1.Text = "更新ファイルをダウンロードしています..."
+                If IO.File.Exists(CsvFileName) Then
+                    IO.File.Delete(CsvFileName)
+                End If
                 DownLoadFile(FileListURL, CsvFileName)
+                If Not IO.File.Exists(CsvFileName) Then
+                    SetErrorMsg("ダウンロードが正しく完了しませんでした。")
+                    Button1.Text = "ダウンロードサイトを開く"
+                    ProgressBar1.Value = 100
+                    Exit Sub
+                End If
 
                 Dim ds As New DataSet
                 ds.ReadXml(CsvFileName)
@@ -99,7 +108,16 @@ Public Class Form1
                             ProgressBar1.Value = 100
                             Exit Sub
                         End If
+                        If IO.File.Exists(DLDir) Then
+                            IO.File.Delete(DLDir)
+                        End If
                         DownLoadFile(FileURL & file, DLDir)
+                        If Not IO.File.Exists(DLDir) Then
+                            SetErrorMsg("ダウンロードが正しく完了しませんでした。")
+                            Button1.Text = "ダウンロードサイトを開く"
+                            ProgressBar1.Value = 100
+                            Exit Sub
+                        End If
                         If dr("md5") Is System.DBNull.Value = False AndAlso dr("md5").ToString <> "" Then
 
                             Dim dlMD5 As String = GetMD5(DLDir)
@@ -141,6 +159,8 @@ Public Class Form1
                 Label1.Text = "お使いのWelriTecは最新です。"
                 Button1.Text = "閉じる"
             End If
+        Else
+            Me.Close()
         End If
     End Sub
 

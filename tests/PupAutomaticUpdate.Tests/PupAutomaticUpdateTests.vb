@@ -124,6 +124,21 @@ Public Class PupAutomaticUpdateTests
         Assert.Equal({"/debug/welritec2.txt", "/debug/WelriTec/welritecautomaticupdate.xml", "/debug/WelriTec/a.txt", "/debug/WelriTec/lib/b.txt"}, Requests.ToArray())
     End Sub
 
+    '/t: リストにあるファイルがサイトに無ければ（md5の消された行でも）どのファイルも写さずに終わる
+    <Fact>
+    Public Sub T_CopiesNothingWhenAListedFileIsMissing()
+        MakeSite("debug")
+        Dim list As String = SiteDir & "/debug/WelriTec/welritecautomaticupdate.xml"
+        Dim ds As New DataSet
+        ds.ReadXml(list)
+        ds.Tables(0).Rows(1)("md5") = DBNull.Value
+        ds.WriteXml(list)
+        File.Delete(SiteDir & "/debug/WelriTec/lib/b.txt")
+        Assert.True(Start("PupAutomaticUpdate.exe", "/t").WaitForExit(60000))
+        Assert.False(File.Exists(ProgDir & "/a.txt"))
+        Assert.False(Directory.Exists(ProgDir & "/VersionUp"))
+    End Sub
+
     '/c: Form2に落としたファイルとフォルダが行になり、保存したリストは引数なしの時に読む形、Deleteでmd5が消え、読込で戻る
     <Fact>
     Public Sub C_MakesSavesAndLoadsTheFileList()
