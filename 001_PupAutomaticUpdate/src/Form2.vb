@@ -101,8 +101,10 @@ Public Class Form2
         Dim dlg As New SaveFileDialog()
 
         dlg.Filter = "XMLファイル(*.xml)|*.xml"
-        Dim ver As FileVersionInfo = FileVersionInfo.GetVersionInfo(Application.StartupPath & "\" & "WelriTec.exe")
-        Dim newVer As String = Replace(ver.FileVersion, ".", "")
+        If File.Exists(Application.StartupPath & "\" & "WelriTec.exe") Then
+            Dim ver As FileVersionInfo = FileVersionInfo.GetVersionInfo(Application.StartupPath & "\" & "WelriTec.exe")
+            Dim newVer As String = Replace(ver.FileVersion, ".", "")
+        End If
         dlg.FileName = "welritecautomaticupdate.xml"
         If dlg.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
             Dim ds As New DataSet("VersionUp")
@@ -133,19 +135,18 @@ Public Class Form2
 
     Private Sub DataGridView1_KeyDown(sender As Object, e As KeyEventArgs) Handles DataGridView1.KeyDown
         If e.KeyCode = Keys.Delete Then
-            Dim deleteList As New List(Of String)
+            Dim deleteList As New List(Of DataRow)
             For Each cell As DataGridViewCell In DataGridView1.SelectedCells
                 ' Delete acts only when every selected cell is in the md5 column. Any other cell
                 ' stops it before any checksum is cleared.
                 If cell.ColumnIndex <> 2 Then Exit Sub
                 If Not cell.Value Is DBNull.Value Then
-                    deleteList.Add(cell.Value)
+                    deleteList.Add(CType(cell.OwningRow.DataBoundItem, DataRowView).Row)
                 End If
             Next
             Dim dt As DataTable = DataGridView1.DataSource
-            For Each s As String In deleteList
-                Dim dr As DataRow() = DataGridView1.DataSource.Select("md5 = '" + s + "'")
-                dr(0)("md5") = Nothing
+            For Each dr As DataRow In deleteList
+                dr("md5") = Nothing
             Next
         End If
     End Sub

@@ -38,6 +38,11 @@ Module Driver
         Console.WriteLine(Rows(grid))
         Click(f2, "Button3")
         Console.WriteLine(Rows(grid))
+        '中身が同じファイルを足し、後の行のmd5でDeleteを押す
+        Raise(f2, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {dir & "/c.txt"}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+        grid.CurrentCell = grid.Rows(2).Cells("md5")
+        Raise(grid, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+        Console.WriteLine(Rows(grid))
         f2.Close()
     End Sub
 

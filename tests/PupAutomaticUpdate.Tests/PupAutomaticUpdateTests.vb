@@ -139,17 +139,18 @@ Public Class PupAutomaticUpdateTests
         Assert.False(Directory.Exists(ProgDir & "/VersionUp"))
     End Sub
 
-    '/c: Form2に落としたファイルとフォルダが行になり、保存したリストは引数なしの時に読む形、Deleteでmd5が消え、読込で戻る
+    '/c: Form2に落としたファイルとフォルダが行になり、保存したリストは引数なしの時に読む形、Deleteでmd5が消え、読込で戻る。中身が同じ行ではDeleteを押した行のmd5が消える
     <Fact>
     Public Sub C_MakesSavesAndLoadsTheFileList()
         File.WriteAllText(ProgDir & "/a.txt", "a")
         Directory.CreateDirectory(ProgDir & "/lib")
         File.WriteAllText(ProgDir & "/lib/b.txt", "b")
+        File.WriteAllText(ProgDir & "/c.txt", "a")
         Dim driver As Process = Start("PupAutomaticUpdate.Tests.exe", "/c")
         Dim shown As String = driver.StandardOutput.ReadToEnd()
         Assert.True(driver.WaitForExit(60000))
         Dim rows As String = "a.txt=" & Md5Of("a") & " lib/b.txt=" & Md5Of("b")
-        Assert.Equal("a.txt= lib/b.txt=" & Md5Of("b") & vbLf & rows & vbLf, shown)
+        Assert.Equal("a.txt= lib/b.txt=" & Md5Of("b") & vbLf & rows & vbLf & rows & " c.txt=" & vbLf, shown)
         Dim ds As New DataSet
         ds.ReadXml(ProgDir & "/list.xml")
         Assert.Equal({"1020300 a.txt " & Md5Of("a"), "1020300 lib/b.txt " & Md5Of("b")},
