@@ -53,8 +53,10 @@ Public Class Class_Enc
         'CryptoStreamオブジェクトを作成
         Dim outStream As New CryptoStream(inFs, encryptor, CryptoStreamMode.Write)
 
+        Dim readFs As FileStream = Nothing
+        Try
         '読み込むファイルを開く
-        Dim readFs As New FileStream(sourceFile, FileMode.Open, FileAccess.Read)
+        readFs = New FileStream(sourceFile, FileMode.Open, FileAccess.Read)
 
         '読み込みながら書き込む
         Dim byteArray(1023) As Byte
@@ -66,11 +68,16 @@ Public Class Class_Enc
             outStream.Write(byteArray, 0, readSize)
         End While
 
+        Finally
         '閉じる
-        readFs.Close()
+        If readFs IsNot Nothing Then readFs.Close()
+        Try
         outStream.Close()
+        Finally
         encryptor.Dispose()
         inFs.Close()
+        End Try
+        End Try
     End Sub
 
     ''' <summary>
@@ -100,8 +107,10 @@ Public Class Class_Enc
         'CryptoStreamオブジェクトを作成
         Dim inStream As New CryptoStream(inFs, decryptor, CryptoStreamMode.Read)
 
+        Dim outFs As FileStream = Nothing
+        Try
         '書き込むファイルを開く
-        Dim outFs As New FileStream(destFile, FileMode.Create, FileAccess.Write)
+        outFs = New FileStream(destFile, FileMode.Create, FileAccess.Write)
 
         '読み込みながら書き込む
         Dim bs(1023) As Byte
@@ -113,10 +122,15 @@ Public Class Class_Enc
             outFs.Write(bs, 0, readSize)
         End While
 
+        Finally
         '閉じる
-        outFs.Close()
+        If outFs IsNot Nothing Then outFs.Close()
+        Try
         inStream.Close()
+        Finally
         decryptor.Dispose()
         inFs.Close()
+        End Try
+        End Try
     End Sub
 End Class
