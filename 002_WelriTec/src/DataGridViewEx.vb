@@ -54,7 +54,7 @@ Partial Public Class DataGridViewEx
     Protected Overrides Function ProcessDialogKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
         ' With MovStyle RIGHT, Enter moves like Tab to the next cell instead of down.
         If MovStyle = MoveStyle.RIGHT Then
-            If Not ((keyData And Keys.KeyCode) = Keys.Shift) And (keyData And Keys.KeyCode) = Keys.Enter And Not (MovStyle = MoveStyle.DOWN) Then
+            If Not ((keyData And Keys.Shift) = Keys.Shift) And (keyData And Keys.KeyCode) = Keys.Enter And Not (MovStyle = MoveStyle.DOWN) Then
                 Return Me.ProcessTabKey(keyData)
             End If
         End If
@@ -184,10 +184,10 @@ Partial Public Class DataGridViewEx
     ''' time. Returns 0 when PrimaryKey is empty.
     ''' </summary>
     Public Function GetPrimaryKeyInt(ByVal ClmIndex As Integer) As Integer
-        If PrimaryKey.Length > 0 Then
+        If PrimaryKey IsNot Nothing AndAlso PrimaryKey.Length > 0 Then
             If FieldsInfo.Item(ClmIndex).DataType <> Data.Type.INTEGER Then
 
-                Return CInt(Format(Now, "yyMMddmmss"))
+                Return CInt(Format(Now, "MMddHHmmss"))
             Else
 
                 Return CInt(FieldsInfo.Item(ClmIndex).lngMaxValue + 1)
@@ -306,11 +306,28 @@ Partial Public Class DataGridViewEx
                     End If
                 Else
                     .ProgressBar1.Visible = True
+                    Dim stmt As String = ""
                     For i As Integer = 0 To SQLStr.Length - 1
                         ' Percent done after piece i. With 50 pieces, i = 24 gives 25 / 50 * 100 =
                         ' 50.
                         .ProgressBar1.Value = CLng(((i + 1) / SQLStr.Length) * 100)
-                        strRet = sqlift.RunQuery(SQLiteFileName, SQLStr(i), True)
+                        ' A piece that ends inside a quoted value ('…', "…" or […]) is joined to the
+                        ' next with the line break the split took out.
+                        stmt &= SQLStr(i)
+                        Dim q As Char = ControlChars.NullChar
+                        For Each ch As Char In stmt
+                            If q = ControlChars.NullChar AndAlso (ch = "'"c OrElse ch = """"c OrElse ch = "["c) Then
+                                q = If(ch = "["c, "]"c, ch)
+                            ElseIf ch = q Then
+                                q = ControlChars.NullChar
+                            End If
+                        Next
+                        If q <> ControlChars.NullChar Then
+                            stmt &= ControlChars.CrLf
+                            Continue For
+                        End If
+                        strRet = sqlift.RunQuery(SQLiteFileName, stmt, True)
+                        stmt = ""
                         If Not strRet = "True" Then
                             Return False
                         End If
@@ -771,6 +788,7 @@ Partial Public Class DataGridViewEx
                     Try
                         dt = sqlift.OpenTable(SqlFName, TBName, Lim, Not Me.IsView, FilterStr).Tables(0)
                     Catch ex As Exception
+                        MsgBox(ex.Message, MsgBoxStyle.Critical)
                         dt = Nothing
                     End Try
                 Else
@@ -800,7 +818,7 @@ Partial Public Class DataGridViewEx
 
                             ' MAX covers only the rows loaded into this DataTable, which Lim and
                             ' FilterStr can restrict. An empty table yields DBNull and so -1.
-                            Dim obj As Object = dt.Compute("MAX(" & FieldsInfo(i).Name & ")", Nothing)
+                            Dim obj As Object = dt.Compute("MAX([" & FieldsInfo(i).Name & "])", Nothing)
 
                             If IsNumeric(obj) Then
                                 Me.FieldsInfo(i).lngMaxValue = obj

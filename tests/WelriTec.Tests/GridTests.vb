@@ -756,4 +756,30 @@ Public Class GridTests
                End Sub)
         Assert.Equal("1,apple,1.5,white;5,kiwi,,;6,lime,,", Rows(db, "SELECT * FROM items WHERE id IN (1, 5, 6)"))
     End Sub
+    '複数行（20行を超える）のメモを持つ行の保存は、メモを分けずに一つの文として書く（メモに ' があっても）
+    <Fact>
+    Public Sub ManyLineNoteWithQuoteSavedWhole()
+        Dim db As String = MakeDB()
+        Dim note As String = "O'Neil" & String.Concat(Enumerable.Range(1, 24).Select(Function(i) ControlChars.CrLf & "line " & i))
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   SetCell(f.dgv, 1, 3, note)
+                   SetCell(f.dgv, 2, 3, "a [b")
+                   Answer(Sub() Main.btn_Save.PerformButtonClick(), OK)
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal(note & ";a [b", Rows(db, "SELECT note FROM items WHERE id IN (2, 3)"))
+    End Sub
+    '空白を含む名前の INTEGER の主キーのテーブルも行を出して開く
+    <Fact>
+    Public Sub IntegerKeyNamedWithSpaceOpensWithRows()
+        Dim db As String = MakeDB()
+        Assert.Equal("True", New SQLiteOperation("", False).RunQuery(db, "CREATE TABLE parts([part no] INTEGER PRIMARY KEY, name TEXT); INSERT INTO parts VALUES(7,'bolt'),(9,'nut');", True))
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = Nothing
+                   Answer(Sub() f = OpenGrid(db, "parts"))
+                   Assert.Equal(3, f.dgv.RowCount)
+                   CloseGrid(f)
+               End Sub)
+    End Sub
 End Class
