@@ -157,7 +157,7 @@ Public Class Dialog_SQLInputBox
 
     Private Sub RichTextBoxEx1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBoxEx1.LostFocus
         If Form_IntelliSense.Owner IsNot Nothing Then
-            Form_IntelliSense.RemoveOwnedForm(Form_IntelliSense)
+            Form_IntelliSense.Owner.RemoveOwnedForm(Form_IntelliSense)
         End If
 
     End Sub
