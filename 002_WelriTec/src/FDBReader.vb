@@ -44,6 +44,7 @@ Public Class FDBReader
             Result.Add(AAA)
             For Each MyRow1 As DataRow In ds.Tables(0).Rows
                 Dim NewLine As String = MyRow1.ItemArray(0).ToString
+                If Fields(0).DataType = SQLite.Data.Type.DATETIME And InStr(NewLine, "/") <> 0 Then NewLine = Split(Replace(NewLine, "/", "-"), " ")(0)
                 For Index As Integer = 1 To MyRow1.ItemArray.Length - 1
                     Dim temp As String = MyRow1.ItemArray(Index).ToString
                     ' A DATETIME cell containing "/" keeps only its date part, with "-" between
@@ -75,6 +76,7 @@ Public Class FDBReader
             End If
             Return Result
         Else
+            f_select.Dispose()
             Return Nothing
         End If
     End Function
