@@ -23,9 +23,11 @@ Public Class Form_BinaryViewer
 
         ' sfd and its Filter are set in Load, so Load must run before this handler.
         If sfd.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
+            Dim oldWriteTime As DateTime = DateTime.MinValue
+            If System.IO.File.Exists(sfd.FileName) Then oldWriteTime = System.IO.File.GetLastWriteTimeUtc(sfd.FileName)
             SQLiteOp.SQLiteBlob2File(Form_Main.SelectedForm_DataGridView.SQLiteFileName, Form_Main.SelectedForm_DataGridView.Text, dgv.Columns(dgv.CurrentCell.ColumnIndex).HeaderText, sfd.FileName, OldRowsValue)
-            ' Success is judged only by a file existing at the chosen path.
-            If System.IO.File.Exists(sfd.FileName) Then
+            ' Success is judged by a file at the chosen path that this export has written.
+            If System.IO.File.Exists(sfd.FileName) AndAlso System.IO.File.GetLastWriteTimeUtc(sfd.FileName) <> oldWriteTime Then
                 MsgBox(sfd.FileName + "に出力しました。", MsgBoxStyle.Information)
             Else
                 MsgBox("正しく出力されませんでした。", MsgBoxStyle.Exclamation)
@@ -51,7 +53,7 @@ Public Class Form_BinaryViewer
         End If
 
         'Labelに出力
-        Label1.Text = Hex(bs(0))
+        Label1.Text = Hex(bs(0)).PadLeft(2, "0"c)
         ' The hex dump covers at most bytes 0 to 300. A 10-byte value gives lastIndex = 9.
         Dim lastIndex As Integer = 300
         If bs.Length - 1 < 300 Then lastIndex = bs.Length - 1
@@ -101,7 +103,13 @@ Public Class Form_BinaryViewer
             fs_temp.Close()
 
             Dim fs_temp2 As New IO.FileStream(tempPath + ext, IO.FileMode.Open, IO.FileAccess.Read)
-            PictureBox1.BackgroundImage = Image.FromStream(fs_temp2)
+            Try
+                PictureBox1.BackgroundImage = Image.FromStream(fs_temp2)
+            Catch
+                fs_temp2.Close()
+                Kill(tempPath + ext)
+                Throw
+            End Try
             fs_temp2.Close()
             PictureBox1.Visible = True
 
