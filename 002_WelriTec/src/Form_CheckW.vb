@@ -53,6 +53,7 @@ Public Class Form_CheckW
         For I = 0 To CheckedListBox1.Items.Count - 1
             CheckedListBox1.SetItemChecked(I, True)
         Next I
+        CheckedListBox1_SelectedIndexChanged(sender, e)
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
@@ -60,6 +61,7 @@ Public Class Form_CheckW
         For I = 0 To CheckedListBox1.Items.Count - 1
             CheckedListBox1.SetItemChecked(I, False)
         Next I
+        CheckedListBox1_SelectedIndexChanged(sender, e)
     End Sub
 
     ''' <summary>

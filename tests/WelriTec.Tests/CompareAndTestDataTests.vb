@@ -111,6 +111,32 @@ Public Class CompareAndTestDataTests
                End Sub)
     End Sub
 
+    'すべて選択で実行できるようになり、すべて解除で実行できなくなる
+    <Fact>
+    Public Sub CheckRepetitionButtonsFollowCheckAllAndClearAll()
+        Dim db As String = MakeDB("g.db", "CREATE TABLE q(id INTEGER PRIMARY KEY, fam TEXT);")
+        UI.Run(Sub()
+                   UI.StartProgram()
+                   For Each f As Form_CheckW In Application.OpenForms.OfType(Of Form_CheckW).ToArray
+                       f.Close()
+                   Next
+                   OpenDB(db, "", False, "")
+                   Dim Tables As Form_Tables = Global.WelriTec.My.MyProject.Forms.Form_Tables
+                   Tables.TabControl1.SelectedIndex = Tables.TabControl1.TabCount - 1
+                   Global.WelriTec.My.MyProject.Forms.Form_Main.Menu_CheckRepetition.PerformClick()
+                   Dim chk As Form_CheckW = Global.WelriTec.My.MyProject.Forms.Form_CheckW
+                   Try
+                       chk.Button1.PerformClick()
+                       Assert.True(chk.Button3.Enabled)
+                       Assert.Equal({"id", "fam"}, chk.ListBox2.Items.Cast(Of String))
+                       chk.Button2.PerformClick()
+                       Assert.False(chk.Button3.Enabled)
+                   Finally
+                       chk.Close()
+                   End Try
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub TestDataPreviewsTenRowsAndInsertsTheCount()
         Dim db As String = MakeDB("d.db", "CREATE TABLE m(id INTEGER PRIMARY KEY, name TEXT, score REAL, tel TEXT);")
