@@ -66,7 +66,7 @@ Partial Public Class Form_DataGridView
         End If
         ' OpenTableList on the parent is reset only on a self-close, not when the MDI parent shuts
         ' down.
-        If e.CloseReason <> CloseReason.MdiFormClosing Then
+        If e.CloseReason <> CloseReason.MdiFormClosing AndAlso ParentTabEX IsNot Nothing Then
             ParentTabEX.OpenTableList = ""
         End If
 
@@ -89,7 +89,8 @@ Partial Public Class Form_DataGridView
     Private Sub dgv_CellBeginEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles dgv.CellBeginEdit
         ' Edit checks run only when FieldsInfo covers the grid, allowing up to five more grid
         ' columns than fields. Otherwise editing is not checked here.
-        If dgv.FieldsInfo IsNot Nothing AndAlso dgv.FieldsInfo.Count >= dgv.ColumnCount - 5 Then
+        If dgv.FieldsInfo IsNot Nothing AndAlso dgv.FieldsInfo.Count >= dgv.ColumnCount - 5 _
+            AndAlso e.ColumnIndex < dgv.FieldsInfo.Count AndAlso dgv.CurrentCell.ColumnIndex < dgv.FieldsInfo.Count Then
             If RowAddFlg = False And dgv.FieldsInfo(dgv.CurrentCell.ColumnIndex).DataType <> Data.Type.BLOB Then
 
                 If dgv.Rows(e.RowIndex).Cells(e.ColumnIndex).Value IsNot DBNull.Value Then
@@ -160,7 +161,8 @@ Partial Public Class Form_DataGridView
         If delflg = True Then Exit Sub
 
 
-        If dgv.SelectedCells.Count > 0 AndAlso dgv.CurrentCell IsNot Nothing Then
+        If dgv.SelectedCells.Count > 0 AndAlso dgv.CurrentCell IsNot Nothing AndAlso dgv.FieldsInfo IsNot Nothing _
+            AndAlso dgv.SelectedCells(0).ColumnIndex < dgv.FieldsInfo.Count Then
             If dgv.FieldsInfo(dgv.SelectedCells(0).ColumnIndex).DataType <> Data.Type.BLOB Then
 
                 If dgv.FieldsInfo(dgv.SelectedCells(0).ColumnIndex).DataType <> Data.Type.BOOLEAN Then
@@ -219,7 +221,8 @@ Partial Public Class Form_DataGridView
     ''' Same rules as the selection handler, except the trailing input row is not excluded here.
     ''' </summary>
     Private Sub CheckEditTextBoxEnable()
-        If dgv.CurrentCell IsNot Nothing AndAlso dgv.FieldsInfo(dgv.CurrentCell.ColumnIndex).DataType <> Data.Type.BLOB Then
+        If dgv.CurrentCell IsNot Nothing AndAlso dgv.FieldsInfo IsNot Nothing AndAlso dgv.CurrentCell.ColumnIndex < dgv.FieldsInfo.Count _
+            AndAlso dgv.FieldsInfo(dgv.CurrentCell.ColumnIndex).DataType <> Data.Type.BLOB Then
 
             If dgv.FieldsInfo(dgv.CurrentCell.ColumnIndex).DataType <> Data.Type.BOOLEAN Then
 
@@ -401,7 +404,8 @@ Partial Public Class Form_DataGridView
                 ' ToolStripMenuItem3 ends up following dgv.Modified, whichever branch above ran.
                 ToolStripMenuItem3.Enabled = dgv.Modified 'ビューの場合
 
-                If dgv.CurrentCell IsNot Nothing AndAlso dgv.FieldsInfo(dgv.CurrentCell.ColumnIndex).DataType <> Data.Type.BLOB Then
+                If dgv.CurrentCell IsNot Nothing AndAlso dgv.FieldsInfo IsNot Nothing AndAlso dgv.CurrentCell.ColumnIndex < dgv.FieldsInfo.Count _
+                    AndAlso dgv.FieldsInfo(dgv.CurrentCell.ColumnIndex).DataType <> Data.Type.BLOB Then
                     If dgv.CurrentCell.Value IsNot DBNull.Value AndAlso dgv.CurrentCell.Value IsNot Nothing Then
                         Dim targetValue As String
                         targetValue = dgv.CurrentCell.Value
@@ -538,7 +542,7 @@ FindPath:
                                 Next
 
                                 Menu_FilterON.Text = Replace(FilterString, vbCrLf, "") & " と等しい"
-                                Menu_NonSelectFilter.Text = FilterString & " と等しくない"
+                                Menu_NonSelectFilter.Text = Replace(FilterString, vbCrLf, "") & " と等しくない"
                             End If
                             Menu_FilterON.Tag = "11" 'カーソル移動時にメニュー内容更新させる為Tagを更新させる
                             'update 0.1.20 filteronで前状態に戻るように

@@ -782,4 +782,26 @@ Public Class GridTests
                    CloseGrid(f)
                End Sub)
     End Sub
+    'SQL入力欄の SELECT で足した列のセルを選んでも、右クリックでメニューを開いても、タブを替えて戻っても、横の編集欄が使えないだけ
+    <Fact>
+    Public Sub CellOfColumnsAddedBySqlPaneSelectedAcrossTabs()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Main.Menu_ShowSQLWindow.PerformClick()
+                   f.TextBox2.Text = "SELECT *, price * 2 AS twice, price * 3 AS thrice FROM items"
+                   f.ToolStripButton1.PerformClick()
+                   Dim c As Integer = f.dgv.Columns("thrice").Index
+                   f.dgv.CurrentCell = f.dgv.Rows(0).Cells(c)
+                   Assert.False(f.TextBox4.Enabled)
+                   RightMouse(f.dgv, "OnMouseDown", c, 0)
+                   RightMouse(f.dgv, "OnMouseUp", c, 0)
+                   Assert.True(f.ContextMenuStrip1.Visible)
+                   f.ContextMenuStrip1.Close()
+                   Module_Tables.OpenTables(f.ParentTabEX, "v")
+                   f.TabControl1.SelectedIndex = 0
+                   Assert.False(f.TextBox4.Enabled)
+                   CloseGrid(f)
+               End Sub)
+    End Sub
 End Class
