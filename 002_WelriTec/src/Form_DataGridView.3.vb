@@ -321,7 +321,7 @@ Partial Public Class Form_DataGridView
                                     BeforePrimaryValue.Add(.Rows(e.RowIndex).Cells(.PrimaryKey(index)).Value)
                                 End If
                                 If IsNumeric(BeforePrimaryValue.Item(BeforePrimaryValue.Count - 1)) Then
-                                    .FieldsInfo(index).lngMaxValue = BeforePrimaryValue.Item(BeforePrimaryValue.Count - 1)
+                                    .FieldsInfo(.PrimaryKey(index)).lngMaxValue = BeforePrimaryValue.Item(BeforePrimaryValue.Count - 1)
                                 End If
                             Next
                         End If
@@ -340,11 +340,11 @@ Partial Public Class Form_DataGridView
                                     ' These keywords are filled in here as text in SQLite's own
                                     ' layouts: yyyy-MM-dd, HH:mm:ss and yyyy-MM-dd HH:mm:ss.
                                     Case "CURRENT_DATE"
-                                        .Rows(e.RowIndex).Cells(DfltCnt).Value = Format(Now.AddHours(-9), "yyyy-MM-dd")
+                                        .Rows(e.RowIndex).Cells(DfltCnt).Value = Format(DateTime.UtcNow, "yyyy-MM-dd")
                                     Case "CURRENT_TIME"
-                                        .Rows(e.RowIndex).Cells(DfltCnt).Value = Format(Now.AddHours(-9), "HH:mm:ss")
+                                        .Rows(e.RowIndex).Cells(DfltCnt).Value = Format(DateTime.UtcNow, "HH:mm:ss")
                                     Case "CURRENT_TIMESTAMP"
-                                        .Rows(e.RowIndex).Cells(DfltCnt).Value = Format(Now.AddHours(-9), "yyyy-MM-dd HH:mm:ss")
+                                        .Rows(e.RowIndex).Cells(DfltCnt).Value = Format(DateTime.UtcNow, "yyyy-MM-dd HH:mm:ss")
                                     Case Else
                                         If .FieldsInfo(DfltCnt).DataType = SQLite.Data.Type.DATETIME Then
                                             ' A DATETIME default that does not parse is reported,
