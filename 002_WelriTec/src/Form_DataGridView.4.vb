@@ -153,7 +153,7 @@ Partial Public Class Form_DataGridView
             If String.IsNullOrEmpty(clipboard_sb) Then Return False
             clipboard_sb = clipboard_sb.Replace(vbCrLf, vbLf)
             clipboard_sb = clipboard_sb.Replace(vbCr, vbLf)
-            clipboard_sb.TrimEnd(vbLf)
+            clipboard_sb = clipboard_sb.TrimEnd(vbLf)
             Dim copytmp() As String = clipboard_sb.Split(vbLf)
             If copytmp.Length = CopyString.Length Then
                 For i As Integer = 0 To copytmp.Length - 1
@@ -173,7 +173,7 @@ Partial Public Class Form_DataGridView
     Private Sub dgv_DataError(sender As Object, e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles dgv.DataError
         ' Outside edit mode the error is not cancelled here. Inside edit mode the message is shown
         ' and the bad value is not committed.
-        If dgv.CurrentCell.IsInEditMode Then
+        If dgv.CurrentCell IsNot Nothing AndAlso dgv.CurrentCell.IsInEditMode Then
             If e.Exception IsNot Nothing Then
                 Dim msg As String = e.Exception.Message
                 MsgBox(msg, MsgBoxStyle.Critical)
@@ -483,6 +483,7 @@ Partial Public Class Form_DataGridView
             sqdialoge.TextBox1.Text = SelectedDGV.SQLFilter
             If sqdialoge.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
                 With New SQLiteOperation(ParentTabEX.Password, Foreign)
+                    Dim oldSQLFilter As String = SelectedDGV.SQLFilter
                     SelectedDGV.SQLFilter = sqdialoge.TextBox1.Text
                     Try
                         ' RunFiltering is True only while the table is being reloaded. It is reset
@@ -491,6 +492,8 @@ Partial Public Class Form_DataGridView
                         SelectedDGV.DataSource = DirectCast(.OpenTable(SQLiteFileName, Trim(Me.dgv.TableName), Limit, Not (SelectedDGV.IsView), SelectedDGV.SQLFilter), DataSet).Tables(0)
                         PlusColumns(SelectedDGV)
                     Catch ex As Exception
+                        SelectedDGV.SQLFilter = oldSQLFilter
+                        MsgBox(ex.Message, MsgBoxStyle.Critical)
                     End Try
                     RunFiltering = False
 

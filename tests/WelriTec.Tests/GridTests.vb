@@ -804,4 +804,21 @@ Public Class GridTests
                    CloseGrid(f)
                End Sub)
     End Sub
+    'SQLのWHEREでのフィルタにデータベースが受け付けない条件を入れると、メッセージが出て、次のフィルタの欄は前の条件のまま
+    <Fact>
+    Public Sub RejectedSqlFilterShowsMessageAndKeepsFilter()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim filterWith As Func(Of String, Action(Of Form)) = Function(w) Sub(d)
+                                                                                       CType(d, Dialog_SQLFilter).TextBox1.Text = w
+                                                                                       CType(d, Dialog_SQLFilter).OK_Button.PerformClick()
+                                                                                   End Sub
+                   Answer(Sub() f.Menu_SQLFilter.PerformClick(), filterWith("price > 1"))
+                   Answer(Sub() f.Menu_SQLFilter.PerformClick(), filterWith("price >"), OK)
+                   Assert.Equal("price > 1", f.dgv.SQLFilter)
+                   Assert.Equal(4, f.dgv.RowCount)
+                   CloseGrid(f)
+               End Sub)
+    End Sub
 End Class
