@@ -119,7 +119,7 @@ Partial Public Class Form_DataGridView
 
         If isAdded = False Then
             Dim dt As DataTable = dgv.DataSource
-            Dim NewCol As DataColumn = New DataColumn("WelriTec_SortField")
+            Dim NewCol As DataColumn = New DataColumn("WelriTec_SortField", GetType(Integer))
             dt.Columns.Add(NewCol)
         End If
         dgv.Columns("WelriTec_SortField").Visible = False
@@ -247,7 +247,7 @@ Partial Public Class Form_DataGridView
             ' case copies into one chosen folder.
             If dgv.SelectedCells.Count = 1 AndAlso filelist.Count = 1 AndAlso folderlist.Count = 0 Then
                 Dim sfd As New System.Windows.Forms.SaveFileDialog()
-                Dim ext As String = System.IO.Path.GetExtension(filelist(0)).Substring(1)
+                Dim ext As String = System.IO.Path.GetExtension(filelist(0)).TrimStart("."c)
                 sfd.Filter = ext.ToUpper & "ファイル(*." & ext & ")|*." & ext
                 sfd.FileName = System.IO.Path.GetFileName(filelist(0))
                 If sfd.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
@@ -418,7 +418,7 @@ Partial Public Class Form_DataGridView
                                 filter_part.Value = "NULL"
                                 filter_part.func = "IS"
                             Else
-                                filter_part.Value = selectedText(k)
+                                filter_part.Value = Replace(selectedText(k), "'", "''")
                             End If
                             dgv.FilterList.Add(filter_part)
                         Next
@@ -433,7 +433,7 @@ Partial Public Class Form_DataGridView
                                 filter_part.Value = "NULL"
                                 filter_part.func = "IS NOT"
                             Else
-                                filter_part.Value = selectedText(m)
+                                filter_part.Value = Replace(selectedText(m), "'", "''")
                             End If
 
                             dgv.FilterList.Add(filter_part)
@@ -446,7 +446,7 @@ Partial Public Class Form_DataGridView
                                 filter_part.Value = "NULL"
                                 filter_part.func = "IS"
                             Else
-                                filter_part.Value = selectedText(j)
+                                filter_part.Value = Replace(selectedText(j), "'", "''")
                             End If
                             dgv.FilterList.Add(filter_part)
 
@@ -529,7 +529,7 @@ Partial Public Class Form_DataGridView
         'テキストが編集中であればそれを優先する
         If dgv.EditTextBox IsNot Nothing Then
             ' With nothing highlighted in the editor, the whole cell text is used.
-            If dgv.EditTextBox.SelectionLength = 0 Then dgv.EditTextBox.SelectionLength = dgv.EditTextBox.Text.Length
+            If dgv.EditTextBox.SelectionLength = 0 Then dgv.EditTextBox.SelectAll()
             selectedText.Add(dgv.EditTextBox.SelectedText)
             ColumnList.Add(dgv.Columns(dgv.CurrentCell.ColumnIndex).HeaderText)
         Else

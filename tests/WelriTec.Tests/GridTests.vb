@@ -821,4 +821,44 @@ Public Class GridTests
                    CloseGrid(f)
                End Sub)
     End Sub
+    '同じ列の二つのセルを選んだ「…と等しい」フィルタは、引用符を含む値の行も出す
+    <Fact>
+    Public Sub MultiCellFilterOnQuotedValue()
+        Dim db As String = MakeDB()
+        Call New SQLiteOperation("", False).RunQuery(db, "INSERT INTO items VALUES(5,'O''Neil',1,NULL)", True)
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim g As DataGridViewEx = f.dgv
+                   g.ClearSelection()
+                   g.Rows(0).Cells(1).Selected = True
+                   g.Rows(4).Cells(1).Selected = True
+                   RightMouse(g, "OnMouseDown", 1, 0)
+                   RightMouse(g, "OnMouseUp", 1, 0)
+                   Answer(Sub() f.Menu_FilterON.PerformClick())
+                   f.ContextMenuStrip1.Close()
+                   Assert.Equal("1,5", String.Join(",", CType(g.DataSource, DataTable).DefaultView.Cast(Of DataRowView).Select(Function(r) r("id"))))
+                   CloseGrid(f)
+               End Sub)
+    End Sub
+    '次のページ（LIMIT/OFFSET）で見出しをクリックした並べ替えは、十行を超えても値の順に並ぶ
+    <Fact>
+    Public Sub SortOnNextPageWithMoreThanTenRows()
+        Dim db As String = MakeDB()
+        Call New SQLiteOperation("", False).RunQuery(db, "INSERT INTO items SELECT id + 4, name, id + 4, note FROM items; INSERT INTO items SELECT id + 8, name, id + 8, note FROM items; INSERT INTO items SELECT id + 16, name, id + 16, note FROM items;", True)
+        UI.Run(Sub()
+                   Limit = "12"
+                   Try
+                       Dim f As Form_DataGridView = OpenGrid(db, "items")
+                       Dim g As DataGridViewEx = f.dgv
+                       Main.Tool_OffsetValue.Text = "12"
+                       Main.ToolBtn_OffsetUP.PerformClick()
+                       GetType(DataGridView).GetMethod("OnColumnHeaderMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellMouseEventArgs(2, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))})
+                       Assert.Equal(String.Join(",", Enumerable.Range(13, 12)), String.Join(",", Enumerable.Range(0, g.RowCount - 1).Select(Function(r) g.Rows(r).Cells(0).Value)))
+                       CloseGrid(f)
+                   Finally
+                       Limit = "0"
+                       LimitOffset = 0
+                   End Try
+               End Sub)
+    End Sub
 End Class
