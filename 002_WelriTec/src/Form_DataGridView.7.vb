@@ -168,17 +168,20 @@ Partial Public Class Form_DataGridView : Inherits System.Windows.Forms.Form
         ' Selects the tab being closed so SelectedIndex and TableClose act on that tab.
         TabControl1.SelectedTab = sender
 
+        Dim index As Integer = -1
         If MySQLLists IsNot Nothing AndAlso MySQLLists.Count > 0 AndAlso MySQLLists.Count >= TabControl1.TabCount Then
-            Dim index As Integer = TabControl1.SelectedIndex
-            ' Drops that tab's SQL text so the remaining entries stay aligned with the tab
-            ' indices.
-            MySQLLists.RemoveAt(index)
+            index = TabControl1.SelectedIndex
         End If
 
         If Not TableClose(1, Nothing) Then
             ' Setting Cancel keeps the tab open when TableClose refuses.
             TabControl1.Cancel = True
         Else
+            If index >= 0 Then
+                ' Drops that tab's SQL text so the remaining entries stay aligned with the tab
+                ' indices.
+                MySQLLists.RemoveAt(index)
+            End If
             If _OpenTables IsNot Nothing AndAlso _OpenTables.Count > 0 Then
                 ' Rebuilds the open-table list joined with "/\\/", for example A, B, C gives
                 ' "A/\\/B/\\/C". Only the first name is trimmed.
@@ -226,7 +229,8 @@ Partial Public Class Form_DataGridView : Inherits System.Windows.Forms.Form
                 End If
                 ' Row N maps to index N - 1. Any N at or past Rows.Count jumps to the last row, so
                 ' with 10 rows, 3 gives index 2 and 15 gives index 9.
-                If SelectedDGV.Rows.Count > CInt(ToolStripTextBox1.Text) Then
+                Dim rowNo As Integer
+                If Integer.TryParse(ToolStripTextBox1.Text, rowNo) AndAlso SelectedDGV.Rows.Count > rowNo Then
                     SelectedDGV.CurrentCell = SelectedDGV.Rows(CInt(ToolStripTextBox1.Text) - 1).Cells(SelectedDGV.CurrentCell.ColumnIndex)
                 Else
                     SelectedDGV.CurrentCell = SelectedDGV.Rows(SelectedDGV.Rows.Count - 1).Cells(SelectedDGV.CurrentCell.ColumnIndex)
@@ -274,7 +278,8 @@ Partial Public Class Form_DataGridView : Inherits System.Windows.Forms.Form
     Private Sub ToolStripButton8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' The box is 1-based, so Rows(text) is the next row: "3" gives index 3, the fourth row.
         ' Nothing happens at the second-to-last row or beyond.
-        If CInt(ToolStripTextBox1.Text) < SelectedDGV.Rows.Count - 1 Then
+        Dim rowNo As Integer
+        If Integer.TryParse(ToolStripTextBox1.Text, rowNo) AndAlso rowNo < SelectedDGV.Rows.Count - 1 Then
             If SelectedDGV.CurrentCell Is Nothing Then
                 SelectedDGV.CurrentCell = SelectedDGV.Rows(ToolStripTextBox1.Text).Cells(0)
             End If
@@ -288,7 +293,8 @@ Partial Public Class Form_DataGridView : Inherits System.Windows.Forms.Form
     Private Sub ToolStripButton7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Text minus 2 is the previous row's index: "3" gives index 1, the second row. Nothing
         ' happens at row 1.
-        If CInt(ToolStripTextBox1.Text) > 1 Then
+        Dim rowNo As Integer
+        If Integer.TryParse(ToolStripTextBox1.Text, rowNo) AndAlso rowNo > 1 Then
             If SelectedDGV.CurrentCell Is Nothing Then
                 SelectedDGV.CurrentCell = SelectedDGV.Rows(ToolStripTextBox1.Text).Cells(0)
             End If
@@ -474,13 +480,15 @@ Partial Public Class Form_DataGridView : Inherits System.Windows.Forms.Form
                     ' Closing brackets are doubled to quote the name, so a]b becomes [a]]b]. All
                     ' DROP statements run as one batch.
                     sql &= "DROP TRIGGER [" & Replace(CStr(ListBox2.SelectedItems(i)), "]", "]]") & "];"
-                    dgv.Trigger.RemoveAt(ListBox2.SelectedIndices(i))
-                    ListBox2.Items.RemoveAt(ListBox2.SelectedIndices(i))
                 Next
                 Dim obj As New SQLiteOperation(dgv.Password, Module_Common.Foreign)
                 Dim res As String = obj.RunQuery(dgv.SQLiteFileName, sql, True)
                 ' RunQuery reports success as the string "True".
                 If res = "True" Then
+                    For i As Integer = ListBox2.SelectedItems.Count - 1 To 0 Step -1
+                        dgv.Trigger.RemoveAt(ListBox2.SelectedIndices(i))
+                        ListBox2.Items.RemoveAt(ListBox2.SelectedIndices(i))
+                    Next
                     MsgBox("削除しました。", CType(MsgBoxStyle.Information + MsgBoxStyle.ApplicationModal + MsgBoxStyle.DefaultButton1, MsgBoxStyle))
                 End If
                 If ListBox2.Items.Count = 0 Then
@@ -665,6 +673,13 @@ Partial Public Class Form_DataGridView : Inherits System.Windows.Forms.Form
         ' Views are read-only, so any validated edit is cancelled.
         If (dgv.IsView) Then
             dgv.CancelEdit()
+        End If
+    End Sub
+
+    Private Sub dgv_ViewCellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles dgv.CellBeginEdit
+        ' Views are read-only, so editing a cell does not start.
+        If (dgv.IsView) Then
+            e.Cancel = True
         End If
     End Sub
 #End Region

@@ -861,4 +861,18 @@ Public Class GridTests
                    End Try
                End Sub)
     End Sub
+    '行番号の欄を空にして次の行・前の行のボタンを押しても何も起きない
+    <Fact>
+    Public Sub RowButtonsWithEmptyRowNumber()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   f.dgv.CurrentCell = f.dgv.Rows(2).Cells(1)
+                   f.ToolStripTextBox1.Text = ""
+                   f.ToolStripButton8.PerformClick()
+                   f.ToolStripButton7.PerformClick()
+                   Assert.Equal(2, f.dgv.CurrentCell.RowIndex)
+                   CloseGrid(f)
+               End Sub)
+    End Sub
 End Class
