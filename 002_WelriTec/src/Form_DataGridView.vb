@@ -63,6 +63,7 @@ Partial Public Class Form_DataGridView
         Me.MdiParent = Form_Main
 
         _OpenTables = New List(Of String)
+        _OpenTableList = New List(Of DataGridViewEx)
         'MenuItemに追加
         tm = New ToolStripMenuItemEX(Me)
         Form_Main.Menu_Window.DropDownItems.Add(tm)
@@ -181,6 +182,7 @@ Partial Public Class Form_DataGridView
             For Each st As String In DGVF.OpenTables
                 If st = TableName Then
                     MsgBox(ChangeMessage(LanguageClass.Openning, TableName), MsgBoxStyle.Critical)
+                    Return False
                 End If
                 If tmpStr = "" Then
                     tmpStr = st
@@ -200,6 +202,7 @@ Partial Public Class Form_DataGridView
         SelectedDGV = dgv
         Me.Text = Trim(tabEX.Text)
         OpenTables.Add(TableName)
+        dgv.IsView = IsView
         Dim mySQLiteOperation As New SQLiteOperation(ParentTabEX.Password, Foreign)
         If dgv.HasBLOB Then
             Dim mtb As DataTable = mySQLiteOperation.OpenTable(Me.dgv.SQLiteFileName, tabEX.Text, Limit, Not IsView, SQLstring).Tables(0)
@@ -345,6 +348,7 @@ Partial Public Class Form_DataGridView
                 End If
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
