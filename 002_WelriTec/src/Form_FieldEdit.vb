@@ -53,9 +53,10 @@ Public Class Form_FieldEdit
             Me.Button1.Enabled = False
             Exit Sub
         Else
-            If DataGridView1.Columns(e.ColumnIndex).HeaderText <> "初期値" Then
+            If DataGridView1.Columns(e.ColumnIndex).HeaderText <> "初期値" _
+              AndAlso DataGridView1.Columns(e.ColumnIndex).HeaderText <> "フィールドコメント" Then
                 ' A "]" would close the [ ] quoting put around names in OldFieldNames and in
-                ' CREATE INDEX. The check covers every column except 初期値, not only the name.
+                ' CREATE INDEX. The check covers every column except 初期値 and the comment, not only the name.
                 If InStr(DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value, ".") <> 0 Or _
                   InStr(DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value, "]") <> 0 Then
                     MsgBox(". ] はフィールド名に使用できません。", MsgBoxStyle.Critical)
@@ -786,6 +787,8 @@ Public Class Form_FieldEdit
         ' A 0 or 1 replaces the whole text. Every key is marked handled, so the typed character
         ' itself is never inserted.
         If (e.KeyChar < "0"c Or "1"c < e.KeyChar) And e.KeyChar <> vbBack Then
+        ElseIf e.KeyChar = vbBack Then
+            EditTextBox.Text = ""
         ElseIf e.KeyChar = "0"c Then
             EditTextBox.Text = "0"
         Else
