@@ -46,6 +46,7 @@ Public Class Form_Fields
         ' ComboBox item 0 is the blank "none" entry, so row i appears as item i + 1.
         For i As Integer = 0 To DataGridView1.Rows.Count - RowCount
             ComboBox1.Items.Add(DataGridView1.Rows(i).Cells(0).Value)
+            ForignKeys.Add(New Class_Fkey)
             If DataGridView1.Rows(i).Cells(8).Value Is DBNull.Value Then
                 _Comments.Add("")
             Else
@@ -65,8 +66,9 @@ Public Class Form_Fields
     End Sub
 
     Private Sub DataGridView1_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellEndEdit
-        If DataGridView1.Columns(e.ColumnIndex).HeaderText <> "初期値" Then
-            ' This runs for every column except the default value, not only the name column.
+        If DataGridView1.Columns(e.ColumnIndex).HeaderText <> "初期値" _
+                AndAlso DataGridView1.Columns(e.ColumnIndex).HeaderText <> "フィールドコメント" Then
+            ' This runs for every column except the default value and the comment, not only the name column.
             If InStr(DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value, ".") <> 0 _
                 Or InStr(DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value, "]") <> 0 Then
                 MsgBox(". ] はフィールド名に使用できません。", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
@@ -99,7 +101,9 @@ Public Class Form_Fields
 
             End Try
         Next
-        ComboBox1.SelectedIndex = Index
+        If Index < ComboBox1.Items.Count Then
+            ComboBox1.SelectedIndex = Index
+        End If
     End Sub
 
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
@@ -369,13 +373,15 @@ Public Class Form_Fields
     Private Sub EditTextBox_KeyPress3(ByVal sender As Object, ByVal e As KeyPressEventArgs) '0 or 1のみ
         If ((e.KeyChar < "0"c Or "1"c < e.KeyChar) And e.KeyChar <> vbBack) Then
 
+        ElseIf e.KeyChar = vbBack Then
+            EditTextBox.Text = ""
         ElseIf e.KeyChar = "0"c Then
             EditTextBox.Text = "0"
         Else
             EditTextBox.Text = "1"
         End If
-        ' Every key press is marked handled. The text is set directly so the cell keeps a single 0
-        ' or 1.
+        ' Every key press is marked handled. The text is set directly so the cell keeps at most a
+        ' single 0 or 1.
         e.Handled = True
     End Sub
 
@@ -438,12 +444,14 @@ Public Class Form_Fields
     End Sub
 
     Private Sub ToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem1.Click
-        If DataGridView1.RowCount > 0 Then
-            Dim l As Integer = DataGridView1.CurrentRow.Index
-            ' The comment is removed before the row, and RowsRemoved then rebuilds the list from
-            ' the grid anyway.
-            Comments.RemoveAt(l)
-            DataGridView1.Rows.RemoveAt(l)
+        If DataGridView1.Rows.Count - RowCount > 0 Then
+            If Not DataGridView1.CurrentRow.IsNewRow Then
+                Dim l As Integer = DataGridView1.CurrentRow.Index
+                ' The comment is removed before the row, and RowsRemoved then rebuilds the list from
+                ' the grid anyway.
+                Comments.RemoveAt(l)
+                DataGridView1.Rows.RemoveAt(l)
+            End If
         Else
             MsgBox("すべてのフィールドを削除することはできません。", MsgBoxStyle.Information)
         End If
