@@ -72,7 +72,8 @@ Public Class Form_IntelliSense
                 If TargetTextBox.Text.Length > TargetTextBox.SelectionStart Then
                     ' InStr is 1-based, so the sum points just past the first space or line feed
                     ' at or after the cursor.
-                    CurpointRight = TargetTextBox.SelectionStart + InStr(Replace(TargetTextBox.Text, vbCrLf, "_ ").Substring(TargetTextBox.SelectionStart), " ")
+                    CurpointRight = InStr(Replace(TargetTextBox.Text, vbCrLf, "_ ").Substring(TargetTextBox.SelectionStart), " ")
+                    If CurpointRight > 0 Then CurpointRight += TargetTextBox.SelectionStart
                 Else
                     CurpointRight = 0
                 End If
