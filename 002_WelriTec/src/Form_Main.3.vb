@@ -17,9 +17,9 @@ Partial Public Class Form_Main
 
         If IO.Directory.Exists(VersionUpFolder) Then
             Try
-                ' Directory.Delete without the recursive flag removes only an empty folder; a
-                ' non-empty or locked folder throws, the error is swallowed, and the folder stays.
-                IO.Directory.Delete(VersionUpFolder)
+                ' Directory.Delete with the recursive flag removes the folder and its contents; a
+                ' locked folder throws, the error is swallowed, and the folder stays.
+                IO.Directory.Delete(VersionUpFolder, True)
             Catch ex As Exception
             End Try
 
@@ -643,8 +643,8 @@ Partial Public Class Form_Main
                         OpenDB(sfd.FileName, "", True, "")
                     End If
                 End If
-                F.Dispose()
             End If
+            F.Dispose()
         End If
     End Sub
 
@@ -688,7 +688,9 @@ Partial Public Class Form_Main
             Form_Tables.Button1.PerformClick()
 
             Dim SQLiteOP As New SQLiteOperation(EM, Foreign)
-            SQLiteOP.RunQuery(SF.FileName, CreateTableSQL, True)
+            If SQLiteOP.RunQuery(SF.FileName, CreateTableSQL, True) <> "True" Then
+                Exit Sub
+            End If
             MsgBox(SF.FileName + "に保存しました。", vbInformation)
             ' The copy is reopened with the password taken from the selected table tab.
             OpenDB(SF.FileName, EM, True, "")
