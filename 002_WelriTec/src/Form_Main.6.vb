@@ -66,11 +66,11 @@ Partial Public Class Form_Main
         Try
             If Me.SelectedForm_DataGridView Is Nothing OrElse Me.SelectedForm_DataGridView.SelectedDGV Is Nothing OrElse CInt(Me.Tool_OffsetValue.Text) <= 0 OrElse Me.SelectedForm_DataGridView.SelectedDGV.Rows.Count <= 1 Then Exit Sub
             Dim SQLite_Op As New SQLiteOperation(Me.SelectedForm_DataGridView.ParentTabEX.Password, Foreign)
-            LimitOffset += CInt(Me.Tool_OffsetValue.Text)
-            Me.SelectedForm_DataGridView.SelectedDGV.DataSource = SQLite_Op.OpenTable(Me.SelectedForm_DataGridView.SQLiteFileName, Me.SelectedForm_DataGridView.Text, Limit & " OFFSET " & LimitOffset, Not Me.SelectedForm_DataGridView.SelectedDGV.IsView, Me.SelectedForm_DataGridView.SelectedDGV.SQLFilter).Tables(0)
             If Me.SelectedForm_DataGridView.dgv.Modified Then
                 Me.SelectedForm_DataGridView.dgv.Save(False)
             End If
+            LimitOffset += CInt(Me.Tool_OffsetValue.Text)
+            Me.SelectedForm_DataGridView.SelectedDGV.DataSource = SQLite_Op.OpenTable(Me.SelectedForm_DataGridView.SQLiteFileName, Me.SelectedForm_DataGridView.Text, Limit & " OFFSET " & LimitOffset, Not Me.SelectedForm_DataGridView.SelectedDGV.IsView, Me.SelectedForm_DataGridView.SelectedDGV.SQLFilter).Tables(0)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
@@ -79,11 +79,11 @@ Partial Public Class Form_Main
         Try
             If Me.SelectedForm_DataGridView Is Nothing OrElse Me.SelectedForm_DataGridView.SelectedDGV Is Nothing OrElse CInt(Me.Tool_OffsetValue.Text) <= 0 OrElse LimitOffset <= 0 Then Exit Sub
             Dim SQLite_Op As New SQLiteOperation(Me.SelectedForm_DataGridView.ParentTabEX.Password, Foreign)
-            LimitOffset -= CInt(Me.Tool_OffsetValue.Text)
-            Me.SelectedForm_DataGridView.SelectedDGV.DataSource = SQLite_Op.OpenTable(Me.SelectedForm_DataGridView.SQLiteFileName, Me.SelectedForm_DataGridView.Text, Limit & " OFFSET " & LimitOffset, Not Me.SelectedForm_DataGridView.SelectedDGV.IsView, Me.SelectedForm_DataGridView.SelectedDGV.SQLFilter).Tables(0)
             If Me.SelectedForm_DataGridView.dgv.Modified Then
                 Me.SelectedForm_DataGridView.dgv.Save(False)
             End If
+            LimitOffset -= CInt(Me.Tool_OffsetValue.Text)
+            Me.SelectedForm_DataGridView.SelectedDGV.DataSource = SQLite_Op.OpenTable(Me.SelectedForm_DataGridView.SQLiteFileName, Me.SelectedForm_DataGridView.Text, Limit & " OFFSET " & LimitOffset, Not Me.SelectedForm_DataGridView.SelectedDGV.IsView, Me.SelectedForm_DataGridView.SelectedDGV.SQLFilter).Tables(0)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
