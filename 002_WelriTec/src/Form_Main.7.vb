@@ -461,10 +461,9 @@ Partial Public Class Form_Main
             If CreateWay = 0 Then
                 CheckOpened(SQLiteFileName, True)
                 Dim p As String = ""
-                ' The password comes from the selected list view's tab, and stays empty when none
-                ' is selected.
+                ' The new file is opened with the import password it was created with.
                 If Not Form_Tables.SelectedListView Is Nothing Then p = Form_Tables.SelectedListView.TabEX.Password
-                OpenDB(SQLiteFileName, p, True, "")
+                OpenDB(SQLiteFileName, Password, True, "")
             ElseIf CreateWay = 1 Then
                 Dim TabPage As TabPageEX = Form_Tables.TabControl1.SelectedTab
                 TabPage.ReLoad()
@@ -535,7 +534,7 @@ Partial Public Class Form_Main
                 ' non-Nothing filter still creates a view without WHERE.
                 If ProductSelect = False Or .IndiviFilter IsNot Nothing Then
                     If ProductSelect = False Then
-                        sql &= " FROM " & vbCrLf & vbTab
+                        sql &= vbCrLf & "FROM " & vbCrLf & vbTab
                     Else
                         sql &= " FROM "
                     End If
@@ -552,7 +551,7 @@ Partial Public Class Form_Main
                         Dim SQLiteOp As New SQLiteOperation(DGVForm.ParentTabEX.Password, Foreign)
                         ' RunQuery reports success as the string "True". Only then is the table
                         ' list reloaded and the view opened.
-                        Dim rs As String = SQLiteOp.RunQuery(.SQLiteFileName, "CREATE VIEW [" & v & "] AS " & vbCrLf & sql, True)
+                        Dim rs As String = SQLiteOp.RunQuery(.SQLiteFileName, "CREATE VIEW [" & Trim(v) & "] AS " & vbCrLf & sql, True)
                         If rs = "True" Then
                             Form_Tables.SelectedListView.TabEX.ReLoad()
                             DGVForm.ADD(True, Trim(v), CStr(0), CType(Nothing, DataTable))

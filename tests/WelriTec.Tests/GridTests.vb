@@ -336,6 +336,20 @@ Public Class GridTests
         Assert.Equal("4,date,2", String.Join(",", ds.Tables(0).Rows(3).ItemArray))
     End Sub
 
+    '最後に見えている列にコメントがあっても、見えている列からビューを作れる
+    <Fact>
+    Public Sub ViewFromColumnsEndingInCommentedColumn()
+        Dim db As String = Path.Combine(Folder, "c.db")
+        Assert.Equal("True", New SQLiteOperation("", False).RunQuery(db, "CREATE TABLE memo(id INTEGER PRIMARY KEY," & vbCrLf & "body TEXT," & vbCrLf & "note TEXT -- 備考" & vbCrLf & "); INSERT INTO memo VALUES(1,'a','x');", True))
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "memo")
+                   f.dgv.Columns("body").Visible = False
+                   Answer(Sub() Main.ToolStripMenuItem5.PerformClick(), OK)
+                   CloseGrid(f)
+               End Sub)
+        Assert.Equal("1,x", Rows(db, "SELECT * FROM [memoのビュー]"))
+    End Sub
+
     '見えている列とフィルタからビューを作って開く（列見出しのメニューで列を隠す）
     <Fact>
     Public Sub ViewFromVisibleColumnsAndFilter()
