@@ -176,7 +176,7 @@ Public Class Form_SearchMyQuery
                 targetvalue = e.Value
             End If
             'targetvalueとtargetstrが両方 (null) の場合、次へ
-            If (targetvalue = "(null)" AndAlso targetstr.ToLower = "(null)") OrElse targetvalue <> "(null)" Then
+            If (targetvalue = "(null)" AndAlso ComboBox1.Text.ToLower = "(null)") OrElse targetvalue <> "(null)" Then
                 If sp.Contains(MySearchOption.正規表現で検索) = False Then
                     '正規表現でない場合、文字列を変換
                     If sp.Contains(MySearchOption.全角半角を区別する) = False Then targetvalue = StrConv(targetvalue, VbStrConv.Wide, 0)
@@ -194,9 +194,13 @@ Public Class Form_SearchMyQuery
                     End If
                 ElseIf sp.Contains(MySearchOption.正規表現で検索) = True Then
                     ' An invalid pattern makes Regex.IsMatch throw ArgumentException.
-                    If Regex.IsMatch(targetvalue, targetstr) Then
-                        Return e
-                    End If
+                    Try
+                        If Regex.IsMatch(targetvalue, targetstr) Then
+                            Return e
+                        End If
+                    Catch ex As ArgumentException
+                        Return Nothing
+                    End Try
                 Else
                     If targetvalue.Contains(targetstr) Then
                         Return e
@@ -221,10 +225,9 @@ Public Class Form_SearchMyQuery
     ''' <remarks></remarks>
     Private Function GetNextcell(ByVal startcel As System.Windows.Forms.DataGridViewCell, ByVal sp As List(Of MySearchOption)) As System.Windows.Forms.DataGridViewCell
         Dim tC, tR As Integer
-        ' Unless the grid is EditProgrammatically, the last row is treated as the new-row
-        ' placeholder. A RowCount of 1 then means no data rows, and downward moves stop at
-        ' RowCount-1.
-        If (startcel.DataGridView.EditMode = DataGridViewEditMode.EditProgrammatically AndAlso startcel.DataGridView.RowCount = 0) OrElse (startcel.DataGridView.EditMode <> DataGridViewEditMode.EditProgrammatically AndAlso startcel.DataGridView.RowCount = 1) Then Return Nothing
+        ' When the grid lets users add rows, the last row is the new-row placeholder. A RowCount
+        ' of 1 then means no data rows, and downward moves stop at RowCount-1.
+        If (Not startcel.DataGridView.AllowUserToAddRows AndAlso startcel.DataGridView.RowCount = 0) OrElse (startcel.DataGridView.AllowUserToAddRows AndAlso startcel.DataGridView.RowCount = 1) Then Return Nothing
         tC = startcel.ColumnIndex
         tR = startcel.RowIndex
         If sp.Contains(MySearchOption.選択中のカラムのみ検索) = True Then
@@ -237,7 +240,7 @@ Public Class Form_SearchMyQuery
             Else
                 '選択中のカラムのみの検索で下へ検索の場合
                 tR = tR + 1
-                If tR = startcel.DataGridView.RowCount - 1 Then Return Nothing
+                If startcel.DataGridView.AllowUserToAddRows AndAlso tR = startcel.DataGridView.RowCount - 1 Then Return Nothing
             End If
         Else
             ' 選択中のカラムのみの検索でない場合
@@ -259,7 +262,7 @@ Public Class Form_SearchMyQuery
                 If tC = startcel.DataGridView.ColumnCount - PlusColumnCount - 1 OrElse startcel.DataGridView.ColumnCount - PlusColumnCount - 1 < 0 Then
                     tC = 0
                     tR = startcel.RowIndex + 1
-                    If tR = startcel.DataGridView.RowCount - 1 Then Return Nothing
+                    If startcel.DataGridView.AllowUserToAddRows AndAlso tR = startcel.DataGridView.RowCount - 1 Then Return Nothing
                 Else
                     tC = startcel.ColumnIndex + 1
                     tR = startcel.RowIndex
@@ -355,7 +358,7 @@ Public Class Form_SearchMyQuery
             End If
         Else
             ' The search starts after the current cell.
-            FoundCell = MySearch(t.DataGridView1.CurrentCell, ComboBox1.Text, sp, True)
+            If t.DataGridView1.CurrentCell IsNot Nothing Then FoundCell = MySearch(t.DataGridView1.CurrentCell, ComboBox1.Text, sp, True)
             If FoundCell IsNot Nothing Then
                 '見つかったセルについての処理
                 t.DataGridView1.ClearSelection()

@@ -65,6 +65,23 @@ Public Class SqlWindowTests
                End Sub)
     End Sub
 
+    ' Searching down from the first cell reaches the last row of the result grid.
+    <Fact>
+    Public Sub ResultSearchReachesLastRow()
+        UI.Run(Sub()
+                   Dim db As String = OpenNewDb("SqlWindowSearch.db")
+                   Dim q As Form_MyQuery = RunInSqlWindow(db, "SELECT id, name FROM t1 ORDER BY id")
+                   q.DataGridView1.CurrentCell = q.DataGridView1.Rows(0).Cells(0)
+                   Dim s As Form_SearchMyQuery = Global.WelriTec.My.MyProject.Forms.Form_SearchMyQuery
+                   s.Show()
+                   s.ComboBox1.Text = "2"
+                   Answer(Sub() s.Btn_Search1.PerformClick())
+                   Assert.Equal(1, q.DataGridView1.CurrentCell.RowIndex)
+                   s.Close()
+                   q.Close()
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub ResultCsvHoldsEveryColumnAndRow()
         UI.Run(Sub()
