@@ -288,28 +288,43 @@ Public Class Form_TableMatch
         ' InStr matches any type name containing "Int", such as Int16, Int32 and Int64. Sorting as
         ' numbers gives 2 before 10, where a text sort would give "10" before "2".
         If InStr(PrimaryKey_DataType, "Int") Then
-            Dim sortBuff() As Integer
-            ReDim sortBuff(PrimaryKey_Data.Length - 1)
+            Dim sortBuff() As Long
+            Dim emptyCount As Integer = 0
+            For Each pk As String In PrimaryKey_Data
+                If pk = "" Then
+                    emptyCount = emptyCount + 1
+                End If
+            Next
+            ReDim sortBuff(PrimaryKey_Data.Length - emptyCount - 1)
+            Dim n As Integer = 0
             For i = 0 To PrimaryKey_Data.Length - 1
-                sortBuff(i) = CLng(PrimaryKey_Data(i))
+                If PrimaryKey_Data(i) <> "" Then
+                    sortBuff(n) = CLng(PrimaryKey_Data(i))
+                    n = n + 1
+                End If
             Next
 
             Array.Sort(sortBuff)
 
+            ' NULL keys stay as empty strings and go first.
+            For i = 0 To emptyCount - 1
+                PrimaryKey_Data(i) = ""
+            Next
             For i = 0 To sortBuff.Length - 1
-                PrimaryKey_Data(i) = sortBuff(i)
+                PrimaryKey_Data(emptyCount + i) = sortBuff(i)
             Next
         ElseIf PrimaryKey_DataType = "Double" Then
             Dim sortBuff() As Double
             ReDim sortBuff(PrimaryKey_Data.Length - 1)
             For i = 0 To PrimaryKey_Data.Length - 1
-                sortBuff(i) = CDbl(PrimaryKey_Data(i))
+                sortBuff(i) = If(PrimaryKey_Data(i) = "", Double.NegativeInfinity, CDbl(PrimaryKey_Data(i)))
             Next
 
             Array.Sort(sortBuff)
 
+            ' NULL keys stay as empty strings and go first.
             For i = 0 To sortBuff.Length - 1
-                PrimaryKey_Data(i) = sortBuff(i)
+                PrimaryKey_Data(i) = If(Double.IsNegativeInfinity(sortBuff(i)), "", CStr(sortBuff(i)))
             Next
         ElseIf PrimaryKey_DataType = "String" Then
             ' Key types other than Int*, Double and String are left in the order they were read.
@@ -337,11 +352,11 @@ Public Class Form_TableMatch
 
             For Each di1t As DataRow In dt1.Rows
                 ' An empty key never matches a row. For non-string key types every row is skipped,
-                ' and for strings a NULL key is skipped.
+                ' and a row whose key is NULL is skipped for every key.
                 If dt1.Columns(PrimaryKey).DataType.Name <> "String" AndAlso key = "" Then
                     Continue For
                 Else
-                    If di1t(PrimaryKey) Is DBNull.Value AndAlso key = "" Then
+                    If di1t(PrimaryKey) Is DBNull.Value Then
                         Continue For
                     End If
                 End If
@@ -368,7 +383,7 @@ Public Class Form_TableMatch
                 If dt2.Columns(PrimaryKey).DataType.Name <> "String" AndAlso key = "" Then
                     Continue For
                 Else
-                    If di2t(PrimaryKey) Is DBNull.Value AndAlso key = "" Then
+                    If di2t(PrimaryKey) Is DBNull.Value Then
                         Continue For
                     End If
                 End If
@@ -515,11 +530,11 @@ Public Class Form_TableMatch
             ' Only column index 10 is sized. The Try absorbs the error when the grid has fewer
             ' columns.
             DataGridView1.AutoResizeColumn(10)
-            DataGridView1.AutoResizeRows(DataGridViewAutoSizeRowsMode.DisplayedCells)
-            DataGridView2.AutoResizeRows(DataGridViewAutoSizeRowsMode.DisplayedCells)
         Catch ex As Exception
 
         End Try
+        DataGridView1.AutoResizeRows(DataGridViewAutoSizeRowsMode.DisplayedCells)
+        DataGridView2.AutoResizeRows(DataGridViewAutoSizeRowsMode.DisplayedCells)
 
         ' The status text is later compared literally with "差異はありません。", so it must stay the same
         ' as in SetStatusBarMsg.
@@ -881,8 +896,8 @@ Public Class Form_TableMatch
 
     ''' <summary>
     ''' Copies the given rows from DataGridView1 into dgv and appends matching SQL for tbl2 to
-    ''' SQLstr. The row state picks the statement: &gt;0 gives an UPDATE of the orange cells, &lt;0
-    ''' with the source key present gives an INSERT, and otherwise a DELETE. Positions in the two
+    ''' SQLstr. The row state picks the statement: &gt;0 gives an UPDATE of the orange cells, -1
+    ''' with the source key present gives an INSERT, and -1 without it a DELETE. Positions in the two
     ''' grids must still match, because target cells are reached by the source row index.
     ''' </summary>
     Private Sub Mirror(ByVal dgv As DataGridView, ByRef SQLstr As String, ByVal TargetRows() As DataGridViewRow)
@@ -1010,7 +1025,7 @@ Public Class Form_TableMatch
             End If
 
             'DELETE
-            If isRecord = True Then
+            If isRecord = True AndAlso CLng(dgvr.Cells(dgvr.Cells.Count - 1).Value) = -1 Then
 
                 ' Built before the loop below clears the row, because the key value is read from
                 ' that row.
@@ -1146,6 +1161,7 @@ Public Class Form_TableMatch
                 End If
 
                 If .ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
+                    Dim saved As Boolean = True
 
                     If .RadioButton1.Checked = True Then
                         Dim sl1 As SQLiteOperation
@@ -1157,6 +1173,8 @@ Public Class Form_TableMatch
                         ' statements that were not applied stay queued.
                         If SQL = "True" Then
                             SQLstr1 = ""
+                        Else
+                            saved = False
                         End If
                     End If
 
@@ -1167,10 +1185,14 @@ Public Class Form_TableMatch
 
                         If SQL = "True" Then
                             SQLstr2 = ""
+                        Else
+                            saved = False
                         End If
                     End If
 
-                    MsgBox("変更を保存しました。", MsgBoxStyle.Information)
+                    If saved Then
+                        MsgBox("変更を保存しました。", MsgBoxStyle.Information)
+                    End If
 
                 End If
                 .Dispose()

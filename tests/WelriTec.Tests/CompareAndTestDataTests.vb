@@ -84,6 +84,42 @@ Public Class CompareAndTestDataTests
                End Sub)
     End Sub
 
+    '差異のない行を選んで反映しても、比較先の行は消えない
+    <Fact>
+    Public Sub MirrorOfUnchangedRowKeepsTargetRow()
+        Dim ab() As String = MakePair()
+        UI.Run(Sub()
+                   UI.StartProgram()
+                   ShowMatchTable({"WelriTec.exe", "/diff", ab(0), "t", ab(1), "t"})
+                   UI.Pump()
+                   Dim frm As Form_TableMatch = NewestMatch()
+                   frm.DataGridView1.ClearSelection()
+                   frm.DataGridView1.Rows(0).Selected = True
+                   frm.ToolStripButton8.PerformClick()
+                   SaveToDB(frm)
+                   Assert.Equal("1,apple,1.5", Rows(ab(1), "SELECT * FROM t WHERE id = 1"))
+                   frm.Close()
+               End Sub)
+    End Sub
+
+    '32ビットを超える整数キーとNULLのキーがあっても比較の窓が開く
+    <Fact>
+    Public Sub CompareOpensWithLargeAndNullIntegerKeys()
+        Dim a As String = MakeDB("e.db", "CREATE TABLE t(id INTEGER, name TEXT); INSERT INTO t VALUES(NULL,'none'),(3000000000,'big'),(2,'two');")
+        Dim b As String = MakeDB("f.db", "CREATE TABLE t(id INTEGER, name TEXT); INSERT INTO t VALUES(NULL,'none'),(3000000000,'BIG'),(2,'two');")
+        UI.Run(Sub()
+                   UI.StartProgram()
+                   Dim before As Integer = Global.WelriTec.My.MyProject.Forms.Form_Main.MdiChildren.OfType(Of Form_TableMatch).Count
+                   ShowMatchTable({"WelriTec.exe", "/diff", a, "t", b, "t"})
+                   UI.Pump()
+                   Assert.Equal(before + 1, Global.WelriTec.My.MyProject.Forms.Form_Main.MdiChildren.OfType(Of Form_TableMatch).Count)
+                   Dim frm As Form_TableMatch = NewestMatch()
+                   Assert.Equal({"2", "3000000000"}, frm.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells(0).Value)).Where(Function(s) s <> ""))
+                   Assert.Equal("追加削除はありません。1個の変更がありました。", frm.ToolStripStatusLabel1.Text)
+                   frm.Close()
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub CheckRepetitionShowsSqlAndOpensDuplicateRows()
         Dim db As String = MakeDB("c.db", "CREATE TABLE p(id INTEGER PRIMARY KEY, fam TEXT, city TEXT); INSERT INTO p(fam,city) VALUES('sato','tokyo'),('suzuki','osaka'),('sato','tokyo'),('tanaka','kyoto'),('sato','osaka'),('suzuki','osaka');")
