@@ -141,7 +141,7 @@ Public Class Form_TestData
                     ElseIf dr.Cells(2).Value = "" Then
                         min = 0
                     End If
-                    If dr.Cells(2).Value Is DBNull.Value Then
+                    If dr.Cells(3).Value Is DBNull.Value Then
                         max = &H10000
                     ElseIf dr.Cells(3).Value = "" Then
                         max = &H10000
@@ -207,7 +207,7 @@ Public Class Form_TestData
                             If dr.Cells(2).Value Is DBNull.Value Then
                                 min = 0
                             End If
-                            If dr.Cells(2).Value Is DBNull.Value Then
+                            If dr.Cells(3).Value Is DBNull.Value OrElse dr.Cells(3).Value = "" Then
                                 max = &H10000
                             End If
                             SQLstr.Item(dr.Cells(0).Value) = Make_Long(rnd, min, max)
@@ -311,13 +311,13 @@ Public Class Form_TestData
         ' With r1 from 1 to 2, the prefix is "0" plus 2 or 3 digits. Then come 3 or 4 digits and
         ' finally 4 digits.
         For i = 0 To r1
-            TelString = TelString & CStr(rnd2.Next(0, 9))
+            TelString = TelString & CStr(rnd2.Next(0, 10))
         Next i
         For i = 0 To r2
-            tel1 = tel1 & CStr(rnd3.Next(0, 9))
+            tel1 = tel1 & CStr(rnd3.Next(0, 10))
         Next i
         For i = 0 To r3
-            tel2 = tel2 & CStr(rnd4.Next(0, 9))
+            tel2 = tel2 & CStr(rnd4.Next(0, 10))
         Next i
         Return TelString & "-" & tel1 & "-" & tel2
     End Function
@@ -349,17 +349,18 @@ Public Class Form_TestData
         ' The host part is 5 to 10 characters. Then come 2 to 4 path segments of 4 to 6
         ' characters, each ending in "/".
         For i = 0 To r1
-            UrlString = UrlString & Mojiretu(rnd2.Next(0, Mojiretu.Length - 1))
+            UrlString = UrlString & Mojiretu(rnd2.Next(0, Mojiretu.Length))
         Next i
         '送信者アドレス部分作成
         For k = 0 To r3
             For i = 0 To r2
-                SenderString = SenderString & Mojiretu(rnd3.Next(0, Mojiretu.Length - 1))
+                SenderString = SenderString & Mojiretu(rnd3.Next(0, Mojiretu.Length))
             Next i
             SenderString = SenderString & "/"
         Next k
 
-        Return UrlArray(rnd4.Next(0, 2)) & "." & UrlString & "/" & SenderString
+        Dim Scheme As String = UrlArray(rnd4.Next(0, 3))
+        Return Scheme & If(Scheme.EndsWith("/"), "", ".") & UrlString & "/" & SenderString
     End Function
     Private Function Make_Address(ByVal rnd As Integer) As String
         Dim UrlArray() As String = {".com", ".co.jp", ".ne.jp", ".or.jp"}
@@ -387,13 +388,13 @@ Public Class Form_TestData
         Dim sratu3 As String = ""
         'レターの羅列をもじる
         For i = 0 To r1
-            sratu1 = sratu1 & Mojiretu(rnd2.Next(0, Mojiretu.Length - 1))
+            sratu1 = sratu1 & Mojiretu(rnd2.Next(0, Mojiretu.Length))
         Next i
         For i = 0 To r2
-            sratu2 = sratu2 & Mojiretu(rnd3.Next(0, Mojiretu.Length - 1))
+            sratu2 = sratu2 & Mojiretu(rnd3.Next(0, Mojiretu.Length))
         Next i
 
-        sratu3 = sratu3 & UrlArray(rnd4.Next(0, 3))
+        sratu3 = sratu3 & UrlArray(rnd4.Next(0, 4))
 
         Return sratu1 & "@" & sratu2 & sratu3
 
@@ -414,7 +415,7 @@ Public Class Form_TestData
         ' The loop runs from 0 inclusive, so the length is Min + 1 plus a draw below Max - Min.
         ' Min 3 and Max 8 gives 4 to 8 characters. Min = Max gives Min + 1.
         For i = 0 To Min + myRnd.Next(0, Max - Min)
-            selectLetterNumber = myRnd.Next(0, Mojiretu.Length - 1)
+            selectLetterNumber = myRnd.Next(0, Mojiretu.Length)
             LetterString = LetterString & Mojiretu(selectLetterNumber)
         Next i
         Return LetterString
@@ -432,23 +433,23 @@ Public Class Form_TestData
         Dim LetterString As String = ""
         Dim selectLetterNumber As Integer
         For i = 0 To Min + myRnd.Next(0, Max - Min)
-            selectLetterNumber = myRnd.Next(0, Mojiretu.Length - 1)
+            selectLetterNumber = myRnd.Next(0, Mojiretu.Length)
             LetterString = LetterString & Mojiretu(selectLetterNumber)
         Next i
         Return LetterString
     End Function
 
     Private Function Make_Myouji(ByVal rnd As Integer) As String
-        Return CStr(Myouji.Rows(Make_Long(rnd, 0, Myouji.Rows.Count - 1))(1))
+        Return CStr(Myouji.Rows(Make_Long(rnd, 0, Myouji.Rows.Count))(1))
     End Function
     Private Function Make_NameOnly(ByVal rnd As Integer) As String
         ' The draw is reseeded through a second Make_Long, so the given name does not come from
         ' the same seed as the surname.
-        Return CStr(Namae.Rows(Make_Long(Make_Long(rnd, 0, 65536), 0, Namae.Rows.Count - 1))(1))
+        Return CStr(Namae.Rows(Make_Long(Make_Long(rnd, 0, 65536), 0, Namae.Rows.Count))(1))
     End Function
     Private Function Make_Name(ByVal rnd As Integer) As String
         ' Both lookups share one seed. Column 1 of each name table holds the name text.
-        Return CStr(Myouji.Rows(Make_Long(rnd, 0, Myouji.Rows.Count - 1))(1) & " " & Namae.Rows(Make_Long(rnd, 0, Namae.Rows.Count - 1))(1))
+        Return CStr(Myouji.Rows(Make_Long(rnd, 0, Myouji.Rows.Count))(1) & " " & Namae.Rows(Make_Long(rnd, 0, Namae.Rows.Count))(1))
     End Function
     '整数値の生成
     Private Function Make_Long(ByVal rnd As Integer, ByVal Min As Long, ByVal Max As Long) As String
@@ -554,7 +555,7 @@ Public Class Form_TestData
                     Application.DoEvents()
                     MakeSQL(rnd, dt, SQLstring)
                     'SQL実行
-                    If i Mod CLng(NumericUpDown1.Value / 100) = 0 Or CLng(NumericUpDown1.Value) - 1 = i Then
+                    If i Mod Math.Max(1L, CLng(NumericUpDown1.Value / 100)) = 0 Or CLng(NumericUpDown1.Value) - 1 = i Then
                         Dim xyz As String = op.RunQuery(FileName, SQLstring, True)
                         ' RunQuery returns the text "True" on success and a message otherwise.
                         ' SQLstring is cleared only on success, and batches already run stay in
