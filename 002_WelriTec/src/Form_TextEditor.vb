@@ -174,6 +174,7 @@ Public Class Form_TextEditor
         PictureBox1.Refresh()
 
         Dim g As Graphics = PictureBox1.CreateGraphics()
+        Dim rowFont As New Font(TextEditorFontFamily, TextEditorFontSize)
         Dim lines As Integer
 
         ' Zero-based index of the last line, one less than the line count. For example, "a" & vbLf
@@ -183,7 +184,7 @@ Public Class Form_TextEditor
         ' Visible rows plus 5, capped at the content. For example, height 152 with a font height
         ' of 15 gives CInt(10.13 + 5) = 15. The loop below runs inclusively, so it draws lines + 1
         ' numbers.
-        lines = CInt((PictureBox1.Height) / (New Font(TextEditorFontFamily, TextEditorFontSize).Height) + 5)
+        lines = CInt((PictureBox1.Height) / (rowFont.Height) + 5)
         '＊表示可能行数
         If (totallines < lines) Then
             lines = totallines
@@ -200,19 +201,21 @@ Public Class Form_TextEditor
 
         ' The right end of a seven-digit number sits 4 px inside the gutter's right edge. {0,7}
         ' right-aligns shorter numbers in the same space.
-        lineX = CInt(PictureBox1.Width - g.MeasureString(CStr("0000000"), New Font(TextEditorFontFamily, TextEditorFontSize)).Width - 4)
+        lineX = CInt(PictureBox1.Width - g.MeasureString(CStr("0000000"), rowFont).Width - 4)
         '◎GetPositionは内部で４バイト整数に収まらないとエラー
         Dim now As Point = New Point(lineX, RichTextBoxEx1.GetPositionFromCharIndex(RichTextBoxEx1.GetFirstCharIndexFromLine(fli)).Y)
 
         'スクロールバーの位置に従って、どれだけオフセットがあるかを計算する
         Dim i As Integer
         For i = fli To fli + lines
-            g.DrawString(String.Format("{0,7}", i + 1), New Font(TextEditorFontFamily, TextEditorFontSize), Brushes.Black, now)
+            g.DrawString(String.Format("{0,7}", i + 1), rowFont, Brushes.Black, now)
             ' Each step is rounded to whole pixels from the cached lineHeight.
             now.Y = CInt(now.Y + lineHeight)
         Next
 
         g.DrawLine(Pens.LightBlue, New Point(PictureBox1.Width - 5, 1), New PointF(PictureBox1.Width - 5, PictureBox1.Height - 1))
+        rowFont.Dispose()
+        g.Dispose()
     End Sub
 
     Private Sub RichTextBoxEx1_FontChanged(sender As Object, e As EventArgs) Handles RichTextBoxEx1.FontChanged
@@ -345,7 +348,7 @@ Public Class Form_TextEditor
             ' ToolStripTextBox1 and ToolStripStatusLabel2 hold the 1-based row and column of the
             ' loaded cell and act as the record of what is shown. A number typed into the box only
             ' forces a reload of the current cell and is overwritten below.
-            If TableName <> DataGridView1.TableName OrElse CInt(ToolStripTextBox1.Text) <> DataGridView1.CurrentCell.RowIndex + 1 OrElse CInt(ToolStripStatusLabel2.Text) <> DataGridView1.CurrentCell.ColumnIndex + 1 Then
+            If TableName <> DataGridView1.TableName OrElse Val(ToolStripTextBox1.Text) <> DataGridView1.CurrentCell.RowIndex + 1 OrElse CInt(ToolStripStatusLabel2.Text) <> DataGridView1.CurrentCell.ColumnIndex + 1 Then
                 If DataGridView1.CurrentCell IsNot Nothing AndAlso DataGridView1.CurrentCell.Value IsNot DBNull.Value Then
                     If DataGridView1.FieldsInfo IsNot Nothing AndAlso DataGridView1.FieldsInfo(DataGridView1.CurrentCell.ColumnIndex).DataType = SQLite.Data.Type.BLOB Then
 
