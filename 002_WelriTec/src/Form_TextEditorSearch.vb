@@ -6,7 +6,7 @@ Public Class Form_TextEditorSearch
             If (.Text.Length > 0) Then
                 Dim index As Integer
                 ' Search from one past the caret so the match just selected is not found again;
-                ' past the end it wraps to the start.
+                ' past the end, or when nothing is found after the caret, it wraps to the start.
                 Dim start As Integer = .SelectionStart + 1
                 If start > .Text.Length Then
                     start = 0
@@ -15,6 +15,9 @@ Public Class Form_TextEditorSearch
                     index = .Find(TextBox1.Text, start, RichTextBoxFinds.MatchCase)
                 Else
                     index = .Find(TextBox1.Text, start, RichTextBoxFinds.None)
+                End If
+                If index < 0 AndAlso start > 0 Then
+                    index = .Find(TextBox1.Text, 0, If(CheckBox1.Checked, RichTextBoxFinds.MatchCase, RichTextBoxFinds.None))
                 End If
                 If (index >= 0) Then
                     ' The dialog closes only after a successful find; a miss keeps it open.
