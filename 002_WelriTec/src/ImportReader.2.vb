@@ -56,6 +56,7 @@ Public Class XMLReader
                     Case "System.Byte[]"
                         dtype = WelriTec.SQLite.Data.Type.BLOB
                         MsgBox("BLOB型を含むテーブルは変換できません。", MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical)
+                        dtl.Dispose()
                         Return Nothing
                     Case "System.Date"
                         dtype = WelriTec.SQLite.Data.Type.DATETIME
@@ -186,6 +187,7 @@ Public Class SQLiteReader
                 End If
             End If
         Else
+            dtlg.Dispose()
             Return Nothing
         End If
 
