@@ -73,6 +73,7 @@ Public Class MDBReader
             End If
             Return Result
         Else
+            f_select.Dispose()
             Return Nothing
         End If
     End Function
