@@ -71,6 +71,7 @@ Public Class MDFReader
             End If
             Return Result
         Else
+            f_select.Dispose()
             Return Nothing
         End If
     End Function
