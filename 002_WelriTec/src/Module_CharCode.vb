@@ -113,7 +113,7 @@ Module Module_CharCode
                 '２バイトコードだった・・・１バイトもあるし？
                 eucCount += 2
                 bCnt += 1
-            ElseIf bLen - 2 > bCnt AndAlso (bt1 = &H8ES AndAlso bt2 >= &HA1S AndAlso bt2 <= &HFES AndAlso byts(bCnt + 2) >= &HA1S AndAlso byts(bCnt + 2) <= &HFES) Then
+            ElseIf bLen - 2 > bCnt AndAlso (bt1 = &H8FS AndAlso bt2 >= &HA1S AndAlso bt2 <= &HFES AndAlso byts(bCnt + 2) >= &HA1S AndAlso byts(bCnt + 2) <= &HFES) Then
                 '３バイトもあったー
                 eucCount += 3
                 bCnt += 2
