@@ -314,7 +314,10 @@ Module Module_Common
     Public Sub LoadLanguage(ByVal filename As String)
         Dim serializer As New System.Xml.Serialization.XmlSerializer(GetType(Class_Language))
         Dim myFile As New FileStream(filename, FileMode.Open)
-        LanguageClass = CType(serializer.Deserialize(myFile), Class_Language)
-        myFile.Close()
+        Try
+            LanguageClass = CType(serializer.Deserialize(myFile), Class_Language)
+        Finally
+            myFile.Close()
+        End Try
     End Sub
 End Module
