@@ -113,7 +113,7 @@ Module Module_DataGridView
                         where_condition = "[" & .Columns(i).HeaderText & "] "
                         If Field_Value = "NULL" Then where_condition &= "IS " Else where_condition &= "= "
                         where_condition &= Field_Value
-                        If .FieldsInfo(i).DataType = SQLite.Data.Type.BOOLEAN AndAlso CDbl(Field_Value) = 0 Then
+                        If .FieldsInfo(i).DataType = SQLite.Data.Type.BOOLEAN AndAlso Field_Value <> "NULL" AndAlso CDbl(Field_Value) = 0 Then
                             where_condition = "[" & .Columns(i).HeaderText & "] <> 1"
                         End If
 
