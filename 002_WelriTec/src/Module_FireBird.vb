@@ -35,6 +35,8 @@ Module Module_FireBird
 
         Catch ex As Exception
 
+        Finally
+            fbcon.Close()
         End Try
 
         Return tbls
@@ -144,10 +146,14 @@ Module Module_FireBird
                     fd.DefaultValue = Nothing
                 Else
                     Dim DfValue As String = drColum("COLUMN_DEFAULT").ToString
-                    ' Drops the first nine characters and the last one, so a 20-character value
-                    ' keeps characters 9 to 18. A value shorter than ten characters throws, and
-                    ' the catch below returns only the fields added before this column.
-                    fd.DefaultValue = DfValue.Substring(9, DfValue.Length - 10)
+                    ' A quoted value drops the first nine characters and the last one, so a
+                    ' 20-character value keeps characters 9 to 18. An unquoted value keeps
+                    ' everything after the leading keyword and space.
+                    If DfValue.Length >= 10 AndAlso DfValue.EndsWith("'") Then
+                        fd.DefaultValue = DfValue.Substring(9, DfValue.Length - 10)
+                    Else
+                        fd.DefaultValue = DfValue.Substring(8)
+                    End If
                 End If
 
                 'Comment
@@ -176,7 +182,7 @@ Module Module_FireBird
             Next
 
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return FDBFiels
@@ -210,7 +216,7 @@ Module Module_FireBird
                 Return "text"
             Case "timestamp"
                 Return "datetime"
-            Case "bolb"
+            Case "blob"
                 Return "blob"
             Case "blob sub_type 1"
                 Return "blob"

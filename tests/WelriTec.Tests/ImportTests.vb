@@ -205,7 +205,7 @@ Public Class ImportTests
         FirebirdSql.Data.FirebirdClient.FbConnection.CreateDatabase(cs)
         Using c As New FirebirdSql.Data.FirebirdClient.FbConnection(cs)
             c.Open()
-            For Each q As String In {"CREATE TABLE ITEMS(ID INTEGER NOT NULL PRIMARY KEY, NAME VARCHAR(10))", "CREATE TABLE SALES(ID INTEGER, QTY INTEGER)",
+            For Each q As String In {"CREATE TABLE ITEMS(ID INTEGER NOT NULL PRIMARY KEY, NAME VARCHAR(10))", "CREATE TABLE SALES(ID INTEGER, QTY INTEGER DEFAULT 0)",
                                      "INSERT INTO ITEMS VALUES(1,'pen')", "INSERT INTO SALES VALUES(1,3)", "INSERT INTO SALES VALUES(2,5)"}
                 Call New FirebirdSql.Data.FirebirdClient.FbCommand(q, c).ExecuteNonQuery()
             Next
@@ -216,6 +216,7 @@ Public Class ImportTests
                    Answer(Sub() Main.ToolStripMenuItem3.PerformClick(), ImportFile(fdb, 1), Pick(db), SelectTable("SALES"), Fields, OK)
                End Sub)
         Assert.Equal("1,3;2,5", Rows(db, "SELECT * FROM SALES"))
+        Assert.Equal("ID,;QTY,'0'", Rows(db, "SELECT name, dflt_value FROM pragma_table_info('SALES')"))
     End Sub
 
     '/mdb の変換：XMLとXSDから新しいデータベース（テーブルごと）
