@@ -18,7 +18,7 @@ Module Module_MDF
 
         Else
 
-            Dim connectionstring As String = "Data Source = {0};AttachDbFilename= {1};integrated security=true;UID={2};PWD={3};"
+            Dim connectionstring As String = "Data Source = {0};AttachDbFilename= {1};integrated security=false;UID={2};PWD={3};"
             ret = String.Format(connectionstring, Host, DataBaseName, User, Password)
         End If
         Return ret
@@ -38,6 +38,7 @@ Module Module_MDF
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             ' After the message box, callers get Nothing rather than a partial DataSet.
             ret = Nothing
+            cn.Close()
             Exit Function
         End Try
         cn.Close()
@@ -58,6 +59,7 @@ Module Module_MDF
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             ret = Nothing
+            cn.Close()
             Exit Function
         End Try
         cn.Close()
@@ -80,6 +82,7 @@ Module Module_MDF
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             ' Unlike the MySQL version, failure returns Nothing, so callers must check for it.
             ret = Nothing
+            cn.Close()
             Exit Function
 
         End Try
@@ -100,6 +103,7 @@ Module Module_MDF
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             ret = Nothing
+            cn.Close()
             Exit Function
 
         End Try
@@ -116,6 +120,7 @@ Module Module_MDF
         Dim connString As String = ConnectionString
         cn = New SqlConnection(connString)
         cn.Open()
+        Try
 
         Dim columnschema As DataRow() = cn.GetSchema("Columns").Select("TABLE_NAME = '" & Replace(TableName, "'", "''") & "'")
         Dim datatypes As DataTable = cn.GetSchema("DataTypes")
@@ -173,7 +178,7 @@ Module Module_MDF
                     If f.DefaultValue = "" Then
                         f.DefaultValue = Nothing
                     End If
-                    If Not IsDate(f.DefaultValue) Then
+                    If f.DefaultValue Is Nothing OrElse Not IsDate(f.DefaultValue.Trim("("c, ")"c, "'"c)) Then
                         f.DataType = SQLite.Data.Type.TEXT
                     End If
                 ElseIf f.DataType = SQLite.Data.Type.BLOB Then
@@ -184,7 +189,7 @@ Module Module_MDF
                 ' SQL Server stores defaults wrapped, e.g. ('abc'). Dropping the first two and
                 ' last two characters gives abc (length 7, Substring(2, 3)). Numeric defaults such
                 ' as ((0)) stay as they are.
-                If f.DefaultValue IsNot Nothing AndAlso f.DefaultValue.StartsWith("('") And f.DefaultValue.EndsWith("')") Then
+                If f.DefaultValue IsNot Nothing AndAlso f.DefaultValue.StartsWith("('") AndAlso f.DefaultValue.EndsWith("')") Then
                     f.DefaultValue = f.DefaultValue.Substring(2, f.DefaultValue.Length - 4)
                 End If
             Else
@@ -226,7 +231,9 @@ Module Module_MDF
                 End If
             Next
         End If
-        cn.Close()
+        Finally
+            cn.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' Returns a DataSet named after the table. Fill opens and closes the connection itself, and on
@@ -236,7 +243,7 @@ Module Module_MDF
 
         Dim cn As New SqlConnection(ConnectionString)
 
-        Dim SQLstr As String = "SELECT * FROM " & Table
+        Dim SQLstr As String = "SELECT * FROM [" & Replace(Table, "]", "]]") & "]"
         Dim da As New SqlDataAdapter(SQLstr, cn)
         Dim ds As New DataSet(Table)
         Try
