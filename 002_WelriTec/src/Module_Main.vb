@@ -47,6 +47,7 @@ Module Module_Main
     Private Function GetTrueBounds() As Rectangle
         Dim _IntPtr As IntPtr = Form_Main.Handle
         Dim WinPl As New WINDOWPLACEMENT
+        WinPl.length = Marshal.SizeOf(GetType(WINDOWPLACEMENT))
         Dim ret As Integer = GetWindowPlacement(_IntPtr, WinPl)
 
         ' Only 1 counts as success here.
@@ -136,11 +137,12 @@ Module Module_Main
             Dim DGV As DataGridViewEx = Form_Main.SelectedForm_DataGridView.SelectedDGV
             ' The file is overwritten, not appended to, and is written in code page 932.
             Dim r As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(SFD.FileName, False, System.Text.Encoding.GetEncoding(932))
+            Try
             Dim first As Boolean = True
             Dim lin As String = ""
 
-            ' The loop stops at Count - 2, so the last column is never written, even when visible.
-            For i As Integer = 0 To DGV.Columns.Count - 2
+            ' Every visible column is written, the last one included.
+            For i As Integer = 0 To DGV.Columns.Count - 1
                 If DGV.Columns(i).Visible Then
                     If first Then
                         ' Embedded quotes are doubled, so He said "x" is written as "He said
@@ -158,7 +160,7 @@ Module Module_Main
             For j As Integer = 0 To DGV.Rows.Count - 2
                 Dim l1 As StringBuilder = New StringBuilder
                 first = True
-                For i As Integer = 0 To DGV.Columns.Count - 2
+                For i As Integer = 0 To DGV.Columns.Count - 1
                     If DGV.Columns(i).Visible Then
                         Dim l2 As StringBuilder = New StringBuilder
                         ' A DBNull cell is written as an empty field: "" when quoting, nothing
@@ -180,7 +182,9 @@ Module Module_Main
                 r.WriteLine(l1)
                 l1 = Nothing
             Next
-            r.Close()
+            Finally
+                r.Close()
+            End Try
             MsgBox(SFD.FileName & "に保存しました。", MsgBoxStyle.Information)
             DGV = Nothing
         End If
@@ -1205,7 +1209,7 @@ Module Module_Main
         Else
             ComputerName = ""
         End If
-        If ComputerName = "" OrElse My.Computer.Network.Ping(ComputerName) Then
+        If ComputerName = "" OrElse PingHost(ComputerName) Then
             If File.Exists(filePath) Then
                 Dim pass As String = ""
                 If UsePassword Then
@@ -1232,6 +1236,16 @@ Module Module_Main
             RemakeFavoritesMenu()
         End If
     End Sub
+
+    Private Function PingHost(ByVal HostName As String) As Boolean
+        Try
+            Return My.Computer.Network.Ping(HostName)
+        Catch ex As System.Net.NetworkInformation.PingException
+            Return False
+        Catch ex As System.Net.Sockets.SocketException
+            Return False
+        End Try
+    End Function
 
     Public Sub RemakeFavoritesMenu()
         ' The loop runs backwards so RemoveAt does not shift items not yet visited. Items without
@@ -1585,7 +1599,10 @@ Module Module_Main
             Select Case KeyCode
                 ' These keys, and the caller's -999, end the handling without refiltering.
                 Case Keys.Escape, Keys.Multiply, Keys.OemSemicolon, -999
-                    Form_IntelliSense.RemoveOwnedForm(Form_IntelliSense)
+                    If Form_IntelliSense.Owner IsNot Nothing Then
+                        Form_IntelliSense.Owner.RemoveOwnedForm(Form_IntelliSense)
+                    End If
+                    Form_IntelliSense.Opacity = 0
                     Exit Sub
             End Select
             Dim val As String = TargetTextBox.Text
