@@ -17,12 +17,13 @@ Module Module_MySQL
         cn = New MySqlConnection(connectionstring)
         cn.Open()
         Try
-            Dim da As New MySqlDataAdapter("select * from " & TableName & ";", cn)
+            Dim da As New MySqlDataAdapter("select * from `" & Replace(TableName, "`", "``") & "`;", cn)
             da.Fill(ret)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             ' On any fill error the caller gets Nothing, never a partial DataSet.
             ret = Nothing
+            cn.Close()
             Exit Function
         End Try
         cn.Close()
@@ -34,6 +35,7 @@ Module Module_MySQL
         connectionstring = String.Format(connectionstring, Host, User, Password, DataBaseName)
         cn = New MySqlConnection(connectionstring)
         cn.Open()
+        Try
         ' Single quotes are doubled so the name stays one DataTable.Select literal, e.g. O'Neil
         ' becomes 'O''Neil'.
         Dim columnschema As DataRow() = cn.GetSchema("Columns").Select("TABLE_NAME = '" & Replace(TableName, "'", "''") & "'")
@@ -57,7 +59,7 @@ Module Module_MySQL
             Dim ColumnDataType As String = row("DATA_TYPE").ToString.ToUpper
             Dim dt As DataRow() = datatypes.Select("TypeName = '" & ColumnDataType & "'")
             If dt.Length > 0 Then
-                f.AutoIncrement = dt(0)("IsAutoincrementable")
+                f.AutoIncrement = row("EXTRA").ToString.ToLower.Contains("auto_increment")
                 ' Tested on the .NET type name: anything containing Int, such as Int16 or UInt64,
                 ' becomes INTEGER, and anything containing Date becomes DATETIME, before the
                 ' Select Case is reached.
@@ -73,7 +75,7 @@ Module Module_MySQL
                         Case "System.Byte[]" : f.DataType = SQLite.Data.Type.BLOB
                         Case "System.Double" : f.DataType = SQLite.Data.Type.REAL
                         Case "System.Single" : f.DataType = SQLite.Data.Type.REAL
-                        Case "System.SBtye" : f.DataType = SQLite.Data.Type.INTEGER
+                        Case "System.SByte" : f.DataType = SQLite.Data.Type.INTEGER
                         Case Else : f.DataType = SQLite.Data.Type.TEXT
                     End Select
                 End If
@@ -138,7 +140,9 @@ Module Module_MySQL
             Fields.Add(f)
         Next
 
-        cn.Close()
+        Finally
+            cn.Close()
+        End Try
 
     End Sub
     ''' <summary>
@@ -154,13 +158,15 @@ Module Module_MySQL
         Try
             cn.Open()
 
-            Dim Tables As DataTable = cn.GetSchema("TABLES")
+            Dim Tables As DataTable = cn.GetSchema("TABLES", New String() {Nothing, DataBaseName})
 
             For Each row As DataRow In Tables.Rows
                 ret.Add(row("TABLE_NAME"))
             Next
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        Finally
+            cn.Close()
         End Try
         Return ret
     End Function
