@@ -19,9 +19,12 @@ Module Module_OperationMDB
 					strMsg = "OLEDB Provider Microsoft.ACE.OLEDB.12.0がありません。"
 					objADOX.create("Provider=Microsoft.ACE.OLEDB.12.0;Data Source=""" & FileName & """;Jet OLEDB:Engine Type=6;")
 			End Select
+			If objADOX.ActiveConnection IsNot Nothing Then objADOX.ActiveConnection.Close()
 		Catch ex As Exception
 			MsgBox(strMsg, MsgBoxStyle.Exclamation)
 			Return (False)
+		Finally
+			If System.Runtime.InteropServices.Marshal.IsComObject(objADOX) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(objADOX)
 		End Try
 		If System.IO.File.Exists(FileName) Then
 			Return (True)
@@ -76,8 +79,13 @@ Module Module_OperationMDB
 					End If
 					Try
 						olecn.Open()
+						olecn.Close()
 						Exit Do
 					Catch ex1 As Exception
+						If ex1.Message <> "パスワードが正しくありません。" Then
+							MsgBox(ex1.Message)
+							Return (Nothing)
+						End If
 					End Try
 				Loop
 			Else
@@ -174,6 +182,7 @@ Module Module_OperationMDB
 	Public Function GetMDBFieldNames(ByVal MDBFileName As String, ByVal TableName As String) As List(Of String)
 		Dim ar As New List(Of String)
 		Dim ds As DataSet = OpenMDB(MDBFileName, TableName)
+		If ds Is Nothing Then Return (ar)
 		Dim baseCol As DataColumn
 		For Each baseCol In ds.Tables(0).Columns
 			ar.Add(baseCol.Caption)
@@ -442,7 +451,7 @@ Module Module_OperationMDB
 			'その他調べ必要ならば記述
 			OtherOption = ""
 			For Each rw2 As DataRow In dr2
-				If rw2.Item("INDEX_NAME") = "PrimaryKey" AndAlso rw2.Item("COLUMN_NAME") = dr(R).Item("COLUMN_NAME") Then
+				If CBool(rw2.Item("PRIMARY_KEY")) = True AndAlso rw2.Item("COLUMN_NAME") = dr(R).Item("COLUMN_NAME") Then
 					OtherOption = " PRIMARY KEY"
 					Exit For
 				End If
@@ -565,7 +574,7 @@ Module Module_OperationMDB
 		Dim x As Integer
 		Dim i As Integer
 		With Form_ProgressBar
-			x = -1
+			x = 0
 			i = Values.Count
 			.Text = TableName & "のINSERTを実行中・・・"
 			.Show()
@@ -590,6 +599,10 @@ Module Module_OperationMDB
 			Form_ProgressBar.Label1.Text = "データのコミット中・・・"
 			Application.DoEvents()
 			Form_ProgressBar.Close()
+			If ErrS.Count > 0 Then
+				MsgBox(String.Join(vbCrLf, ErrS.ToArray()), MsgBoxStyle.Exclamation)
+				Return (False)
+			End If
 			Return (True)
 		Catch ex As Exception
 			Form_ProgressBar.Close()
