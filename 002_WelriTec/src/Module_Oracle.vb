@@ -115,7 +115,7 @@ Module Module_Oracle
                             fld.DataType = SQLite.Data.Type.REAL
                         Case "System.Single"
                             fld.DataType = SQLite.Data.Type.REAL
-                        Case "System.SBtye"
+                        Case "System.SByte"
                             fld.DataType = SQLite.Data.Type.INTEGER
                         Case Else
                             fld.DataType = SQLite.Data.Type.TEXT
