@@ -70,7 +70,7 @@ Module Module_ReadExcel
             For i = 1 To dt.Columns.Count - 1
                 sT = sT & "<$#?>" & dt.Rows(StartRow)(i)
                 fT = New SQLite.Field
-                fT.Name = dt.Rows(StartRow)(i)
+                fT.Name = If(dt.Rows(StartRow)(i) Is DBNull.Value, "", CStr(dt.Rows(StartRow)(i)))
                 fT.DataType = SQLite.Data.GetDataType(dt.Columns(i).DataType.ToString)
                 fT.ParentTableName = dt.TableName
                 fT.ISNullable = True
@@ -130,14 +130,17 @@ Module Module_ReadExcel
 
         Dim xlbk, xlapp, xlsht As Object
         xlapp = CreateObject("Excel.Application")
-        xlbk = xlapp.Workbooks.Open(ExcelFileName)
-        For Each xlsht In xlbk.Worksheets
-            rT.Add(xlsht.Name)
-        Next
-        xlbk.Close()
-        xlapp.Quit()
+        Try
+            xlbk = xlapp.Workbooks.Open(ExcelFileName)
+            For Each xlsht In xlbk.Worksheets
+                rT.Add(xlsht.Name)
+            Next
+            xlbk.Close()
+        Finally
+            xlapp.Quit()
 
-        KillProcess()
+            KillProcess()
+        End Try
 
         Return rT
     End Function
