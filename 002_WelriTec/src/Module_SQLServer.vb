@@ -21,7 +21,7 @@ Module Module_SQLServer
         Cn4SQL.Open()
 
         Try
-            ADO = New OleDb.OleDbDataAdapter("select * from " & TableName & ";", Cn4SQL)
+            ADO = New OleDb.OleDbDataAdapter("select * from [" & TableName.Replace("]", "]]") & "];", Cn4SQL)
             ADO.Fill(ds)
 
         Catch ex As Exception
@@ -218,6 +218,8 @@ Module Module_SQLServer
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
 
         End Try
+
+        Cn4SQL.Close()
 
         Return TableList
 
