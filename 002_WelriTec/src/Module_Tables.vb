@@ -102,9 +102,12 @@ Module Module_Tables
                     If Not Form_DataGridView.ADD(SelectedListView.IsView, tablename, Limit, FilterStrng) Then
                         ' A window left with no tabs after a failed load is closed rather than
                         ' left empty.
-                        If Form_DataGridView.TabControl1.TabCount = 0 Then Form_DataGridView.Close()
+                        If Form_DataGridView.TabControl1.TabCount = 0 Then
+                            Form_DataGridView.Close()
+                            Exit For
+                        End If
                     End If
-                    Form_DataGridView.ResumeLayout()
+                    Form_DataGridView.TabControl1.ResumeLayout()
                 Next
 
                 Form_Tables.Enabled = True
@@ -174,7 +177,10 @@ Module Module_Tables
 
 
                 If Not Form_DataGridView.ADD(SelectedListView.IsView, item.Text, Limit) Then
-                    If Form_DataGridView.TabControl1.TabCount = 0 Then Form_DataGridView.Close()
+                    If Form_DataGridView.TabControl1.TabCount = 0 Then
+                        Form_DataGridView.Close()
+                        Exit For
+                    End If
 
                 Else
                     ' Filter parts are added only when the tab loaded.
@@ -264,7 +270,10 @@ Module Module_Tables
 
 
                 If Not Form_DataGridView.ADD(SelectedListView.IsView, item.Text, Limit) Then
-                    If Form_DataGridView.TabControl1.TabCount = 0 Then Form_DataGridView.Close()
+                    If Form_DataGridView.TabControl1.TabCount = 0 Then
+                        Form_DataGridView.Close()
+                        Exit For
+                    End If
                 End If
 
             Next
