@@ -27,6 +27,7 @@ Module Module_postgre
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             ds = Nothing
+            c.Close()
             Exit Function
         End Try
         c.Close()
@@ -77,6 +78,7 @@ Module Module_postgre
                              ";Database=" & DataBaseName & ";Uid=" & User & ";Pwd=" & Password & ";"
         Dim cn As New OdbcConnection(strCon)
         cn.Open()
+        Try
 
         Dim tS As String
         tS = Split(TableName, ".")(0)
@@ -121,7 +123,7 @@ Module Module_postgre
                             fld.DataType = SQLite.Data.Type.REAL
                         Case "System.Single"
                             fld.DataType = SQLite.Data.Type.REAL
-                        Case "System.SBtye"
+                        Case "System.SByte"
                             fld.DataType = SQLite.Data.Type.INTEGER
                         Case Else
                             fld.DataType = SQLite.Data.Type.TEXT
@@ -184,7 +186,9 @@ Module Module_postgre
             Fields.Add(fld)
         Next
 
-        cn.Close()
+        Finally
+            cn.Close()
+        End Try
     End Sub
 
 End Module
