@@ -13,6 +13,7 @@ Public Class PageCountPrintDocument
     End Property
 
     Protected Overrides Sub OnBeginPrint(ByVal e As System.Drawing.Printing.PrintEventArgs)
+        _TotalPageCount = 0
         MyBase.OnBeginPrint(e)
 
     End Sub
