@@ -82,11 +82,11 @@ Public Class Data
         End If
         Select Case DataTypeString
             Case "text" : Return Data.Type.TEXT 'By Name 
-            Case "real" : Return Data.Type.REAL
-            Case "float" : Return Data.Type.REAL
-            Case "blob" : Return Data.Type.BLOB
-            Case "datetime" : Return Data.Type.DATETIME
-            Case "boolean" : Return Data.Type.BOOLEAN
+            Case "real", "REAL" : Return Data.Type.REAL
+            Case "float", "FLOAT" : Return Data.Type.REAL
+            Case "blob", "BLOB" : Return Data.Type.BLOB
+            Case "datetime", "DATETIME" : Return Data.Type.DATETIME
+            Case "boolean", "BOOLEAN" : Return Data.Type.BOOLEAN
             Case "System.Byte" : Return Data.Type.INTEGER
             Case "System.Int32" : Return Data.Type.INTEGER
             Case "System.Int64" : Return Data.Type.INTEGER
