@@ -125,11 +125,13 @@ Public Class Field
             ElseIf InStr(Me.DefaultValue, """") = 0 Then
                 Me.DefaultValue = """" & Me.DefaultValue & """"
             ElseIf InStr(Me.DefaultValue, "'") > InStr(Me.DefaultValue, """") Then
+                sDefault = " DEFAULT '" & Me.DefaultValue.Replace("'", "''") & "'"
                 Me.DefaultValue = "'" & Me.DefaultValue & "'"
             Else
+                sDefault = " DEFAULT '" & Me.DefaultValue.Replace("'", "''") & "'"
                 Me.DefaultValue = """" & Me.DefaultValue & """"
             End If
-            sDefault = " DEFAULT " & Me.DefaultValue
+            If sDefault = "" Then sDefault = " DEFAULT " & Me.DefaultValue
         End If
 
         Dim DataType As String = WelriTec.SQLite.Data.ToStrings(Me.DataType, Me.CharacterMaxLen, DataBaseType)
