@@ -8,7 +8,7 @@ Partial Public Class SQLiteOperation
 
 #Region "Member variables"
     Private _PasswordFalse As Boolean
-    Private _ErrorComments As List(Of String)
+    Private _ErrorComments As List(Of String) = New List(Of String)
     Private _HasRowid As Boolean = False
     Private _Password As String = ""
     Private _LegacyFormat As Boolean = True
@@ -400,6 +400,28 @@ Partial Public Class SQLiteOperation
         Proper2 = RunSQL(DestinationFile, "SELECT * FROM [" & DestinationTable & "];", Nothing)
         Proper2.Tables(0).Merge(Proper1.Tables(0))
 
+        'コピー先に行を書き込む（値はパラメータで渡す）
+        Using Opcn As New SQLiteConnection(GetConnectionString(DestinationFile, False))
+            Opcn.SetPassword(Password)
+            Opcn.Open()
+            Using trans As SQLiteTransaction = Opcn.BeginTransaction, Cmd As SQLiteCommand = Opcn.CreateCommand
+                Dim n As New List(Of String), v As New List(Of String)
+                For Each col As DataColumn In Proper1.Tables(0).Columns
+                    n.Add("[" & col.ColumnName & "]")
+                    v.Add("@p" & v.Count)
+                    Cmd.Parameters.Add(New SQLiteParameter(v(v.Count - 1)))
+                Next
+                Cmd.CommandText = "INSERT INTO [" & DestinationTable & "] (" & String.Join(",", n) & ") VALUES (" & String.Join(",", v) & ");"
+                For Each dr As DataRow In Proper1.Tables(0).Rows
+                    For i As Integer = 0 To v.Count - 1
+                        Cmd.Parameters(i).Value = dr(i)
+                    Next
+                    Cmd.ExecuteNonQuery()
+                Next
+                trans.Commit()
+            End Using
+        End Using
+
     End Sub
 #End Region
 #Region "11-1-5 CreateDB method"
@@ -579,7 +601,9 @@ Partial Public Class SQLiteOperation
 #End Region
 #Region "11-1-6. Count method"
     Public Function Count(ByVal SQLiteFileName As String, ByVal TableName As String) As Integer
-        Dim c As DataTable = RunSQL(SQLiteFileName, "SELECT COUNT(*) FROM [" & TableName & "]", Nothing).Tables(0)
+        Dim cds As DataSet = RunSQL(SQLiteFileName, "SELECT COUNT(*) FROM [" & TableName & "]", Nothing)
+        If cds Is Nothing OrElse cds.Tables.Count = 0 Then Return 0
+        Dim c As DataTable = cds.Tables(0)
         If c IsNot Nothing Then
             Return CInt(CLng(c.Rows(0)(0)))
         End If
@@ -598,7 +622,7 @@ Partial Public Class SQLiteOperation
 
         Dim query As String = "SELECT sql FROM sqlite_master WHERE type='index' AND tbl_name = " & TableName & _
                               " AND sql IS NOT NULL" & _
-                              " UNION ALL SELECT name FROM sqlite_temp_master WHERE type='index' AND tbl_name = " & _
+                              " UNION ALL SELECT sql FROM sqlite_temp_master WHERE type='index' AND tbl_name = " & _
                               TableName & " AND sql IS NOT NULL ORDER BY sql;"
 
         Dim Lst As New List(Of String)
@@ -663,7 +687,9 @@ Partial Public Class SQLiteOperation
         Dim s As String = ""
         Dim query As String = "SELECT * FROM (SELECT * FROM sqlite_master " & _
             "UNION ALL SELECT * FROM sqlite_temp_master) WHERE type = 'table' OR type = 'view';"
-        Dim dt As DataTable = RunSQL(SQLiteFileName, query, Nothing).Tables(0)
+        Dim sds As DataSet = RunSQL(SQLiteFileName, query, Nothing)
+        If sds Is Nothing OrElse sds.Tables.Count = 0 Then Return ""
+        Dim dt As DataTable = sds.Tables(0)
         Dim drs() As DataRow = dt.Select("tbl_name = '" & Replace(TableName, "'", "''") & "'")
 
         If drs.Length > 0 Then
@@ -820,7 +846,10 @@ Partial Public Class SQLiteOperation
                                                      Replace(TableName, "'", "''") & "'")
 
                 'データがない場合は抜ける
-                If Drows.Length = 0 Then Return Nothing
+                If Drows.Length = 0 Then
+                    .Close()
+                    Return Nothing
+                End If
 
 
                 'インデックスフィールドを取得
@@ -1094,6 +1123,7 @@ Partial Public Class SQLiteOperation
 
         'Perform query
         ds = RunSQL(SqlFileName, str1, flds)
+        If ds Is Nothing OrElse ds.Tables.Count = 0 Then Return ds
 
         'Return Dataset
         ds.Tables(0).TableName = Table
@@ -1230,7 +1260,7 @@ Partial Public Class SQLiteOperation
         Opcn.Close()
         Cmd.Dispose()
         If errComments.Count > 1 Then
-            If MsgBox("挿入できなかったデータが" & errComments.Count & "件あります。" & vbCrLf & _
+            If MsgBox("挿入できなかったデータが" & (errComments.Count - 1) & "件あります。" & vbCrLf & _
                       "挿入できなかったデータ一覧を出力しますか？", MsgBoxStyle.Question Or MsgBoxStyle.OkCancel) <> MsgBoxResult.Cancel Then
                 Dim sfd As New SaveFileDialog
 
@@ -1388,8 +1418,12 @@ Partial Public Class SQLiteOperation
         Opcn.SetPassword(Password)
         Opcn.Open()
 
-        Cmnd.ExecuteNonQuery()
-        Opcn.Close()
+        Try
+            Cmnd.ExecuteNonQuery()
+        Finally
+            Opcn.Close()
+            Opcn.Dispose()
+        End Try
 
     End Sub
 #End Region
@@ -1401,6 +1435,7 @@ Partial Public Class SQLiteOperation
         Dim connStr As String = GetConnectionString(SQliteFileName, False)
         Dim cn As New SQLiteConnection(connStr)
         Try
+            cn.SetPassword(Password)
             cn.Open()
             Dim sdt As DataTable = cn.GetSchema("Triggers")
             For Each dr As DataRow In sdt.Rows
@@ -1411,6 +1446,9 @@ Partial Public Class SQLiteOperation
         Catch ex As Exception
             MsgBox("12" & ex.Message, MsgBoxStyle.Exclamation, Nothing)
             Return False
+        Finally
+            cn.Close()
+            cn.Dispose()
         End Try
         Return valret
     End Function
