@@ -31,13 +31,14 @@ Public Class TextToHtml
     End Function
 
     ''' <summary>
-    ''' Encoding comes first so the &amp;nbsp; and &lt;br&gt; added afterwards stay markup. Every
+    ''' Tabs are expanded before encoding so columns count the original characters. Encoding
+    ''' then precedes the &amp;nbsp; and &lt;br&gt; added afterwards so they stay markup. Every
     ''' space becomes &amp;nbsp; so runs of spaces survive.
     ''' </summary>
     Public Shared Function GetHTML(ByVal str As String) As String
         Dim html As String
-        html = HttpUtility.HtmlEncode(str)
-        html = ExpandTabs(html)
+        html = ExpandTabs(str)
+        html = HttpUtility.HtmlEncode(html)
         html = html.Replace(" ", "&nbsp;") & "<br>"
         Return html
 
