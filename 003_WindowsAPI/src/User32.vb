@@ -251,6 +251,7 @@ Public Class User32
 		' 座標は通常、OS環境によりレジストリでマイナスの値を取る場合があります。
 		' GetWindowPlacement APIは、これでも正確な座標が得られます。
 		wp = New WINDOWPLACEMENT()
+		wp.length = System.Runtime.InteropServices.Marshal.SizeOf(GetType(WINDOWPLACEMENT))
 		' rcNormalPosition gives the restored bounds even while the window is minimized or
 		' maximized.
 		ret = GetWindowPlacement(hWnd, wp)
