@@ -85,7 +85,9 @@ Public Class Shell32
             Catch ex As Exception
                 Return Nothing
             End Try
-            Return icon.ToBitmap
+            Dim bmp As Bitmap = icon.ToBitmap
+            User32.DestroyIcon(fi.hIcon)
+            Return bmp
         Else
             Try
                 ' Fallback: make an empty file with the same extension so the shell can report
@@ -142,6 +144,9 @@ Public Class Shell32
              System.Reflection.Assembly.GetExecutingAssembly.GetModules()(0))
 
         hTitle = Shell32.ExtractIcon([lib], FileName, Integer.Parse(i.ToString))
+        If hTitle.Equals(IntPtr.Zero) Then
+            Return Nothing
+        End If
 
         ' The clone and the resized copy are disposed before the raw handle is destroyed. The
         ' bitmap is taken first, so it survives.
@@ -157,7 +162,6 @@ Public Class Shell32
 
         'アイコンを捨てる
         User32.DestroyIcon(hTitle)
-        Kernel32.FreeLibrary([lib])
         Return b
 
     End Function
@@ -191,8 +195,6 @@ Public Class Shell32
             User32.DestroyIcon(icS(0))
         Next
 
-        '// ロードしたライブラリの解放を行います。
-        Kernel32.FreeLibrary([lib])
         Return li.ToArray
     End Function
 
