@@ -31,7 +31,7 @@ Public Class Window
     Public Sub New(ByVal hWnd_ As IntPtr, ByVal Title_ As String, ByVal ClassName_ As String, ByVal p As Process)
         Me.HWnd = hWnd_
         Me.Title = Title_
-        Me.WindowType = Type.UnKnown
+        Me.WindowType = Type.App
         Me._Proc = p
         ' MainModule throws if the process has exited or cannot be accessed, so p must be a live,
         ' reachable process.

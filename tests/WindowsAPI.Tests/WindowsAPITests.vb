@@ -31,4 +31,11 @@ Public Class WindowsAPITests
 		Assert.Equal(44, Marshal.SizeOf(GetType(User32.WINDOWPLACEMENT)))
 	End Sub
 
+	'プロセスを受けるコンストラクタはアプリケーションのウィンドウを作る
+	<Fact>
+	Public Sub Window_WithAProcessIsAnApp()
+		Dim w As New Window(IntPtr.Zero, "t", "c", Process.GetCurrentProcess())
+		Assert.Equal(Window.Type.App, w.WindowType)
+	End Sub
+
 End Class
