@@ -192,7 +192,7 @@ Partial Public Class Form_DataGridView
     End Sub
     Private Sub TextBox2_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.LostFocus
         If Form_IntelliSense.Owner IsNot Nothing Then
-            Form_IntelliSense.RemoveOwnedForm(Form_IntelliSense)
+            Form_IntelliSense.Owner.RemoveOwnedForm(Form_IntelliSense)
         End If
     End Sub
 
