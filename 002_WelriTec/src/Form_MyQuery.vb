@@ -819,7 +819,7 @@ Public Class Form_MyQuery
     End Sub
     Private Sub TextBox1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.LostFocus
         If Form_IntelliSense.Owner IsNot Nothing Then
-            Form_IntelliSense.RemoveOwnedForm(Form_IntelliSense)
+            Form_IntelliSense.Owner.RemoveOwnedForm(Form_IntelliSense)
         End If
     End Sub
 
