@@ -199,7 +199,7 @@ Public Class Form_RunSQL
 
     Private Sub TextBox2_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.LostFocus
         If Not Form_IntelliSense.Owner Is Nothing Then
-            Form_IntelliSense.RemoveOwnedForm(Form_IntelliSense)
+            Form_IntelliSense.Owner.RemoveOwnedForm(Form_IntelliSense)
         End If
     End Sub
 
