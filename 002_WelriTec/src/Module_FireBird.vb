@@ -240,7 +240,7 @@ Module Module_FireBird
 
         Dim fbcon As FbConnection = New FbConnection(FDBConnection & FDBFileName)
 
-        Dim sqlcommand As String = "SELECT * FROM " & Table
+        Dim sqlcommand As String = "SELECT * FROM """ & Replace(Table, """", """""") & """"
 
         Dim fbData_adapt As FbDataAdapter = New FbDataAdapter(sqlcommand, fbcon)
 
