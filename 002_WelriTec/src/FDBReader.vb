@@ -24,6 +24,7 @@ Public Class FDBReader
             Fields = GetFDBFieldsToSQLiteFiled(FileName, TableName)
 
             Dim ds As DataSet = OpenFDB(FileName, DefaultTable(0))
+            If ds Is Nothing Then Return Nothing
             Dim AAA As String = Fields(0).Name
             ' A single BLOB column anywhere rejects the whole table with a message and Nothing.
             ' The header line is built during the same pass.
