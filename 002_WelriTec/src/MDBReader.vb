@@ -28,6 +28,7 @@ Public Class MDBReader
             ' Header names come from Fields and cells come from the DataSet, so both must list
             ' columns in the same order.
             Dim ds As DataSet = OpenMDB(FileName, DefaultTable(0), Password)
+            If ds Is Nothing Then Return Nothing
             Dim AAA As String = Fields(0).Name
 
             ' Any BLOB column rejects the whole table with a message and Nothing.
