@@ -26,6 +26,7 @@ Public Class MDFReader
             SetMDFSchema(CS, TableName, Fields)
 
             Dim ds As DataSet = GetDataSet4mdf(CS, TableName)
+            If ds Is Nothing Then Return Nothing
             Dim AAA As String = Fields(0).Name
 
             ' Any BLOB column rejects the whole table with a message and Nothing.
