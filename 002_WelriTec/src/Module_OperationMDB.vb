@@ -203,6 +203,7 @@ Module Module_OperationMDB
 	Public Function GetMDFFieldNames(ByVal ConnectionString As String, ByVal MDFFileName As String, ByVal TableName As String) As List(Of String)
 		Dim ar As New List(Of String)
 		Dim ds As DataSet = OpenMDF(ConnectionString, MDFFileName, TableName)
+		If ds Is Nothing Then Return (ar)
 		Dim baseCol As DataColumn
 		For Each baseCol In ds.Tables(0).Columns
 			ar.Add(baseCol.Caption)
