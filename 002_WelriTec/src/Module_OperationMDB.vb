@@ -150,6 +150,10 @@ Module Module_OperationMDB
 						olecn.Open()
 						Exit Do
 					Catch ex1 As Exception
+						If ex1.Message <> "パスワードが正しくありません。" Then
+							MsgBox(ex1.Message)
+							Return (Nothing)
+						End If
 					End Try
 				Loop
 			Else
@@ -257,6 +261,10 @@ Module Module_OperationMDB
 						olecn.Open()
 						Exit Do
 					Catch ex1 As Exception
+						If ex1.Message <> "パスワードが正しくありません。" Then
+							MsgBox(ex1.Message)
+							Return (Nothing)
+						End If
 					End Try
 				Loop
 			Else
@@ -362,6 +370,10 @@ Module Module_OperationMDB
 						olecn.Open()
 						Exit Do
 					Catch ex1 As Exception
+						If ex1.Message <> "パスワードが正しくありません。" Then
+							MsgBox(ex1.Message)
+							Return (Nothing)
+						End If
 					End Try
 				Loop
 			Else
