@@ -154,7 +154,7 @@ Module Module_MDF
                         Case "System.Byte[]" : f.DataType = SQLite.Data.Type.BLOB
                         Case "System.Double" : f.DataType = SQLite.Data.Type.REAL
                         Case "System.Single" : f.DataType = SQLite.Data.Type.REAL
-                        Case "System.SBtye" : f.DataType = SQLite.Data.Type.INTEGER
+                        Case "System.SByte" : f.DataType = SQLite.Data.Type.INTEGER
                         Case Else : f.DataType = SQLite.Data.Type.TEXT
                     End Select
                 End If
