@@ -97,7 +97,7 @@ Module Module_SQLServer
                             textf.DataType = SQLite.Data.Type.REAL
                         Case "System.Single"
                             textf.DataType = SQLite.Data.Type.REAL
-                        Case "System.SBtye"
+                        Case "System.SByte"
                             textf.DataType = SQLite.Data.Type.INTEGER
                         Case Else
                             textf.DataType = SQLite.Data.Type.TEXT
