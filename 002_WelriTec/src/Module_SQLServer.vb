@@ -131,7 +131,7 @@ Module Module_SQLServer
                     If textf.DefaultValue = "" Then textf.DefaultValue = Nothing
                     ' A DATETIME default that is not a date, such as an expression, turns the
                     ' column into TEXT, so the default is kept.
-                    If Not IsDate(textf.DefaultValue) Then textf.DataType = SQLite.Data.Type.TEXT
+                    If textf.DefaultValue Is Nothing OrElse Not IsDate(textf.DefaultValue.Trim("("c, ")"c, "'"c)) Then textf.DataType = SQLite.Data.Type.TEXT
 
                 ElseIf textf.DataType = SQLite.Data.Type.BLOB Then
                     If Not textf.DefaultValue Is Nothing Then textf.DefaultValue = Nothing
