@@ -52,6 +52,7 @@ Module Module_SQLServer
 
         Dim Cn4SQL As New OleDb.OleDbConnection(SQLS)
         Cn4SQL.Open()
+        Try
 
         ' Single quotes are doubled so the name stays one literal in the DataTable.Select filter.
         Dim rowTables() As DataRow = CType(Cn4SQL.GetSchema("Columns"), DataTable).Select("TABLE_NAME = '" & TableName.Replace("'", "''") & "'")
@@ -185,7 +186,9 @@ Module Module_SQLServer
             Next
         End If
 
-        Cn4SQL.Close()
+        Finally
+            Cn4SQL.Close()
+        End Try
 
     End Sub
 
