@@ -150,7 +150,7 @@ Module Module_postgre
                 fld.DefaultValue = Split(rowCol("COLUMN_DEF").ToString, "::")(0)
                 If fld.DataType = SQLite.Data.Type.DATETIME Then
                     If fld.DefaultValue = "" Then fld.DefaultValue = Nothing
-                    If IsDate(fld.DefaultValue) = False Then fld.DataType = SQLite.Data.Type.TEXT
+                    If fld.DefaultValue Is Nothing OrElse IsDate(fld.DefaultValue.Trim("'"c)) = False Then fld.DataType = SQLite.Data.Type.TEXT
                 ElseIf fld.DataType = SQLite.Data.Type.BLOB Then
                     If Not fld.DefaultValue Is Nothing Then fld.DefaultValue = Nothing
                 End If
