@@ -123,7 +123,14 @@ Public Class Form_Search
         If c.Value Is DBNull.Value Then Return str.ToLower = "(null)"
         Dim v As String = CStr(c.Value)
         If str = "" Then Return v = ""
-        If sp.Contains(MySearchOption.正規表現で検索) Then Return Regex.IsMatch(v, str)
+        If sp.Contains(MySearchOption.正規表現で検索) Then
+            ' An invalid pattern makes Regex.IsMatch throw ArgumentException; it matches nothing.
+            Try
+                Return Regex.IsMatch(v, str)
+            Catch ex As ArgumentException
+                Return False
+            End Try
+        End If
         If Not sp.Contains(MySearchOption.全角半角を区別する) Then
             v = StrConv(v, VbStrConv.Wide, 0)
             str = StrConv(str, VbStrConv.Wide, 0)

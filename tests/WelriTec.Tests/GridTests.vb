@@ -444,6 +444,11 @@ Public Class GridTests
                    s.ComboBox1.Text = "d"
                    s.Btn_Search1.PerformClick()
                    Assert.Equal("date", g.CurrentCell.Value)
+                   '正規表現として誤った文字列は何も見つけない
+                   s.CheckBox2.Checked = True
+                   s.ComboBox1.Text = "("
+                   Answer(Sub() s.Btn_Search1.PerformClick(), OK)
+                   s.CheckBox2.Checked = False
                    s.TabControl1.SelectedIndex = 1
                    s.ComboBox3.Text = "a"
                    s.ComboBox5.Text = "A"
