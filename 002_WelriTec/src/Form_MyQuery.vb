@@ -681,6 +681,7 @@ Public Class Form_MyQuery
 
             ' Code page 932 is Japanese Shift-JIS, and an existing file is overwritten.
             Dim writer As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(sfd.FileName, False, System.Text.Encoding.GetEncoding(932))
+            Try
 
             ' Exports every column and row, hidden columns included, each value wrapped in double
             ' quotes.
@@ -696,7 +697,9 @@ Public Class Form_MyQuery
                 Next
                 writer.WriteLine(lin)
             Next
-            writer.Close()
+            Finally
+                writer.Close()
+            End Try
             MsgBox(sfd.FileName & "に出力しました。", MsgBoxStyle.Information)
         End If
         dgv = Nothing
@@ -900,6 +903,7 @@ Public Class Form_MyQuery
             With DataGridView1
                 ' Code page 932 is Japanese Shift-JIS, and an existing file is overwritten.
                 Dim writer As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(sfd.FileName, False, System.Text.Encoding.GetEncoding(932))
+                Try
                 'HederLine
                 Dim First As Boolean = True
                 Dim HederLine As String = ""
@@ -938,7 +942,9 @@ Public Class Form_MyQuery
                     writer.WriteLine(Line)
                     Line = Nothing
                 Next
-                writer.Close()
+                Finally
+                    writer.Close()
+                End Try
                 MsgBox(sfd.FileName & "に保存しました。", MsgBoxStyle.Information)
             End With
 
