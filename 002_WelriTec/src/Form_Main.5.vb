@@ -342,7 +342,7 @@ Partial Public Class Form_Main
                 For colNo As Integer = 0 To targetDataTable.Columns.Count - 1
                     arr(0, colNo) = targetDataTable.Columns(colNo).Caption
                     Select Case targetDataTable.Columns(colNo).DataType.ToString
-                        Case CStr("System.Int64")
+                        Case "System.Int64"
                             ' NumberFormatLocal takes the format in the user's locale syntax. It
                             ' is applied to the whole sheet column before any data is written.
                             sheet.columns(colNo + 1).NumberFormatLocal = "0_ "
@@ -353,7 +353,7 @@ Partial Public Class Form_Main
                     rowNo += 1
                     For colNo As Integer = 0 To targetDataTable.Columns.Count - 1
                         Select Case targetDataTable.Columns(colNo).DataType.ToString
-                            Case CStr("System.Int64")
+                            Case "System.Int64"
                                 ' A null Int64 converts to an empty string here, so the cell is
                                 ' written as "" rather than 0.
                                 If Not dr(colNo).ToString.Length = 0 Then

@@ -201,7 +201,7 @@ Public Class Form_TextEditor
 
         ' The right end of a seven-digit number sits 4 px inside the gutter's right edge. {0,7}
         ' right-aligns shorter numbers in the same space.
-        lineX = CInt(PictureBox1.Width - g.MeasureString(CStr("0000000"), rowFont).Width - 4)
+        lineX = CInt(PictureBox1.Width - g.MeasureString("0000000", rowFont).Width - 4)
         '◎GetPositionは内部で４バイト整数に収まらないとエラー
         Dim now As Point = New Point(lineX, RichTextBoxEx1.GetPositionFromCharIndex(RichTextBoxEx1.GetFirstCharIndexFromLine(fli)).Y)
 
@@ -223,7 +223,7 @@ Public Class Form_TextEditor
 
         Dim g As Graphics = PictureBox1.CreateGraphics
         ' The gutter width fits seven digits in the saved font.
-        PictureBox1.Width = CInt(g.MeasureString(CStr("0000000"), New Font(TextEditorFontFamily, TextEditorFontSize)).Width)
+        PictureBox1.Width = CInt(g.MeasureString("0000000", New Font(TextEditorFontFamily, TextEditorFontSize)).Width)
         g.Dispose()
 
         DrawRowIndex()
@@ -526,7 +526,7 @@ Public Class Form_TextEditor
         g = PictureBox1.CreateGraphics
         ' The gutter is resized even when the dialog is cancelled; the width fits seven digits in
         ' the saved font.
-        PictureBox1.Width = CInt(g.MeasureString(CStr("0000000"), New Font(TextEditorFontFamily, TextEditorFontSize)).Width)
+        PictureBox1.Width = CInt(g.MeasureString("0000000", New Font(TextEditorFontFamily, TextEditorFontSize)).Width)
         g.Dispose()
 
         DrawRowIndex()
