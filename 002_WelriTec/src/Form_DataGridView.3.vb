@@ -74,8 +74,8 @@ Partial Public Class Form_DataGridView
                 ToolStripTextBox1.Text = CType(dgv.CurrentCell.RowIndex + 1, String)
                 ToolStripLabel2.Text = CType(dgv.RowCount - 1, String)
             Else
-                ToolStripTextBox1.Text = CType(0, String)
-                ToolStripLabel2.Text = CType(0, String)
+                ToolStripTextBox1.Text = "0"
+                ToolStripLabel2.Text = "0"
             End If
 
             ToolBtn_ALLSave.Enabled = dgv.Modified

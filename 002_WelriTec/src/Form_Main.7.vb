@@ -66,7 +66,7 @@ Partial Public Class Form_Main
                         Dim RowValues As New List(Of String) 'ValuesStringを格納
                         Dim Values As New DataTable 'データを格納
 
-                        Values = SQLiteOp.OpenTable(SQLiteFileName, SelectedTables(CreateCount), CStr(0), False, "").Tables(0)
+                        Values = SQLiteOp.OpenTable(SQLiteFileName, SelectedTables(CreateCount), "0", False, "").Tables(0)
                         Dim fields3 As List(Of Field) = SQLiteOp.GetFields(SQLiteFileName, SelectedTables(CreateCount), False, False)
                         For Each rw As DataRow In Values.Rows
                             '値のリストを取得
@@ -153,7 +153,7 @@ Partial Public Class Form_Main
             End Select
 
             Dim SQLiteOp As New SQLiteOperation(Pass, Foreign) 'SQLiteOperationのインスタンスを作成する
-            Dim Values As DataTable = SQLiteOp.OpenTable(SQLiteFileName, TableName, CStr(0), False, "").Tables(0)
+            Dim Values As DataTable = SQLiteOp.OpenTable(SQLiteFileName, TableName, "0", False, "").Tables(0)
 
             With Values
                 ' The upper bound is Rows.Count, so the array has Rows.Count + 1 lines: the header
@@ -554,7 +554,7 @@ Partial Public Class Form_Main
                         Dim rs As String = SQLiteOp.RunQuery(.SQLiteFileName, "CREATE VIEW [" & Trim(v) & "] AS " & vbCrLf & sql, True)
                         If rs = "True" Then
                             Form_Tables.SelectedListView.TabEX.ReLoad()
-                            DGVForm.ADD(True, Trim(v), CStr(0), CType(Nothing, DataTable))
+                            DGVForm.ADD(True, Trim(v), "0", CType(Nothing, DataTable))
                         End If
                     End If
                 End If

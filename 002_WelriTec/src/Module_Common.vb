@@ -60,7 +60,7 @@ Module Module_Common
     '-----------------
     Public bla_s As String = "["
     Public bla_e As String = "]"
-    Public Ver As String = CStr(3)
+    Public Ver As String = "3"
 
     Public Cmp As String = "True"
     ''' <summary>

@@ -104,9 +104,9 @@ Module Module_DataGridView
                         If Convert_Value <> Nothing Then
                             If (dgv.FieldsInfo(i).DataType = SQLite.Data.Type.BOOLEAN) Then
                                 If Row.Cells(i).Value = "True" Then
-                                    Field_Value = CStr(1)
+                                    Field_Value = "1"
                                 Else
-                                    Field_Value = CStr(0)
+                                    Field_Value = "0"
                                 End If
                             End If
                         End If
