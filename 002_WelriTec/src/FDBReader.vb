@@ -25,7 +25,7 @@ Public Class FDBReader
 
             Dim ds As DataSet = OpenFDB(FileName, DefaultTable(0))
             If ds Is Nothing Then Return Nothing
-            Dim AAA As String = Fields(0).Name
+            Dim Header As String = Fields(0).Name
             ' A single BLOB column anywhere rejects the whole table with a message and Nothing.
             ' The header line is built during the same pass.
             If Fields(0).DataType = SQLite.Data.Type.BLOB Then
@@ -37,12 +37,12 @@ Public Class FDBReader
                         MsgBox("BLOB型を含むテーブルは変換できません。", MsgBoxStyle.Critical)
                         Return Nothing
                     End If
-                    AAA &= "<$#?>" & Fields(FieldIndex).Name
+                    Header &= "<$#?>" & Fields(FieldIndex).Name
                 Next
             End If
 
             ' The header line goes first, then one line per record.
-            Result.Add(AAA)
+            Result.Add(Header)
             For Each MyRow1 As DataRow In ds.Tables(0).Rows
                 Dim NewLine As String = MyRow1.ItemArray(0).ToString
                 If Fields(0).DataType = SQLite.Data.Type.DATETIME And InStr(NewLine, "/") <> 0 Then NewLine = Split(Replace(NewLine, "/", "-"), " ")(0)

@@ -556,15 +556,15 @@ Public Class Form_TestData
                     MakeSQL(rnd, dt, SQLstring)
                     'SQL実行
                     If i Mod Math.Max(1L, CLng(NumericUpDown1.Value / 100)) = 0 Or CLng(NumericUpDown1.Value) - 1 = i Then
-                        Dim xyz As String = op.RunQuery(FileName, SQLstring, True)
+                        Dim result As String = op.RunQuery(FileName, SQLstring, True)
                         ' RunQuery returns the text "True" on success and a message otherwise.
                         ' SQLstring is cleared only on success, and batches already run stay in
                         ' the table.
-                        If xyz = "True" Then
+                        If result = "True" Then
                             SQLstring = ""
                         Else
                             '異常終了したら終了
-                            MsgBox(xyz, MsgBoxStyle.Exclamation)
+                            MsgBox(result, MsgBoxStyle.Exclamation)
                             Exit For
                         End If
                     End If

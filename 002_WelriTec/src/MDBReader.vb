@@ -29,7 +29,7 @@ Public Class MDBReader
             ' columns in the same order.
             Dim ds As DataSet = OpenMDB(FileName, DefaultTable(0), Password)
             If ds Is Nothing Then Return Nothing
-            Dim AAA As String = Fields(0).Name
+            Dim Header As String = Fields(0).Name
 
             ' Any BLOB column rejects the whole table with a message and Nothing.
             If Fields(0).DataType = SQLite.Data.Type.BLOB Then
@@ -41,11 +41,11 @@ Public Class MDBReader
                         MsgBox("BLOB型を含むテーブルは変換できません。", MsgBoxStyle.Critical)
                         Return Nothing
                     End If
-                    AAA &= "<$#?>" & Fields(FieldIndex).Name
+                    Header &= "<$#?>" & Fields(FieldIndex).Name
                 Next
             End If
 
-            Result.Add(AAA)
+            Result.Add(Header)
             For Each MyRow1 As DataRow In ds.Tables(0).Rows
                 ' Values are written with ToString and no date rewriting. DBNull becomes an empty
                 ' string.
