@@ -200,9 +200,7 @@ Public Class Form_CheckW
             orSQL = orSQL & ") " & vbCrLf & "ORDER BY " & order_by & ";"
         End If
 
-        ' This local hides the class field SQL.
-        Dim SQL As String = "[" & Fields_Mine.Item(0) & "] IN (SELECT [" & Fields_Mine.Item(0) & "] FROM [" & ComboBox1.Text & "] AS tmp " & vbCrLf & "GROUP BY " & Group_By & " HAVING COUNT(*) > 1" & orSQL
-        Return SQL
+        Return "[" & Fields_Mine.Item(0) & "] IN (SELECT [" & Fields_Mine.Item(0) & "] FROM [" & ComboBox1.Text & "] AS tmp " & vbCrLf & "GROUP BY " & Group_By & " HAVING COUNT(*) > 1" & orSQL
     End Function
 
 

@@ -1152,8 +1152,7 @@ Partial Public Class SQLiteOperation
                 strValues = strValues & "," & SetQuort(Values.Item(i))
             End If
         Next
-        Dim s As String = "INSERT INTO [" & TableName & "] (" & strFields & ") VALUES (" & strValues & ");"
-        Return s
+        Return "INSERT INTO [" & TableName & "] (" & strFields & ") VALUES (" & strValues & ");"
 
     End Function
     Public Shared Function SetQuort(ByVal Value As String) As String
