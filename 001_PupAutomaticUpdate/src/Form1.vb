@@ -71,13 +71,13 @@ Public Class Form1
             Dim IntNewVer As Integer = ChangeVer2Int(StrNewVer)
             Dim paseVer As Integer = GetVersion(Application.StartupPath & "\WelriTec.exe")
             If IntNewVer > paseVer Then
-                Dim CsvFileName As String = Application.StartupPath & "\welritecautomaticupdate.xml"
+                Dim XmlFileName As String = Application.StartupPath & "\welritecautomaticupdate.xml"
                 NotifyIcon1.Text = "更新ファイルをダウンロードしています..."
-                If IO.File.Exists(CsvFileName) Then
-                    IO.File.Delete(CsvFileName)
+                If IO.File.Exists(XmlFileName) Then
+                    IO.File.Delete(XmlFileName)
                 End If
-                DownLoadFile(FileListURL, CsvFileName)
-                If Not IO.File.Exists(CsvFileName) Then
+                DownLoadFile(FileListURL, XmlFileName)
+                If Not IO.File.Exists(XmlFileName) Then
                     SetErrorMsg("ダウンロードが正しく完了しませんでした。")
                     Button1.Text = "ダウンロードサイトを開く"
                     ProgressBar1.Value = 100
@@ -85,7 +85,7 @@ Public Class Form1
                 End If
 
                 Dim ds As New DataSet
-                ds.ReadXml(CsvFileName)
+                ds.ReadXml(XmlFileName)
                 If IO.Directory.Exists(VupFolder) = False Then
                     MkDir(VupFolder)
                 End If
