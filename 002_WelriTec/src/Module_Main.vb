@@ -1331,7 +1331,7 @@ Module Module_Main
                         End If
                     End If
                     Return True
-                ElseIf KeyCode = 37 Or KeyCode = 39 Then
+                ElseIf KeyCode = Keys.Left Or KeyCode = Keys.Right Then
                     Form_IntelliSense.DataGridView1.DataSource = IntelliSenseDt
                     IntelliSenseView.RowFilter = "Keyword = '1'"
                 ElseIf KeyCode = Keys.Tab AndAlso Form_IntelliSense.Opacity = 1 And .SelectedCells.Count > 0 Then
