@@ -4,8 +4,7 @@ Imports System.Security.Cryptography
 Module Module1
 
     Public Function GetMD5(ByVal File As String) As String
-        Dim filepath As String = File
-        Dim fs As New System.IO.FileStream(filepath, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+        Dim fs As New System.IO.FileStream(File, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         ' Reads the whole file into memory. An empty file gives a zero-length array and the hash
         ' of empty input.
         Dim bs(fs.Length - 1) As Byte

@@ -50,8 +50,7 @@ Module Module_MDF
     Public Function GetDataSet4mdf(ByVal ConnectionString As String, ByVal TableName As String) As DataSet
         Dim ret As New DataSet
         Dim cn As SqlConnection
-        Dim connString As String = ConnectionString
-        cn = New SqlConnection(connString)
+        cn = New SqlConnection(ConnectionString)
         cn.Open()
         Try
             Dim da As New SqlDataAdapter("select * from [" & Replace(TableName, "]", "]]") & "];", cn)
@@ -92,8 +91,7 @@ Module Module_MDF
     Public Function GetTables4mdf(ByVal ConnectionString As String) As List(Of String)
         Dim ret As New List(Of String)
         Dim cn As SqlConnection
-        Dim connString As String = ConnectionString
-        cn = New SqlConnection(connString)
+        cn = New SqlConnection(ConnectionString)
         Try
             cn.Open()
             Dim tables() As DataRow = cn.GetSchema("Tables").Select("TABLE_TYPE = 'BASE TABLE'")
@@ -117,8 +115,7 @@ Module Module_MDF
     ''' </summary>
     Sub SetMDFSchema(ByVal ConnectionString As String, ByVal TableName As String, ByRef Fields As List(Of Field))
         Dim cn As SqlConnection
-        Dim connString As String = ConnectionString
-        cn = New SqlConnection(connString)
+        cn = New SqlConnection(ConnectionString)
         cn.Open()
         Try
 

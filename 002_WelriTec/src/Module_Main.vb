@@ -254,7 +254,6 @@ Module Module_Main
         SFD.Filter = SaveSQLiteExp
         SFD.FileName = IO.Path.ChangeExtension(FileName, ".db")
         If SFD.ShowDialog <> DialogResult.Cancel Then
-            Dim TgPath As String = FileName
             Dim fn As String = SFD.FileName
             ' The target is deleted first so the conversion starts from an empty file. If it
             ' cannot be deleted, the error is shown and nothing is converted.
@@ -305,7 +304,6 @@ Module Module_Main
         SFD.Filter = SaveSQLiteExp
         SFD.FileName = IO.Path.ChangeExtension(FileName, ".db")
         If SFD.ShowDialog <> DialogResult.Cancel Then
-            Dim TgPath As String = FileName
             Dim fn As String = SFD.FileName
             If File.Exists(fn) Then
                 Try
@@ -345,7 +343,6 @@ Module Module_Main
         SFD.FileName = IO.Path.ChangeExtension(FileName, ".db")
         Dim fn As String
         If SFD.ShowDialog <> DialogResult.Cancel Then
-            Dim TgPath As String = FileName
             fn = SFD.FileName
             If File.Exists(fn) Then
                 Try
@@ -357,7 +354,7 @@ Module Module_Main
             End If
             ' True and Nothing take the same positions as the uni flag and table list in
             ' AutoMDB2SQLite.
-            If Not SQ.MDB2SQLite(TgPath, fn, True, Nothing) Then
+            If Not SQ.MDB2SQLite(FileName, fn, True, Nothing) Then
                 Exit Sub
             End If
             If File.Exists(fn) Then
@@ -382,7 +379,6 @@ Module Module_Main
         SFD.FileName = IO.Path.ChangeExtension(FileName, ".db")
         Dim fn As String
         If SFD.ShowDialog <> DialogResult.Cancel Then
-            Dim TgPath As String = FileName
             fn = SFD.FileName
             If File.Exists(fn) Then
                 Try
@@ -392,7 +388,7 @@ Module Module_Main
                     Exit Sub
                 End Try
             End If
-            If Not SQ.FDB2SQLite(TgPath, fn, True, Nothing) Then
+            If Not SQ.FDB2SQLite(FileName, fn, True, Nothing) Then
                 Exit Sub
             End If
             If File.Exists(fn) Then
@@ -428,7 +424,6 @@ Module Module_Main
         SFD.FileName = IO.Path.ChangeExtension(FileName, ".db")
         Dim fn As String
         If SFD.ShowDialog <> DialogResult.Cancel Then
-            Dim TgPath As String = FileName
             fn = SFD.FileName
             If File.Exists(fn) Then
                 Try
@@ -438,7 +433,7 @@ Module Module_Main
                     Exit Sub
                 End Try
             End If
-            If Not SQ.MDF2SQLite(ConnectionString, TgPath, fn, True, Nothing) Then
+            If Not SQ.MDF2SQLite(ConnectionString, FileName, fn, True, Nothing) Then
                 Exit Sub
             End If
             If File.Exists(fn) Then
