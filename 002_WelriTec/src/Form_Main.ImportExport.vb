@@ -460,9 +460,7 @@ Partial Public Class Form_Main
 
             If CreateWay = 0 Then
                 CheckOpened(SQLiteFileName, True)
-                Dim p As String = ""
                 ' The new file is opened with the import password it was created with.
-                If Not Form_Tables.SelectedListView Is Nothing Then p = Form_Tables.SelectedListView.TabEX.Password
                 OpenDB(SQLiteFileName, Password, True, "")
             ElseIf CreateWay = 1 Then
                 Dim TabPage As TabPageEX = Form_Tables.TabControl1.SelectedTab
