@@ -96,7 +96,12 @@ Public Class Form_TestData
 
         Dim i As Integer
         For i = 0 To 9
-            Call MakeSQL(rnd, dt)
+            Try
+                Call MakeSQL(rnd, dt)
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+                Exit Sub
+            End Try
         Next
         ' Bound once the ten rows are made: Mono's grid shows one row fewer when they are added to
         ' a table already bound.
@@ -457,12 +462,12 @@ Public Class Form_TestData
             Dim srnd As New System.Random(rnd)
             Dim r As Long
             ' Next takes Integer bounds with an exclusive upper bound, so Long values outside the
-            ' Integer range throw. The failure is shown as a message and "" is returned.
+            ' Integer range throw, as does Min above Max. The failure goes to the button's handler,
+            ' which shows it and stops.
             r = srnd.Next(Min, Max)
             Make_Long = r.ToString()
         Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
-            Make_Long = ""
+            Throw
         End Try
     End Function
 
@@ -553,7 +558,12 @@ Public Class Form_TestData
                     .Label1.Text = CStr(nowCount) & "件/" & CStr(NumericUpDown1.Value) & "件 完了"
                     ' This lets the progress form repaint while the loop keeps the UI thread busy.
                     Application.DoEvents()
-                    MakeSQL(rnd, dt, SQLstring)
+                    Try
+                        MakeSQL(rnd, dt, SQLstring)
+                    Catch ex As Exception
+                        MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+                        Exit For
+                    End Try
                     'SQL実行
                     If i Mod Math.Max(1L, CLng(NumericUpDown1.Value / 100)) = 0 Or CLng(NumericUpDown1.Value) - 1 = i Then
                         Dim result As String = op.RunQuery(FileName, SQLstring, True)

@@ -186,6 +186,7 @@ Public Class CompareAndTestDataTests
                    Tables.TabControl1.SelectedIndex = Tables.TabControl1.TabCount - 1
                    DirectCast(Tables.TabControl1.SelectedTab, TabPageEX).TableList.Items(0).Selected = True
                    Dim preview As Integer = 0
+                   Dim failed As Integer = -1
                    OnModal(Function(f) TypeOf f Is Form_TestData, Sub(f)
                                                                       Dim td As Form_TestData = f
                                                                       td.DataGridView1.Rows(0).Cells(2).Value = "1"
@@ -194,6 +195,14 @@ Public Class CompareAndTestDataTests
                                                                       td.DataGridView1.Rows(2).Cells(2).Value = "0"
                                                                       td.DataGridView1.Rows(2).Cells(3).Value = "100"
                                                                       td.DataGridView1.Rows(3).Cells(4).Value = "電話番号"
+                                                                      ' A minimum above the maximum is shown and ends the preview.
+                                                                      td.DataGridView1.Rows(2).Cells(2).Value = "100"
+                                                                      td.DataGridView1.Rows(2).Cells(3).Value = "0"
+                                                                      OnModal(Function(m) Not TypeOf m Is Form_TestData, Sub(m) m.DialogResult = DialogResult.OK)
+                                                                      td.Button1.PerformClick()
+                                                                      failed = td.DataGridView2.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow)
+                                                                      td.DataGridView1.Rows(2).Cells(2).Value = "0"
+                                                                      td.DataGridView1.Rows(2).Cells(3).Value = "100"
                                                                       td.Button1.PerformClick()
                                                                       preview = td.DataGridView2.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow)
                                                                       td.NumericUpDown1.Value = 150
@@ -201,6 +210,7 @@ Public Class CompareAndTestDataTests
                                                                       td.Button3.PerformClick()
                                                                   End Sub)
                    Main.ToolStripMenuItem6.PerformClick()
+                   Assert.Equal(0, failed)
                    Assert.Equal(10, preview)
                    UI.Pump()
                    Dim grid As Form_DataGridView = Main.SelectedForm_DataGridView
