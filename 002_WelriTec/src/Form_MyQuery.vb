@@ -252,8 +252,9 @@ Public Class Form_MyQuery
                 AddHandler ToolstripItem.Click, AddressOf Me.MyQueryFieldButton_Click
             Next
         Else
-            ' Without a table list the window closes itself.
+            ' Without a table list the window closes itself and loads no further.
             Me.Close()
+            Exit Sub
         End If
 
         If _SQLiteFileName <> "" Then
