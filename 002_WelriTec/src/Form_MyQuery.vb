@@ -65,13 +65,14 @@ Public Class Form_MyQuery
                 _IndiviFilter = Nothing
             Else
                 ' Builds the DataView.RowFilter text by joining every part with " AND ", each
-                ' value in single quotes. For example, parts ([Name], LIKE, %ab%) and ([Age], =,
-                ' 3) give "[Name] LIKE '%ab%' AND [Age] = '3'". Callers must double any single
+                ' value in single quotes except the NULL of IS and IS NOT. For example, parts
+                ' ([Name], LIKE, %ab%) and ([Age], =, 3) give "[Name] LIKE '%ab%' AND [Age] = '3'",
+                ' and ([Name], IS, NULL) gives "[Name] IS NULL". Callers must double any single
                 ' quotes in Value before adding. An empty list yields Nothing, which clears the
                 ' filter.
-                _IndiviFilter = FilterList(0).Column & " " & FilterList(0).func & " '" & FilterList(0).Value & "'"
+                _IndiviFilter = FilterList(0).Column & " " & FilterList(0).func & If(FilterList(0).func.StartsWith("IS"), " " & FilterList(0).Value, " '" & FilterList(0).Value & "'")
                 For i = 1 To FilterList.Count - 1
-                    _IndiviFilter = _IndiviFilter & " AND " & FilterList(i).Column & " " & FilterList(i).func & " '" & FilterList(i).Value & "'"
+                    _IndiviFilter = _IndiviFilter & " AND " & FilterList(i).Column & " " & FilterList(i).func & If(FilterList(i).func.StartsWith("IS"), " " & FilterList(i).Value, " '" & FilterList(i).Value & "'")
                 Next
             End If
             Return _IndiviFilter

@@ -61,6 +61,16 @@ Public Class SqlWindowTests
                    Assert.Equal(1, q.DataGridView1.Rows.Count)
                    q.Menu_FilterOFF.PerformClick()
                    Assert.Equal(2, q.DataGridView1.Rows.Count)
+                   ' A null cell filters with IS NULL, or IS NOT NULL.
+                   q.TextBox1.Text = "SELECT id, name FROM t1 UNION ALL SELECT 3, NULL"
+                   q.ToolStripButton1.PerformClick()
+                   q.DataGridView1.CurrentCell = q.DataGridView1.Rows(2).Cells(1)
+                   Answer(Sub() q.Menu_FilterON.PerformClick())
+                   Assert.Equal(1, q.DataGridView1.Rows.Count)
+                   q.Menu_FilterUnDo.PerformClick()
+                   q.DataGridView1.CurrentCell = q.DataGridView1.Rows(2).Cells(1)
+                   Answer(Sub() q.Menu_NonSelectFilter.PerformClick())
+                   Assert.Equal(2, q.DataGridView1.Rows.Count)
                    q.Close()
                End Sub)
     End Sub
