@@ -130,6 +130,8 @@ Public Class Form_MyQuery
         ' result in the grid.
         Try
             BindingSource1.DataSource = ds.Tables(0)
+            ' The new result starts unfiltered, so the old result's filter parts go.
+            FilterList = New List(Of FilterParts)
             ' Mono's grid keeps the previous result's columns when the source's table changes, so
             ' they are cleared and the grid is bound again.
             DataGridView1.Columns.Clear()

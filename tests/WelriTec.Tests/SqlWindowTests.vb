@@ -71,6 +71,12 @@ Public Class SqlWindowTests
                    q.DataGridView1.CurrentCell = q.DataGridView1.Rows(2).Cells(1)
                    Answer(Sub() q.Menu_NonSelectFilter.PerformClick())
                    Assert.Equal(2, q.DataGridView1.Rows.Count)
+                   ' A new result starts without the old result's filter parts.
+                   q.TextBox1.Text = "SELECT id FROM t1"
+                   q.ToolStripButton1.PerformClick()
+                   q.DataGridView1.CurrentCell = q.DataGridView1.Rows(1).Cells(0)
+                   Answer(Sub() q.Menu_FilterON.PerformClick())
+                   Assert.Equal(1, q.DataGridView1.Rows.Count)
                    q.Close()
                End Sub)
     End Sub
