@@ -144,10 +144,10 @@ Public Class Form_MyQuery
             DataGridView1.AutoResizeRows(DataGridViewAutoSizeRowsMode.DisplayedCells)
         Catch ex As Exception
         End Try
-        ' The statement enters the history even when no table came back. Line breaks are removed
-        ' so each entry fits one list line. Item 0 is the "入力履歴" header, so entries start at index
-        ' 1.
-        ListBox1.Items.Add(Replace(sqlstring, vbCrLf, ""))
+        ' The statement enters the history even when no table came back. Line breaks become
+        ' spaces so each entry fits one list line. Item 0 is the "入力履歴" header, so entries start
+        ' at index 1.
+        ListBox1.Items.Add(Replace(sqlstring, vbCrLf, " "))
 
         ' The field dropdown is rebuilt from the new result's columns.
         InseartFieldNameButton.DropDownItems.Clear()

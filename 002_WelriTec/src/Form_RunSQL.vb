@@ -251,9 +251,10 @@ Public Class Form_RunSQL
         If CheckBox5.Checked And blFlg Then
             Me.Close()
         End If
-        ' History stores the SQL on one line. Restoring it puts a line break back after each ";".
+        ' History stores the SQL on one line, other line breaks than those after ";" becoming
+        ' spaces. Restoring it puts a line break back after each ";".
         If TextBox2.Text <> "" Then
-            ListBox1.Items.Add(Replace(TextBox2.Text, vbCrLf, ""))
+            ListBox1.Items.Add(Replace(Replace(TextBox2.Text, ";" & vbCrLf, ";"), vbCrLf, " "))
         End If
     End Sub
 
@@ -294,7 +295,7 @@ Public Class Form_RunSQL
                     myForm.Text = ComboBox2.Text
                     myForm.TextBox1.Text = sql
                     myForm.TextBox1.SelectionStart = 0
-                    myForm.ListBox1.Items.Add(Replace(sql, vbCrLf, ""))
+                    myForm.ListBox1.Items.Add(Replace(sql, vbCrLf, " "))
                     If bool Then
                         Dim dt As DataTable = myDs.Tables(0).Clone
                         For i = 0 To dt.Columns.Count - 1

@@ -81,6 +81,28 @@ Public Class SqlWindowTests
                End Sub)
     End Sub
 
+    ' A statement over two lines enters each history list with its words apart.
+    <Fact>
+    Public Sub MultiLineStatementEntersHistoryWithSpaces()
+        UI.Run(Sub()
+                   Dim db As String = OpenNewDb("SqlWindowHistory.db")
+                   Main.Menu_Query.PerformClick()
+                   Dim w As Form_RunSQL = Global.WelriTec.My.MyProject.Forms.Form_RunSQL
+                   w.ComboBox2.SelectedItem = db
+                   w.CheckBox4.Checked = True
+                   w.TextBox2.Text = "SELECT id" & vbCrLf & "FROM t1"
+                   w.Button3.PerformClick()
+                   Assert.Equal("SELECT id FROM t1;", w.ListBox1.Items(w.ListBox1.Items.Count - 1))
+                   w.Button2.PerformClick()
+                   Dim q As Form_MyQuery = Main.MdiChildren.OfType(Of Form_MyQuery).Last
+                   Assert.Equal("SELECT id FROM t1;", q.ListBox1.Items(1))
+                   q.TextBox1.Text = "SELECT name" & vbCrLf & "FROM t1"
+                   q.ToolStripButton1.PerformClick()
+                   Assert.Equal("SELECT name FROM t1", q.ListBox1.Items(2))
+                   q.Close()
+               End Sub)
+    End Sub
+
     ' Searching down from the first cell reaches the last row of the result grid.
     <Fact>
     Public Sub ResultSearchReachesLastRow()
