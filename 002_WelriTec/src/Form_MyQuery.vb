@@ -688,16 +688,16 @@ Public Class Form_MyQuery
             Try
 
             ' Exports every column and row, hidden columns included, each value wrapped in double
-            ' quotes.
-            Dim colNames As String = """" & dgv.Columns(0).HeaderText & """"
+            ' quotes and its inner double quotes doubled. A DBNull cell becomes an empty field.
+            Dim colNames As String = """" & Replace(dgv.Columns(0).HeaderText, """", """""") & """"
             For i = 1 To dgv.Columns.Count - 1
-                colNames = colNames & ",""" & dgv.Columns(i).HeaderText & """"
+                colNames = colNames & ",""" & Replace(dgv.Columns(i).HeaderText, """", """""") & """"
             Next
             writer.WriteLine(colNames)
             For Each dr As DataGridViewRow In dgv.Rows
-                Dim lin As String = """" & dr.Cells(0).Value & """"
+                Dim lin As String = """" & Replace(dr.Cells(0).Value & "", """", """""") & """"
                 For j = 1 To dr.Cells.Count - 1
-                    lin = lin & ",""" & dr.Cells(j).Value & """"
+                    lin = lin & ",""" & Replace(dr.Cells(j).Value & "", """", """""") & """"
                 Next
                 writer.WriteLine(lin)
             Next

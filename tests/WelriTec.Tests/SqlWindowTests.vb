@@ -130,6 +130,12 @@ Public Class SqlWindowTests
                    Answer(Sub() q.ToolStripMenuItem9.PerformClick(), Pick(csv), OK)
                    Dim lines As String() = File.ReadAllLines(csv, Encoding.GetEncoding(932))
                    Assert.Equal({"""id"",""name""", """1"",""abc""", """2"",""デフ"""}, lines)
+                   ' The toolbar's CSV button doubles inner quotes too, and a null cell is an empty field.
+                   q.TextBox1.Text = "SELECT 'a""b' AS ""q""""h"", NULL AS n"
+                   q.ToolStripButton1.PerformClick()
+                   File.Delete(csv)
+                   Answer(Sub() q.ToolStripButton2.PerformClick(), Pick(csv), OK)
+                   Assert.Equal({"""q""""h"",""n""", """a""""b"","""""}, File.ReadAllLines(csv, Encoding.GetEncoding(932)))
                    q.Close()
                End Sub)
     End Sub
