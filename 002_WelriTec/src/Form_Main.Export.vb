@@ -357,7 +357,7 @@ Partial Public Class Form_Main
                                 ' A null Int64 converts to an empty string here, so the cell is
                                 ' written as "" rather than 0.
                                 If Not dr(colNo).ToString.Length = 0 Then
-                                    arr(rowNo, colNo) = CInt(dr(colNo).ToString)
+                                    arr(rowNo, colNo) = CDbl(dr(colNo).ToString)
                                 Else
                                     arr(rowNo, colNo) = ""
                                 End If

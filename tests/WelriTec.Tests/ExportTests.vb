@@ -3,11 +3,13 @@
 ''' </summary>
 Public Class ExportTests
     Private ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+    'fruitsに足す行（INSERT文）
+    Private Extra As String = ""
 
     '開いたデータベースのテーブルをFormat（Dialog_ExportのComboBox2の番号）でエクスポートする。answersは形式ごとの保存先などへの答え
     Private Function Export(ByVal Format As Integer, ByVal ParamArray answers As Action(Of Form)()) As String
         Dim db As String = Path.Combine(Folder, "shop.db")
-        Assert.Equal("True", New SQLiteOperation("", False).RunQuery(db, "CREATE TABLE fruits(id INTEGER PRIMARY KEY, name TEXT, price REAL); INSERT INTO fruits VALUES(1,'みかん',1.5),(2,'ki""wi',NULL);", True))
+        Assert.Equal("True", New SQLiteOperation("", False).RunQuery(db, "CREATE TABLE fruits(id INTEGER PRIMARY KEY, name TEXT, price REAL); INSERT INTO fruits VALUES(1,'みかん',1.5),(2,'ki""wi',NULL);" & Extra, True))
         UI.Run(Sub()
                    UI.StartProgram()
                    OpenDB(db, "", False, "")
@@ -57,6 +59,22 @@ Public Class ExportTests
                                                     r.OK_Button.PerformClick()
                                                 End Sub)
                    Assert.Equal({"id<$#?>name<$#?>price", "1<$#?>みかん<$#?>1.5", "2<$#?>ki""wi<$#?>"}, r.DataArray.ToArray)
+               End Sub)
+    End Sub
+
+    'Excel：32ビットに収まらない整数も数値で書く
+    <Fact>
+    Public Sub ExcelLargeInteger()
+        Extra = "INSERT INTO fruits VALUES(3000000000,'big',2);"
+        Dim xls As String = Path.Combine(Folder, "big.xls")
+        Export(6, Pick(xls), OK)
+        UI.Run(Sub()
+                   Dim r As New Form_ReadExcel(xls)
+                   Answer(Sub() r.ShowDialog(), Sub(f)
+                                                    r.ListBox1.SelectedItem = "fruits"
+                                                    r.OK_Button.PerformClick()
+                                                End Sub)
+                   Assert.Equal("3000000000<$#?>big<$#?>2", r.DataArray(3))
                End Sub)
     End Sub
 
