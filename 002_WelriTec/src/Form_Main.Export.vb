@@ -31,11 +31,11 @@ Partial Public Class Form_Main
     Private Sub Menu_Search_Click(sender As System.Object, e As System.EventArgs) Handles Menu_Search.Click, btn_Search.Click
 
         Dim fl As Boolean = False
-        ' If the search dialog is already open, it only receives the current cell's value. Any
-        ' open grid window sets fl, and fl leads to the full reset below.
+        ' If the search dialog is already open, it only receives the current cell's value (none
+        ' from a BLOB). Any open grid window sets fl, and fl leads to the full reset below.
         For Each fr As Form In System.Windows.Forms.Application.OpenForms
             If fr.Name = "Form_Search" And SelectedForm_DataGridView IsNot Nothing Then
-                If SelectedForm_DataGridView.SelectedDGV.CurrentCell.Value IsNot DBNull.Value Then
+                If SelectedForm_DataGridView.SelectedDGV.CurrentCell.Value IsNot DBNull.Value And SelectedForm_DataGridView.SelectedDGV.FieldsInfo(SelectedForm_DataGridView.SelectedDGV.CurrentCell.ColumnIndex).DataType <> SQLite.Data.Type.BLOB Then
                     '選択したDataGridにフォーカスがあり、選択セルに値がある 場合
                     Form_Search.Activate()
                     ' The value goes into the box of whichever tab the dialog is currently

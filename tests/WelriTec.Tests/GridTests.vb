@@ -464,6 +464,24 @@ Public Class GridTests
                End Sub)
         Assert.Equal("Apple,banana,cherry,date", String.Join(",", Rows(db, "SELECT name FROM items").Split(";"c)))
     End Sub
+    '検索の窓が開いたまま、BLOBのセルで検索を押すと検索する文字列は空になる
+    <Fact>
+    Public Sub SearchOnBlobCellWhileSearchIsOpen()
+        Dim db As String = Path.Combine(Folder, "b.db")
+        Assert.Equal("True", New SQLiteOperation("", False).RunQuery(db, "CREATE TABLE bin(id INTEGER PRIMARY KEY, data BLOB); INSERT INTO bin VALUES(1, x'0102');", True))
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "bin")
+                   Dim s As Form_Search = Global.WelriTec.My.MyProject.Forms.Form_Search
+                   f.dgv.CurrentCell = f.dgv.Rows(0).Cells(0)
+                   Main.btn_Search.PerformClick()
+                   Assert.Equal("1", s.ComboBox1.Text)
+                   f.dgv.CurrentCell = f.dgv.Rows(0).Cells(1)
+                   Main.btn_Search.PerformClick()
+                   Assert.Equal("", s.ComboBox1.Text)
+                   s.Close()
+                   CloseGrid(f)
+               End Sub)
+    End Sub
     'このタブ以外を閉じる：残ったタブの表とグリッドが窓の題、行数、選択中のグリッドになる
     <Fact>
     Public Sub CloseOtherTabsLeavesRemainingTabSelected()
