@@ -332,7 +332,7 @@ SkipHistory:
             End If
             Select Case dgv.FieldsInfo(hti.ColumnIndex).DataType
                 Case SQLite.Data.Type.BLOB
-                    If Not dgv.Modified Then
+                    If Not fls Is Nothing AndAlso Not dgv.Modified Then
                         Dim sOpe As New SQLiteOperation(ParentTabEX.Password, Foreign)
 
                         sOpe.File2SQLiteBlob(SelectedDGV.SQLiteFileName, Trim(dgv.TableName), SelectedDGV.Columns(SelectedDGV.CurrentCell.ColumnIndex).HeaderText, fls(0), GetRowsValue(SelectedDGV, SelectedDGV.Rows(SelectedDGV.CurrentCell.RowIndex)))
@@ -342,16 +342,16 @@ SkipHistory:
                         buf(3) = 0
                         buf(4) = 0
                         dgv.CurrentCell.Value = buf
-                    Else
+                    ElseIf Not fls Is Nothing Then
                         MsgBox("すべての変更を保存してから実行してください。", MsgBoxStyle.Information)
                     End If
                 Case SQLite.Data.Type.INTEGER
-                    If System.IO.File.Exists(fls(0)) Then
+                    If Not fls Is Nothing AndAlso System.IO.File.Exists(fls(0)) Then
                         Dim fi As New FileInfo(fls(0))
                         dgv.BeginEdit(False)
                         dgv.CurrentCell.Value = fi.Length
                         dgv.EndEdit()
-                    ElseIf System.IO.Directory.Exists(fls(0)) Then
+                    ElseIf Not fls Is Nothing AndAlso System.IO.Directory.Exists(fls(0)) Then
                         Dim di As New DirectoryInfo(fls(0))
                         Dim size As System.Int64 = GetDirectorySize(di)
                         dgv.BeginEdit(False)
@@ -359,12 +359,12 @@ SkipHistory:
                         dgv.EndEdit()
                     End If
                 Case SQLite.Data.Type.REAL
-                    If System.IO.File.Exists(fls(0)) Then
+                    If Not fls Is Nothing AndAlso System.IO.File.Exists(fls(0)) Then
                         Dim fi As New FileInfo(fls(0))
                         dgv.BeginEdit(False)
                         dgv.CurrentCell.Value = fi.Length
                         dgv.EndEdit()
-                    ElseIf System.IO.Directory.Exists(fls(0)) Then
+                    ElseIf Not fls Is Nothing AndAlso System.IO.Directory.Exists(fls(0)) Then
                         Dim di As New DirectoryInfo(fls(0))
                         Dim size As System.Int64 = GetDirectorySize(di)
                         dgv.BeginEdit(False)
@@ -372,12 +372,12 @@ SkipHistory:
                         dgv.EndEdit()
                     End If
                 Case SQLite.Data.Type.DATETIME
-                    If System.IO.File.Exists(fls(0)) Then
+                    If Not fls Is Nothing AndAlso System.IO.File.Exists(fls(0)) Then
                         Dim fi As New FileInfo(fls(0))
                         dgv.BeginEdit(False)
                         dgv.CurrentCell.Value = fi.LastWriteTime
                         dgv.EndEdit()
-                    ElseIf System.IO.Directory.Exists(fls(0)) Then
+                    ElseIf Not fls Is Nothing AndAlso System.IO.Directory.Exists(fls(0)) Then
                         Dim di As New DirectoryInfo(fls(0))
                         Dim size As System.Int64 = GetDirectorySize(di)
                         dgv.BeginEdit(False)

@@ -482,6 +482,19 @@ Public Class GridTests
                    CloseGrid(f)
                End Sub)
     End Sub
+    'ファイルでない文字列を数値（REAL）のセルにドロップしても値は変わらない
+    <Fact>
+    Public Sub TextDroppedOnNumberCellLeavesIt()
+        Dim db As String = MakeDB()
+        UI.Run(Sub()
+                   Dim f As Form_DataGridView = OpenGrid(db, "items")
+                   Dim at As Drawing.Rectangle = f.dgv.GetCellDisplayRectangle(2, 0, False)
+                   Cursor.Position = f.dgv.PointToScreen(New Drawing.Point(at.X + 5, at.Y + 5))
+                   GetType(Control).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.dgv, {New DragEventArgs(New DataObject(DataFormats.StringFormat, "abc"), 0, Cursor.Position.X, Cursor.Position.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
+                   Assert.Equal(1.5, f.dgv.Rows(0).Cells(2).Value)
+                   CloseGrid(f)
+               End Sub)
+    End Sub
     'このタブ以外を閉じる：残ったタブの表とグリッドが窓の題、行数、選択中のグリッドになる
     <Fact>
     Public Sub CloseOtherTabsLeavesRemainingTabSelected()
