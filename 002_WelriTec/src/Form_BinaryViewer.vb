@@ -103,8 +103,13 @@ Public Class Form_BinaryViewer
             fs_temp.Close()
 
             Dim fs_temp2 As New IO.FileStream(tempPath + ext, IO.FileMode.Open, IO.FileAccess.Read)
+            ' The image reads its stream for as long as it lives (GIF and TIFF frames), so it is
+            ' loaded from a copy in memory that stays open when the file is closed and deleted.
+            Dim ms_temp As New IO.MemoryStream
             Try
-                PictureBox1.BackgroundImage = Image.FromStream(fs_temp2)
+                fs_temp2.CopyTo(ms_temp)
+                ms_temp.Position = 0
+                PictureBox1.BackgroundImage = Image.FromStream(ms_temp)
             Catch
                 fs_temp2.Close()
                 Kill(tempPath + ext)
