@@ -3,9 +3,11 @@
 ' Workbooks.Open/Add, Workbooks(n), Worksheets/Sheets (Count, item, Add, For Each), Name, Delete,
 ' Range, Cells, Columns, UsedRange, Value (2-D arrays, 1-based on reading as Excel gives them),
 ' Address, NumberFormatLocal, SaveAs, Close, Quit. The workbook is read and written as a real .xlsx
-' through ClosedXML; SaveAs always writes the .xlsx format, whatever the extension, and Open cannot
-' read the old binary .xls format (ClosedXML throws on it).
+' through ClosedXML, whatever the extension; SaveAs with FileFormat 56 (xlExcel8) writes the old
+' binary .xls format and Open reads it, both through NPOI's HSSF, with the sheets and their values
+' (numbers, booleans, text; dates on reading) but no formats.
 Imports ClosedXML.Excel
+Imports NPOI.SS.UserModel
 
 Namespace Excel
 
@@ -25,10 +27,32 @@ Namespace Excel
             End Get
         End Property
         Public Function Open(ByVal FileName As String) As Workbook
-            ' Read from the bytes, as ClosedXML refuses an "xls" name also on opening.
-            Dim wb As New Workbook(Me, New XLWorkbook(New IO.MemoryStream(IO.File.ReadAllBytes(FileName))))
+            ' Read from the bytes, as ClosedXML refuses an "xls" name also on opening. The .xls
+            ' format starts with the OLE2 signature D0 CF 11 E0.
+            Dim bytes As Byte() = IO.File.ReadAllBytes(FileName)
+            Dim wb As New Workbook(Me, If(bytes.Length >= 4 AndAlso BitConverter.ToUInt32(bytes, 0) = &HE011CFD0UI, FromXls(bytes), New XLWorkbook(New IO.MemoryStream(bytes))))
             MyBase.Add(wb)
             Return wb
+        End Function
+        ''' <summary>.xlsのシートと値(式はその結果)</summary>
+        Private Shared Function FromXls(ByVal Bytes As Byte()) As XLWorkbook
+            Dim hb As New NPOI.HSSF.UserModel.HSSFWorkbook(New IO.MemoryStream(Bytes))
+            Dim xb As New XLWorkbook()
+            For i As Integer = 0 To hb.NumberOfSheets - 1
+                Dim ws As IXLWorksheet = xb.Worksheets.Add(hb.GetSheetName(i))
+                Dim rows As IEnumerator = hb.GetSheetAt(i).GetRowEnumerator()
+                Do While rows.MoveNext()
+                    For Each c As ICell In CType(rows.Current, IRow).Cells
+                        Dim x As IXLCell = ws.Cell(c.RowIndex + 1, c.ColumnIndex + 1)
+                        Select Case If(c.CellType = CellType.Formula, c.CachedFormulaResultType, c.CellType)
+                            Case CellType.Numeric : If DateUtil.IsCellDateFormatted(c) Then x.Value = c.DateCellValue Else x.Value = c.NumericCellValue
+                            Case CellType.Boolean : x.Value = c.BooleanCellValue
+                            Case CellType.String : x.Value = c.StringCellValue
+                        End Select
+                    Next
+                Loop
+            Next
+            Return xb
         End Function
         Public Shadows Function Add() As Workbook
             Dim xb As New XLWorkbook()
@@ -53,12 +77,30 @@ Namespace Excel
             Me.Book = Book
             Worksheets = New Sheets(Me)
         End Sub
-        Public Sub SaveAs(ByVal FileName As String)
+        ''' <summary>FileFormat 56 (xlExcel8)はExcel 97-2003形式、それ以外は.xlsx</summary>
+        Public Sub SaveAs(ByVal FileName As String, Optional ByVal FileFormat As Integer = 51)
             ' ClosedXML refuses an "xls" name, so the .xlsx content is written through a stream.
             Using s As IO.FileStream = IO.File.Create(FileName)
-                Book.SaveAs(s)
+                If FileFormat = 56 Then ToXls().Write(s) Else Book.SaveAs(s)
             End Using
         End Sub
+        ''' <summary>シートと値をExcel 97-2003形式(HSSF)に写す</summary>
+        Private Function ToXls() As NPOI.HSSF.UserModel.HSSFWorkbook
+            Dim hb As New NPOI.HSSF.UserModel.HSSFWorkbook()
+            For Each ws As IXLWorksheet In Book.Worksheets
+                Dim hs As ISheet = hb.CreateSheet(ws.Name)
+                For Each x As IXLCell In ws.CellsUsed()
+                    Dim r As IRow = If(hs.GetRow(x.Address.RowNumber - 1), hs.CreateRow(x.Address.RowNumber - 1))
+                    Dim c As ICell = r.CreateCell(x.Address.ColumnNumber - 1)
+                    Select Case x.Value.Type
+                        Case XLDataType.Number : c.SetCellValue(x.Value.GetNumber)
+                        Case XLDataType.Boolean : c.SetCellValue(x.Value.GetBoolean)
+                        Case Else : c.SetCellValue(x.Value.ToString)
+                    End Select
+                Next
+            Next
+            Return hb
+        End Function
         Public Sub Close()
             Book.Dispose()
             Owner.Remove(Me)

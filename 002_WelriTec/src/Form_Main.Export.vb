@@ -377,7 +377,9 @@ Partial Public Class Form_Main
                 sheet = Nothing
             Next
             Form_ProgressBar.Close()
-            oExcel.Workbooks(1).SaveAs(SFD.FileName)
+            ' The 97-2003 filter (the first) saves in its own format, xlExcel8 (56); the other keeps
+            ' the default format.
+            If SFD.FilterIndex = 1 Then oExcel.Workbooks(1).SaveAs(SFD.FileName, 56) Else oExcel.Workbooks(1).SaveAs(SFD.FileName)
             oExcel.Workbooks(1).Close()
             oExcel.Quit()
             KillProcess()

@@ -47,11 +47,12 @@ Public Class ExportTests
         Assert.Equal("1,みかん,1.5;2,ki""wi,", String.Join(";", ds.Tables("fruits").Rows.Cast(Of DataRow).Select(Function(r) String.Join(",", r.ItemArray))))
     End Sub
 
-    'Excel：既定の.xlsの名前で保存したブックをインポートの読込（Form_ReadExcel）で読み戻す
+    'Excel：既定の97-2003形式(.xls)で保存したブックをインポートの読込（Form_ReadExcel）で読み戻す
     <Fact>
     Public Sub ExcelReadBackByImport()
         Dim xlsx As String = Path.Combine(Folder, "out.xls")
         Export(6, Pick(xlsx), OK)
+        Assert.Equal({&HD0, &HCF, &H11, &HE0}, File.ReadAllBytes(xlsx).Take(4).Select(Function(b) CInt(b)))
         UI.Run(Sub()
                    Dim r As New Form_ReadExcel(xlsx)
                    Answer(Sub() r.ShowDialog(), Sub(f)
