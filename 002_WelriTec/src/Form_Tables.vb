@@ -374,7 +374,7 @@ Public Class Form_Tables
             strSQL = sqW.GetTableSQL(Form_Main.SelectedDB, oldName)
             ' A view is renamed by rewriting its CREATE VIEW text. "$" is doubled because
             ' Regex.Replace treats it as a substitution marker in the replacement.
-            SQL = System.Text.RegularExpressions.Regex.Replace(strSQL, "(Create View (.+) As)|(Create View (.+) as)|(Create view (.+) as)|(create view (.+) as)|(CREATE VIEW (.+) AS)|(CREATE VIEW (.+) as)|(create view (.+) AS)", "CREATE VIEW [" & Replace(Replace(NewName, "]", "]]"), "$", "$$") & "] AS")
+            SQL = System.Text.RegularExpressions.Regex.Replace(strSQL, "(Create View (.+?) As)|(Create View (.+?) as)|(Create view (.+?) as)|(create view (.+?) as)|(CREATE VIEW (.+?) AS)|(CREATE VIEW (.+?) as)|(create view (.+?) AS)", "CREATE VIEW [" & Replace(Replace(NewName, "]", "]]"), "$", "$$") & "] AS")
             ' Unchanged text means no pattern matched. Stop here, before the old view is dropped.
             If strSQL = SQL Then
                 MsgBox("ビュー名の変更に失敗しました。", MsgBoxStyle.Exclamation)

@@ -274,6 +274,23 @@ Public Class OpenDatabaseTests
         Assert.Equal("v2,vj", Rows(a, "SELECT group_concat(name) FROM (SELECT name FROM sqlite_master WHERE type = 'view' ORDER BY name)"))
     End Sub
 
+    'ビューの名前の変更：SELECTの同じ行に列の別名（AS）があっても、同じ行と列を返す
+    <Fact>
+    Public Sub ViewWithAliasRenamed()
+        Dim a As String = MakeDB("a.db")
+        Call New SQLiteOperation("", False).RunQuery(a, "CREATE VIEW va AS SELECT name AS n FROM items;", True)
+        UI.Run(Sub()
+                   UI.StartProgram()
+                   OpenDB(a, "", False, "")
+                   Main.ChangeView(Form_Main.ViewType.View)
+                   SelectItem(Tables.SelectedListView, "va")
+                   Answer(Sub() Tables.ToolMenu_TBNameEdit.PerformClick(), Input("vb"), OK)
+                   Main.ChangeView(Form_Main.ViewType.Table)
+                   CloseDB(a)
+               End Sub)
+        Assert.Equal("apple;pear", Rows(a, "SELECT n FROM vb"))
+    End Sub
+
     'フィールドの編集：外部キーをDialog_SelectedTableAndColumnで選ぶ（テーブルは作り直され、データは残る）
     <Fact>
     Public Sub FieldEditSetsForeignKey()
