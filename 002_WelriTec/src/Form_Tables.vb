@@ -381,9 +381,10 @@ Public Class Form_Tables
                 Exit Sub
             End If
 
-            ' The old view is dropped before the rewritten CREATE VIEW below runs.
+            ' The old view is dropped in the same transaction as the rewritten CREATE VIEW below,
+            ' so a failed CREATE rolls the drop back and the old view stays.
             Dim DropSQL As String = "DROP VIEW [" & Replace(oldName, "]", "]]") & "];"
-            sqW.RunQuery(Form_Main.SelectedDB, DropSQL, True)
+            SQL = DropSQL & SQL
 
         End If
 

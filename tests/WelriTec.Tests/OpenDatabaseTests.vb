@@ -274,7 +274,7 @@ Public Class OpenDatabaseTests
         Assert.Equal("v2,vj", Rows(a, "SELECT group_concat(name) FROM (SELECT name FROM sqlite_master WHERE type = 'view' ORDER BY name)"))
     End Sub
 
-    'ビューの名前の変更：SELECTの同じ行に列の別名（AS）があっても、同じ行と列を返す
+    'ビューの名前の変更：既にある名前には変えられず、ビューは残る。SELECTの同じ行に列の別名（AS）があっても、同じ行と列を返す
     <Fact>
     Public Sub ViewWithAliasRenamed()
         Dim a As String = MakeDB("a.db")
@@ -284,6 +284,7 @@ Public Class OpenDatabaseTests
                    OpenDB(a, "", False, "")
                    Main.ChangeView(Form_Main.ViewType.View)
                    SelectItem(Tables.SelectedListView, "va")
+                   Answer(Sub() Tables.ToolMenu_TBNameEdit.PerformClick(), Input("items"), OK, OK)
                    Answer(Sub() Tables.ToolMenu_TBNameEdit.PerformClick(), Input("vb"), OK)
                    Main.ChangeView(Form_Main.ViewType.Table)
                    CloseDB(a)
