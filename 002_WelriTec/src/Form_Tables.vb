@@ -251,7 +251,7 @@ Public Class Form_Tables
     End Sub
 
     Private Sub Form_Tables_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If MdiParent IsNot Nothing Then
+        If MdiParent IsNot Nothing AndAlso tbl_tm IsNot Nothing Then
             tbl_tm.Dispose()
         End If
         Form_Main.SelectedDB = ""

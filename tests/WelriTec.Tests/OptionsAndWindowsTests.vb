@@ -126,7 +126,7 @@ Public Class OptionsAndWindowsTests
                End Sub)
     End Sub
 
-    'テーブル一覧を切り離すと画面に見え、ウィンドウ一覧に載り、そこから選べ、並べて表示でき、戻すと一覧から消える
+    'テーブル一覧を切り離すと画面に見え、ウィンドウ一覧に載り、そこから選べ、並べて表示でき、戻すと一覧から消え、データベースを閉じられる
     <Fact>
     Public Sub TablePanelUndocksIntoWindowListAndDocksBack()
         Dim a As String = MakeDB("wa.db")
@@ -148,6 +148,7 @@ Public Class OptionsAndWindowsTests
                    tables.ToolBtn_UnDocking.PerformClick()
                    Assert.True(Docking)
                    Assert.DoesNotContain(Main.Menu_Window.DropDownItems.OfType(Of ToolStripMenuItemEX), Function(i) i.ParentWindow Is tables)
+                   Answer(Sub() tables.Button1.PerformClick())
                End Sub)
     End Sub
 
