@@ -685,6 +685,7 @@ Public Class Form_Tables
     End Sub
 
     Private Sub ToolStripMenuItem1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
+        If SelectedListView.SelectedItems.Count = 0 Then Exit Sub
         Dim tf As TabPageEX = TabControl1.SelectedTab
         Dim ce As New SQLiteOperation(tf.Password, Foreign)
         Dim fsql As New Form_SQLViewer(ce.GetTableSQL(tf.SQLiteFileName, SelectedListView.SelectedItems(0).Text), False)

@@ -365,13 +365,15 @@ Public Class OpenDatabaseTests
         Assert.Equal("apple;pear", Rows(a, "SELECT name FROM items"))
     End Sub
 
-    'SQLの表示：テーブルのCREATE文と、グリッドの未保存の変更
+    'SQLの表示：テーブルのCREATE文（何も選んでいなければ何もしない）と、グリッドの未保存の変更
     <Fact>
     Public Sub ShowSqlOfTableAndPendingChanges()
         Dim a As String = MakeDB("a.db")
         UI.Run(Sub()
                    UI.StartProgram()
                    OpenDB(a, "", False, "")
+                   SelectItem(Tables.SelectedListView, "")
+                   Tables.ToolStripMenuItem1.PerformClick()
                    SelectItem(Tables.SelectedListView, "orders")
                    Tables.ToolStripMenuItem1.PerformClick()
                    Dim v As Form_SQLViewer = Application.OpenForms.OfType(Of Form_SQLViewer).Last
