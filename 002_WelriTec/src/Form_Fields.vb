@@ -53,9 +53,9 @@ Public Class Form_Fields
                 _Comments.Add(DataGridView1.Rows(i).Cells(8).Value)
             End If
         Next
-        ' -1 means no auto-increment column. Any other value is used directly as a ComboBox index.
+        ' -1 means no auto-increment column. Any other value is a row index, shown as item index + 1.
         If AutoIncrementColumnIndex >= 0 Then
-            ComboBox1.SelectedIndex = AutoIncrementColumnIndex
+            ComboBox1.SelectedIndex = AutoIncrementColumnIndex + 1
         End If
 
         Dim col As DataGridViewColumn
