@@ -47,9 +47,10 @@ Public Class ExportTests
         Assert.Equal("1,みかん,1.5;2,ki""wi,", String.Join(";", ds.Tables("fruits").Rows.Cast(Of DataRow).Select(Function(r) String.Join(",", r.ItemArray))))
     End Sub
 
-    'Excel：既定の97-2003形式(.xls)で保存したブックをインポートの読込（Form_ReadExcel）で読み戻す
+    'Excel：既定の97-2003形式(.xls)で保存したブックをインポートの読込（Form_ReadExcel）で読み戻す。32ビットに収まらない整数も数値で書く
     <Fact>
     Public Sub ExcelReadBackByImport()
+        Extra = "INSERT INTO fruits VALUES(3000000000,'big',2);"
         Dim xlsx As String = Path.Combine(Folder, "out.xls")
         Export(6, Pick(xlsx), OK)
         Assert.Equal({&HD0, &HCF, &H11, &HE0}, File.ReadAllBytes(xlsx).Take(4).Select(Function(b) CInt(b)))
@@ -59,23 +60,7 @@ Public Class ExportTests
                                                     r.ListBox1.SelectedItem = "fruits"
                                                     r.OK_Button.PerformClick()
                                                 End Sub)
-                   Assert.Equal({"id<$#?>name<$#?>price", "1<$#?>みかん<$#?>1.5", "2<$#?>ki""wi<$#?>"}, r.DataArray.ToArray)
-               End Sub)
-    End Sub
-
-    'Excel：32ビットに収まらない整数も数値で書く
-    <Fact>
-    Public Sub ExcelLargeInteger()
-        Extra = "INSERT INTO fruits VALUES(3000000000,'big',2);"
-        Dim xls As String = Path.Combine(Folder, "big.xls")
-        Export(6, Pick(xls), OK)
-        UI.Run(Sub()
-                   Dim r As New Form_ReadExcel(xls)
-                   Answer(Sub() r.ShowDialog(), Sub(f)
-                                                    r.ListBox1.SelectedItem = "fruits"
-                                                    r.OK_Button.PerformClick()
-                                                End Sub)
-                   Assert.Equal("3000000000<$#?>big<$#?>2", r.DataArray(3))
+                   Assert.Equal({"id<$#?>name<$#?>price", "1<$#?>みかん<$#?>1.5", "2<$#?>ki""wi<$#?>", "3000000000<$#?>big<$#?>2"}, r.DataArray.ToArray)
                End Sub)
     End Sub
 
