@@ -458,17 +458,13 @@ Public Class Form_TestData
     End Function
     '整数値の生成
     Private Function Make_Long(ByVal rnd As Integer, ByVal Min As Long, ByVal Max As Long) As String
-        Try
-            Dim srnd As New System.Random(rnd)
-            Dim r As Long
-            ' Next takes Integer bounds with an exclusive upper bound, so Long values outside the
-            ' Integer range throw, as does Min above Max. The failure goes to the button's handler,
-            ' which shows it and stops.
-            r = srnd.Next(Min, Max)
-            Make_Long = r.ToString()
-        Catch ex As Exception
-            Throw
-        End Try
+        Dim srnd As New System.Random(rnd)
+        Dim r As Long
+        ' Next takes Integer bounds with an exclusive upper bound, so Long values outside the
+        ' Integer range throw, as does Min above Max. The failure goes to the button's handler,
+        ' which shows it and stops.
+        r = srnd.Next(Min, Max)
+        Make_Long = r.ToString()
     End Function
 
     '日付型の生成
